@@ -4,7 +4,7 @@ Option Explicit On
 ''' Helpers that size, align, show and colour FlexGrid cells. Colours are kept as named grid styles
 ''' whose names list their settings, so cells with the same settings share one style.
 ''' </summary>
-Module mdlGrid
+Public Module mdlGridConvert
 	
 	'=========================================================================
 	'   機能：グリッドに選択したrowのVisibleを設定する

@@ -1,4 +1,4 @@
-Module mdlProc
+Public Module mdlProc
 
     ' ＤＢの値をnullの相手をstring型にして返す
     Public Function ThatsNull(ByVal vValue As Object) As String
@@ -119,7 +119,7 @@ GSPRICE_END:
     End Function
 
     ' exeファイルのバージョンを取得
-    Friend Function GetMyFileVersion(Optional lIndex As Integer = -1) As String
+    Public Function GetMyFileVersion(Optional lIndex As Integer = -1) As String
         ' lIndex 0, 1 and 2 give the major, minor and build parts. Any other value gives the full
         ' FileVersion string. Errors are swallowed and the result is then Nothing.
         Dim oFileVerInfo As System.Diagnostics.FileVersionInfo
