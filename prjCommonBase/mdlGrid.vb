@@ -618,4 +618,103 @@ Error_DEL:
 
 	End Function
 
+	'=========================================================================
+	'   機能：グリッドのキー操作でクリップボードを扱う (KeyDown から呼ぶ)
+	'         Ctrl+C, Ctrl+Insert:コピー  Ctrl+V, Shift+Insert:貼り付け  Ctrl+X:切り取り  Delete:消去
+	' 　引数：(ByVal)   sender      :グリッド
+	' 　　　：(ByVal)   e           :キーの情報
+	' 　　　：(ByVal)   bReadOnly   :True ならコピーだけ
+	'  戻値：
+	'=========================================================================
+	Public Sub HandleGridClipBoard(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs, ByVal bReadOnly As Boolean)
+		Dim grid As C1.Win.C1FlexGrid.C1FlexGrid = sender
+		Dim sText As String
+
+		With grid
+			If (e.KeyCode = Keys.C Or e.KeyCode = Keys.X Or e.KeyCode = Keys.Insert) And e.Control Then
+				' 空のセルはコピーしない
+				If .Item(.Row, .Col) & "" <> "" Then My.Computer.Clipboard.SetText(.Item(.Row, .Col) & "")
+			End If
+			If bReadOnly Then Exit Sub
+			If (e.KeyCode = Keys.V And e.Control) Or (e.KeyCode = Keys.Insert And e.Shift) Then
+				' 表計算からのコピーは最初のタブの前だけを貼る
+				sText = My.Computer.Clipboard.GetText()
+				If InStr(sText, vbTab) > 0 Then sText = Left(sText, InStr(sText, vbTab) - 1)
+				If sText <> "" Then
+					.StartEditing()
+					.Editor.Text = sText
+				End If
+			End If
+			If e.KeyCode = Keys.Delete Or (e.KeyCode = Keys.X And e.Control) Then
+				.StartEditing()
+				.Editor.Text = ""
+			End If
+		End With
+	End Sub
+
+	'=========================================================================
+	'   機能：列・行のコレクションを渡す形 (002 が使う) と、範囲のセルの設定
+	'=========================================================================
+	Public Sub SetGridAllColWidth(ByVal objCols As C1.Win.C1FlexGrid.ColumnCollection, ByVal lWidth As Integer)
+		For Col As Integer = 0 To objCols.Count - 1
+			objCols(Col).Width = lWidth
+		Next
+	End Sub
+
+	Public Sub SetGridAllColTextAlign(ByVal objCols As C1.Win.C1FlexGrid.ColumnCollection, ByVal eTextAlign As C1.Win.C1FlexGrid.TextAlignEnum)
+		For Col As Integer = 0 To objCols.Count - 1
+			objCols(Col).TextAlign = eTextAlign
+		Next
+	End Sub
+
+	Public Sub SetGridAllColTextAlignFixed(ByVal objCols As C1.Win.C1FlexGrid.ColumnCollection, ByVal eTextAlign As C1.Win.C1FlexGrid.TextAlignEnum)
+		For Col As Integer = 0 To objCols.Count - 1
+			objCols(Col).TextAlignFixed = eTextAlign
+		Next
+	End Sub
+
+	Public Sub SetGridAllRowHeight(ByVal objRows As C1.Win.C1FlexGrid.RowCollection, ByVal lHeight As Integer)
+		For Ln As Integer = 0 To objRows.Count - 1
+			objRows(Ln).Height = lHeight
+		Next
+	End Sub
+
+	Public Sub SetGridAllRowVisible(ByVal objRows As C1.Win.C1FlexGrid.RowCollection, ByVal bVisible As Boolean)
+		For Ln As Integer = 0 To objRows.Count - 1
+			objRows(Ln).Visible = bVisible
+		Next
+	End Sub
+
+	Public Sub SetGridAllRowAllowMerging(ByVal objRows As C1.Win.C1FlexGrid.RowCollection, ByVal bMerge As Boolean)
+		For Ln As Integer = 0 To objRows.Count - 1
+			objRows(Ln).AllowMerging = bMerge
+		Next
+	End Sub
+
+	Public Sub SetGridImageAlign(ByRef grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal r1 As Integer, ByVal c1 As Integer, ByVal r2 As Integer, ByVal c2 As Integer, ByVal eAlign As C1.Win.C1FlexGrid.ImageAlignEnum)
+		For c As Integer = c1 To c2
+			grid.Cols(c).ImageAlign = eAlign
+		Next
+	End Sub
+
+	Public Sub SetGridTextEffect(ByRef grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal r1 As Integer, ByVal c1 As Integer, ByVal r2 As Integer, ByVal c2 As Integer, ByVal eEffect As C1.Win.C1FlexGrid.TextEffectEnum)
+		grid.GetCellRange(r1, c1, r2, c2).StyleNew.TextEffect = eEffect
+	End Sub
+
+	Public Sub SetGridText(ByRef grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal r1 As Integer, ByVal c1 As Integer, ByVal r2 As Integer, ByVal c2 As Integer, ByVal sText As String)
+		For r As Integer = r1 To r2
+			For c As Integer = c1 To c2
+				grid(r, c) = sText
+			Next
+		Next
+	End Sub
+
+	Public Sub SetGridUserData(ByRef grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal r1 As Integer, ByVal c1 As Integer, ByVal vData As Object)
+		grid.SetUserData(r1, c1, vData)
+	End Sub
+
+	Public Function GetGridCellUserData(ByRef grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal r1 As Integer, ByVal c1 As Integer) As Object
+		Return grid.GetUserData(r1, c1)
+	End Function
+
 End Module

@@ -147,4 +147,22 @@ GSPRICE_END:
 
     End Function
 
+    ' 日付の値 (Null・日付でないものは今日)
+    Public Function ThatsNullDate(ByVal vValue As Object) As Date
+        If Not IsDBNull(vValue) AndAlso vValue IsNot Nothing AndAlso IsDate(vValue) Then Return CDate(vValue)
+        Return Today
+    End Function
+
+    ' 四捨五入 (nDigit 桁。負は 10^n の位)
+    Public Function GW_Round(ByVal cValue As Decimal, ByVal nDigit As Integer) As Decimal
+        Dim f As Decimal = CDec(10 ^ nDigit)
+        Return Math.Round(cValue * f, MidpointRounding.AwayFromZero) / f
+    End Function
+
+    ' 切捨て (nDigit 桁。負は 10^n の位)
+    Public Function GW_RoundDown(ByVal cValue As Decimal, ByVal nDigit As Integer) As Decimal
+        Dim f As Decimal = CDec(10 ^ nDigit)
+        Return Decimal.Truncate(cValue * f) / f
+    End Function
+
 End Module

@@ -430,7 +430,7 @@ ReadList_ERR:
 		
 		On Error Resume Next
 		
-		If e.Button = 2 Then
+		If e.Button = System.Windows.Forms.MouseButtons.Right Then
 			
 			' The selection moves to the clicked cell before the menu is built.
 			Me.gridValList.Row = Me.gridValList.MouseRow

@@ -51,7 +51,6 @@ Partial Friend Class frmMain
                 ' テーブルをオープンする
                 TblVal = gclsDbVal.DataTable(sql)
 
-                Try
                     If Not TblVal Is Nothing Then
                         If TblVal.Rows.Count > 0 Then
 
@@ -108,14 +107,12 @@ Partial Friend Class frmMain
                             Next I
                         End If
                     End If
-                Finally
                     ' The table is disposed even if filling the grid throws.
                     If Not TblVal Is Nothing Then
                         ' テーブルをクローズする
                         TblVal.Dispose()
                     End If
 
-                End Try
             End If
             '▲▼▲　【給与単価】　資格ごと単価設定機能　平成28年(2016年)3月　▲▼▲
 
@@ -202,7 +199,6 @@ Partial Friend Class frmMain
             bFound = False
             Dim rs = gclsDbVal.DataTable(sql)
 
-            Try
                 If Not rs Is Nothing Then
                     If rs.Rows.Count > 0 Then
                         nIndID = rs.Rows(0).Item("Val_Index")
@@ -225,12 +221,10 @@ Partial Friend Class frmMain
                     End If
                 End If
                 'rsがある場合の処理終了
-            Finally
                 If Not rs Is Nothing Then
                     'rsが開かれていたら、閉じる
                     rs.Dispose()
                 End If
-            End Try
 
         End If
 
@@ -257,7 +251,6 @@ Partial Friend Class frmMain
 
             Dim rs = gclsDbVal.DataTable(sql)
 
-            Try
                 If Not rs Is Nothing Then
                     If rs.Rows.Count > 0 Then
 
@@ -268,12 +261,10 @@ Partial Friend Class frmMain
                     End If
                 End If
                 'rsがある場合の処理終了
-            Finally
                 If Not rs Is Nothing Then
                     'rsが開かれていたら、閉じる
                     rs.Dispose()
                 End If
-            End Try
         End If
 
         If bFound = True Then
@@ -422,7 +413,6 @@ A:
 
                 rs = gclsDbVal.DataTable(sql)
 
-                Try
                     If Not rs Is Nothing Then
                         If rs.Rows.Count > 0 Then
 
@@ -438,11 +428,9 @@ A:
                             End If
                         End If
                     End If
-                Finally
                     If Not rs Is Nothing Then
                         rs.Dispose()
                     End If
-                End Try
             End If
         End If
 

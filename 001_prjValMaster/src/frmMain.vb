@@ -52,10 +52,6 @@ Partial Friend Class frmMain
     Private mbCboLoading As Boolean
     Private Const mnUSER As Short = 160
 
-    Private Structure mtypListInd
-        Dim nOyaValColomIndex As Short
-        Dim nKoValColomIndex As Short
-    End Structure
     ''' <summary>
     ''' Upper bound 100 gives 101 elements, indexed 0 to 100; an index outside that range throws
     ''' IndexOutOfRangeException.

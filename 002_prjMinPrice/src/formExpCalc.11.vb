@@ -50,13 +50,12 @@ Partial Friend Class formExpCalc
 
 		rs = gclsDbExp.DataTable(strSQL)
 
-		Try
 			If rs IsNot Nothing Then
 				If rs.Rows.Count > 0 Then
 					For lngIdx = 0 To rs.Rows.Count - 1
 
 						Select Case ThatsNullNum(rs.Rows(lngIdx).Item("Mdl"), 0)
-							Case 9
+							Case 8
 								cmdHosei.Visible = True
 							Case 11
 								With chk輸送
@@ -103,13 +102,11 @@ Partial Friend Class formExpCalc
 
 				End If
 			End If
-		Finally
 			' The Finally disposes the table even when reading a row raises an error, before the
 			' error handler takes over.
 			If rs IsNot Nothing Then
 				rs.Dispose()
 			End If
-		End Try
 
 		' The dropdown loads only when the caption row for Mdl 14 was found above and set this
 		' Tag.
@@ -126,7 +123,6 @@ Partial Friend Class formExpCalc
 					& " And [Sml] > -1" _
 					& " ORDER BY [ID] ;"
 			rs = gclsDbExp.DataTable(strSQL)
-			Try
 				If rs IsNot Nothing Then
 					If rs.Rows.Count > 0 Then
 						For lngIdx = 0 To rs.Rows.Count - 1
@@ -136,11 +132,9 @@ Partial Friend Class formExpCalc
 					End If
 
 				End If
-			Finally
 				If rs IsNot Nothing Then
 					rs.Dispose()
 				End If
-			End Try
 			' Selects the first choice so a filled dropdown never starts with no selection.
 			If cboDouroIji.Items.Count > 0 Then
 				cboDouroIji.SelectedIndex = 0
@@ -162,7 +156,6 @@ Partial Friend Class formExpCalc
 		' Rows come back ordered by Mdl, so the matching controls are set in Mdl order.
 		rs = gclsDbExp.DataTable(strSQL)
 
-		Try
 			If rs IsNot Nothing Then
 				If rs.Rows.Count > 0 Then
 
@@ -189,11 +182,9 @@ Partial Friend Class formExpCalc
 					Next lngIdx
 				End If
 			End If
-		Finally
 			If rs IsNot Nothing Then
 				rs.Dispose()
 			End If
-		End Try
 
 PROC_EXIT:
 		Exit Sub
@@ -260,7 +251,6 @@ PROC_ERR:
 
 			rs = gclsDbExp.DataTable(strSQL)
 
-			Try
 				If rs IsNot Nothing Then
 					If rs.Rows.Count > 0 Then
 						For lngIdx = 0 To rs.Rows.Count - 1
@@ -290,11 +280,9 @@ PROC_ERR:
 					End If
 				End If
 
-			Finally
 				If rs IsNot Nothing Then
 					rs.Dispose()
 				End If
-			End Try
 
 			' The alignment runs only with two or more rows: with one row, Count - 1 is 0, which
 			' is not greater than Fixed (0).
@@ -366,7 +354,6 @@ PROC_ERR:
 
 			rs = gclsDbExp.DataTable(strSQL)
 
-			Try
 				If rs IsNot Nothing Then
 					If rs.Rows.Count > 0 Then
 						For lngIdx = 0 To rs.Rows.Count - 1
@@ -393,11 +380,9 @@ PROC_ERR:
 					End If
 				End If
 
-			Finally
 				If rs IsNot Nothing Then
 					rs.Dispose()
 				End If
-			End Try
 
 			' This runs only with two or more rows, as in the work type grid.
 			If .Rows.Count - 1 > .Rows.Fixed Then
@@ -468,7 +453,6 @@ PROC_ERR:
 
 			rs = gclsDbExp.DataTable(strSQL)
 
-			Try
 				If rs IsNot Nothing Then
 					If rs.Rows.Count > 0 Then
 						For lngIdx = 0 To rs.Rows.Count - 1
@@ -495,11 +479,9 @@ PROC_ERR:
 					End If
 				End If
 
-			Finally
 				If rs IsNot Nothing Then
 					rs.Dispose()
 				End If
-			End Try
 
 			' This runs only with two or more rows, as in the work type grid.
 			If .Rows.Count - 1 > .Rows.Fixed Then

@@ -6,7 +6,6 @@ Imports System.Math
 Partial Friend Class formExpCalc
     Inherits System.Windows.Forms.Form
 
-    Private Const mlEditBackColor As Integer = 14737632 '-FocusColorを含んだ入力セルの背景色
 
     ''' <summary>
     ''' Loads the items with Mdl 10 for the current expense template. Sml -1 sets the group box

@@ -9,9 +9,6 @@ Partial Friend Class formExpCalc
 	Inherits System.Windows.Forms.Form
 
 #Region " メンバー宣言 "
-    Private meExpTemp As geExpDisp
-    Public WithEvents gridRitu1 As C1.Win.C1FlexGrid.C1FlexGrid
-    Public WithEvents gridRitu0 As C1.Win.C1FlexGrid.C1FlexGrid
 #End Region
 
     ''' <summary>レートグリッド　表示初期化</summary>
@@ -66,7 +63,6 @@ Partial Friend Class formExpCalc
 
         tblTemp = gclsDbExp.DataTable(sSQL)
 
-        Try
             If (tblTemp IsNot Nothing) AndAlso (tblTemp.Rows.Count > 0) Then
                 For i = 0 To tblTemp.Rows.Count - 1
                     With c1GridObj
@@ -80,9 +76,7 @@ Partial Friend Class formExpCalc
 
             End If
 
-        Finally
             If tblTemp IsNot Nothing Then tblTemp.Dispose()
-        End Try
 
         ' すべてのカラムの文字配置中央
         SetGridAllColTextAlignFixed(c1GridObj.cols, TextAlignEnum.CenterCenter)

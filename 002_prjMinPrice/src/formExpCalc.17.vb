@@ -5,10 +5,6 @@ Partial Friend Class formExpCalc
 
 #Region "単価データ編集系"
 
-    ''' <summary>
-    ''' R, G and B are equal, so byte order does not matter when comparing against ToOle results.
-    ''' </summary>
-    Private Const mlEditBackColor As Integer = &HE0E0E0 '編集可能背景色
 
 #End Region
 

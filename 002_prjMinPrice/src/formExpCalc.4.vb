@@ -272,7 +272,6 @@ Partial Friend Class formExpCalc
                 sSql = "SELECT * FROM ExpOption WHERE [Big] = " & meExpTemp & " And [Kind] = " & nKind & " ORDER BY [Mdl]      ;" '■■2001/05/28変更
 
                 rsFd = gclsDbExp.DataTable(sSql)
-                Try
 
                     If rsFd IsNot Nothing Then
                         If rsFd.Rows.Count > 0 Then
@@ -457,10 +456,8 @@ Partial Friend Class formExpCalc
                         End If
                     End If
 
-                Finally
                     ' The table is disposed whether the row loop completes or throws.
                     If rsFd IsNot Nothing Then rsFd.Dispose()
-                End Try
 
             End If
             ' The loop stops after the nKind = 1 pass. lReValue then reflects only that last pass.

@@ -14,6 +14,7 @@ namespace LpPdf2012Sub
 	[ComImport]
 	public class clsPdfClass : _clsPdf, clsPdf, __clsPdf_Event
 	{
+		public virtual extern event __clsPdf_ProgressEventHandler Progress;
 		/// <summary>
 		/// Getter, let and set share one DispId, so they address a single Variant property; let
 		/// assigns a value, set assigns an object reference.

@@ -381,7 +381,7 @@ Friend Class dlgUniformly
                                 sSqls(lNord) = sSqls(lNord) & "SELECT Code," & sSource & "," & sSource2 & "," & sTarget & " "
                                 sSqls(lNord) = sSqls(lNord) & "FROM Cyvirel "
                                 ' The Cyvirel query leaves out the code prefixes and the range that
-                                ' the Usr, Ext and Oth queries select, so a row is picked up by at
+                                ' the Man, Ext and Usr queries select, so a row is picked up by at
                                 ' most one kind.
                                 sSqls(lNord) = sSqls(lNord) & "WHERE LEFT([Code],2)<>'81' AND "
                                 sSqls(lNord) = sSqls(lNord) & "      LEFT([Code],3)<>'995' AND "
@@ -396,14 +396,14 @@ Friend Class dlgUniformly
                                 sSqls(lNord) = sSqls(lNord) & "WHERE LEFT([Code],3)='995' AND "
                                 sSqls(lNord) = sSqls(lNord) & "      LEN([Code])<=13 "
                                 sSqls(lNord) = sSqls(lNord) & sFilter
-                            Case genmKind.geKindUsr
+                            Case genmKind.geKindMan
                                 sSqls(lNord) = ""
                                 sSqls(lNord) = sSqls(lNord) & "SELECT Code," & sSource & "," & sSource2 & "," & sTarget & " "
                                 sSqls(lNord) = sSqls(lNord) & "FROM Cyvirel "
                                 sSqls(lNord) = sSqls(lNord) & "WHERE LEFT([Code],2)='81' AND "
                                 sSqls(lNord) = sSqls(lNord) & "      LEN([Code])<=13 "
                                 sSqls(lNord) = sSqls(lNord) & sFilter
-                            Case genmKind.geKindOth
+                            Case genmKind.geKindUsr
                                 sSqls(lNord) = ""
                                 sSqls(lNord) = sSqls(lNord) & "SELECT Code," & sSource & "," & sSource2 & "," & sTarget & " "
                                 sSqls(lNord) = sSqls(lNord) & "FROM Cyvirel "

@@ -222,6 +222,113 @@ Partial Friend Class formTop
 
 
     '-----------------------------------------------
+    '　AfterEdit : 編集したセル (入力行なら新しい行) を単価表に書く
+    '　: vsgList
+    '-----------------------------------------------
+    Private Sub vsgList_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles vsgList.AfterEdit
+
+        On Error Resume Next
+
+        Dim sCol As String
+        Dim sValue As String
+        Dim sCode As String
+        Dim sField As String
+        Dim sTable As String
+        Dim LineData() As String
+        Dim i As Integer
+
+        With vsgList
+            sCol = .Cols(e.Col).Name
+            sValue = .Item(e.Row, e.Col) & ""
+            '変更がなければ何もしない
+            If sValue = msBeforeEdit & "" Then Exit Sub
+
+            If e.Row = .Rows.Count - 1 Then
+                '入力行 : 新コードで行を追加する
+                ReDim LineData(.Cols.Count)
+                For i = 0 To .Cols.Count - 1
+                    LineData(i + 1) = .Item(e.Row, i) & ""
+                Next
+                Select Case geKind
+                    Case genmKind.geKindWod
+                        sCode = GS_NewCodeWood("")
+                    Case genmKind.geKindWds
+                        sCode = GS_NewCodeWoodSub()
+                    Case Else
+                        sCode = GS_NewCodeCyvirel("", "")
+                End Select
+                If sCode = "" Then Exit Sub
+                LineData(.Cols("Code").Index + 1) = sCode
+                If sCol = "HCDisplay" Then LineData(.Cols("HC").Index + 1) = GetPlantHCWord2Num(sValue)
+                If geKind = genmKind.geKindWod Or geKind = genmKind.geKindWds Then
+                    If Len(LineData(.Cols("HC").Index + 1)) = 0 Then LineData(.Cols("HC").Index + 1) = "1000"
+                End If
+                '入力行は空欄に戻して、その上に追加する
+                .Item(e.Row, e.Col) = ""
+                .Row = e.Row
+                G_LineAddUpdate(LineData)
+            Else
+                sCode = .Item(e.Row, "Code") & ""
+                sTable = GS_TableName(geKind)
+                sField = sCol
+                Select Case sCol
+                    Case "Index"
+                        Call M_Index(e.Row, Val(msBeforeEdit & ""), Val(sValue))
+                        sField = ""
+                    Case "IndexUser"
+                        Call MS_GetIndexUser2Index(e.Row, sValue)
+                        Call M_Index(e.Row, Val(msBeforeEdit & ""), Val(sValue))
+                        sField = ""
+                    Case "Memo"
+                        Call SaveCyvirelMemo(sCode, sValue)
+                        sField = ""
+                    Case "HCDisplay"
+                        .Item(e.Row, "HC") = GetPlantHCWord2Num(sValue)
+                        sField = "HC"
+                        sValue = .Item(e.Row, "HC")
+                    Case "Code"
+                        sCode = msBeforeEdit & ""
+                End Select
+                If geKind = genmKind.geKindPac Then
+                    '施工パッケージの列名
+                    sTable = "Cyvirel_PackageStand"
+                    Select Case sField
+                        Case "Code" : sField = "PStandCode"
+                        Case "cName" : sField = "pName"
+                        Case "cStand" : sField = "pStand"
+                        Case "cUnit" : sField = "pUnit"
+                        Case "Price1" : sField = "Price"
+                        Case "Price2" : sField = "PriceKen"
+                        Case "Price3" : sField = "PriceKei"
+                    End Select
+                End If
+                If sField <> "" Then
+                    If sField = "HC" Or Microsoft.VisualBasic.Left(sCol, 6) Like "Price#" Then
+                        sValue = Str(ToCur(sValue))
+                    Else
+                        sValue = GS_Chon(sValue)
+                    End If
+                    gclsDbCyvirel.Execute("UPDATE " & sTable & " SET [" & sField & "]=" & sValue & " WHERE " & IIf(geKind = genmKind.geKindPac, "PStandCode", "Code") & "=" & GS_Chon(sCode) & ";")
+                    If sCol = "Code" Then
+                        'コード変換
+                        Call G_ValCode(sCode, .Item(e.Row, "Code"))
+                    End If
+                End If
+            End If
+        End With
+
+        gbNeedSave = True
+
+        If Err.Number <> 0 Then
+            If gbStaffMode = True Then
+                Call MsgBox(Err.Description, MsgBoxStyle.Critical, "vsgList_AfterEdit")
+            End If
+            Err.Clear()
+        End If
+
+    End Sub
+
+    '-----------------------------------------------
     '   vsgList.DblClick
     '-----------------------------------------------
     Private Sub vsgList_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles vsgList.DoubleClick

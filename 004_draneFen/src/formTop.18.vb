@@ -6,6 +6,9 @@ Imports C1.Win.C1FlexGrid
 Partial Friend Class formTop
     Inherits System.Windows.Forms.Form
 
+    'エラーなし
+    Private Const cnErrNumNothing As Integer = 0
+
     '基準単価登録ファイルと連係
     Private Sub M_LoadCyvirelBase(ByVal lKenID As Integer, ByVal lKindID As Integer, ByVal sTikus As String)
 

@@ -269,5 +269,25 @@ Partial Friend Class formTop
         End If
     End Sub
 
+    '//********************************************************
+    '	コード変換 : 単価のコードが変わった時、それを使う代価 (LpVal.mdb の Val###s の内訳) のコードも変える
+    '//********************************************************
+    Public Sub G_ValCode(ByVal sOldCode As String, ByVal sNewCode As String)
+        On Error Resume Next
+        Dim sTableName As String
+
+        For Each sTableName In gclsDbVal.GetDbTableNames()
+            If sTableName Like "Val###s" Then
+                gclsDbVal.Execute("UPDATE " & sTableName & " SET [Code]='" & Replace(sNewCode, "'", "''") & "' WHERE [Code]='" & Replace(sOldCode, "'", "''") & "';")
+            End If
+        Next
+
+        If Err.Number Then
+            If gbStaffMode Then
+                MsgBox(Err.Description, MsgBoxStyle.Critical, "G_ValCode")
+            End If
+            Err.Clear()
+        End If
+    End Sub
 
 End Class

@@ -116,7 +116,7 @@ NextForm:
             dlg.MoveMode = False
             For Index = 0 To 3
                 ' The dialog receives the current row of each of the four group grids.
-                dlg.Index(Index) = vsgGroup(Index).Row
+                dlg.GridGroupRow(Index) = vsgGroup(Index).Row
             Next Index
             dlg.ShowDialog()
             If Not dlg.Cancel And Not dlg.StartCode = "" Then
@@ -420,7 +420,7 @@ NextForm:
         Try
             dlg.MoveMode = True
             For Index = 0 To 3
-                dlg.Index(Index) = vsgGroup(Index).Row
+                dlg.GridGroupRow(Index) = vsgGroup(Index).Row
             Next Index
             dlg.ShowDialog()
             If Not dlg.Cancel And Not dlg.StartCode = "" Then

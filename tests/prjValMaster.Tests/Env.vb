@@ -1,0 +1,127 @@
+Option Strict Off
+Imports System.Reflection
+
+''' <summary>
+''' テストの補助: テスト用データ (テストの出力フォルダの File\ を毎回作り直す)、プログラムの起動と終了、
+''' モーダルの画面とメッセージボックスの操作 (モーダルのループの中で動くタイマーから)。
+''' </summary>
+Friend Module Env
+    Friend ReadOnly AppDir As String = AppDomain.CurrentDomain.BaseDirectory
+    Friend ReadOnly ValMdb As String = AppDir & "File/Data/LpVal.mdb"
+    Friend Messages As New List(Of String)              ' 出たメッセージボックスの本文
+    Friend Answers As New Queue(Of MsgBoxResult)        ' メッセージボックスへの答え (無ければ最初のボタン)
+    Private ReadOnly mActions As New List(Of KeyValuePair(Of Type, Action(Of Form)))
+    Private WithEvents mTimer As Timer
+
+    ' 代価 160 の小分類 10001 に 5 行 (基本形と ⇒ は通常モードで隠れる、特殊代価、パッケージ) と内訳、単価
+    Private ReadOnly msRows() As String = {
+        "INSERT INTO Val160 (Code,vName,vStand,vUnit,JPer,Outline,Special,vQuite,Zappi) VALUES ('1602100000100010','コンクリート打設','人力','m3',80,'','',1,'')",
+        "INSERT INTO Val160 (Code,vName,vStand,vUnit,JPer,Outline,Special,vQuite,Zappi) VALUES ('1602100000100020','型枠設置','合板','m2',NULL,'','',1,'10,0,0,0,0,0,0,0,0,0')",
+        "INSERT INTO Val160 (Code,vName,vStand,vUnit,Outline,Special,vQuite) VALUES ('1602100000100030','植栽','高木','本','特殊代価','',2)",
+        "INSERT INTO Val160 (Code,vName,vStand,vUnit,Outline,Special,vQuite) VALUES ('1602100000100040','基本の代価','標準','式','基本形','',1)",
+        "INSERT INTO Val160 (Code,vName,vStand,vUnit,Outline,Special,vQuite) VALUES ('1602100000100050','舗装','A⇒B','m2','','P01',1)",
+        "INSERT INTO Val160s VALUES ('1602100000100010','8101000010',1,0.5,'')",
+        "INSERT INTO Val160s VALUES ('1602100000100010','2000000001',2,1.2,'')",
+        "INSERT INTO Val160s VALUES ('1602100000100020','1602100000100010',1,2,'1')",
+        "INSERT INTO Val160s VALUES ('1602100000100020','2000000002',2,3,'')",
+        "INSERT INTO Val160s VALUES ('1602100000100020','0000000003',3,1,'')",
+        "INSERT INTO Val160s VALUES ('1602100000100030','3000000001',1,10,'')",
+        "INSERT INTO Val160s VALUES ('1602100000100040','2000000001',1,1,'')"}
+    Private ReadOnly msPrices() As String = {
+        "INSERT INTO Cyvirel (Code,Price1) VALUES ('8101000010',20000)",
+        "INSERT INTO Cyvirel (Code,Price1) VALUES ('2000000001',1500)",
+        "INSERT INTO Cyvirel (Code,Price1) VALUES ('2000000002',500)",
+        "INSERT INTO Woody (Code,Price1) VALUES ('3000000001',801)"}
+
+    ' テスト用データを作り直して起動する (bStaff: LpStaff を置く、sSecondDir: 2 つ目のデータフォルダ)
+    Friend Function Start(Optional ByVal bStaff As Boolean = False, Optional ByVal sSecondDir As String = "") As frmMain
+        CloseMain()
+        Messages.Clear() : Answers.Clear() : mActions.Clear()
+        If IO.Directory.Exists(AppDir & "File") Then IO.Directory.Delete(AppDir & "File", True)
+        My.Computer.FileSystem.CopyDirectory(AppDir & "Template", AppDir & "File")
+        If sSecondDir <> "" Then My.Computer.FileSystem.CopyDirectory(AppDir & "File/Data", AppDir & "File/" & sSecondDir)
+        If bStaff Then IO.File.WriteAllText(AppDir & "LpStaff", "") Else IO.File.Delete(AppDir & "LpStaff")
+        Exec(ValMdb, msRows)
+        Exec(AppDir & "File/Data/LpCyvirel.mdb", msPrices)
+        Dim f As frmMain = Global.prjValMaster.My.MyProject.Forms.frmMain
+        f.Show()
+        Pump()
+        Return f
+    End Function
+
+    Friend Sub CloseMain()
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+            If TypeOf f Is frmMain Then
+                If gbNeedSave Then Answers.Enqueue(MsgBoxResult.No)
+                f.Close()
+            End If
+        Next
+        Pump()
+    End Sub
+
+    Friend Sub Exec(ByVal sPath As String, ByVal ParamArray sSql() As String)
+        Dim db As New classHandleDatabase With {.ConnectionPath = sPath}
+        For Each s As String In sSql
+            db.Execute(s)
+        Next
+        db.ConnectionClose() : db.ConnectionDispose()
+    End Sub
+
+    ' 別の接続で読む (保存済みの値)
+    Friend Function Scalar(ByVal sPath As String, ByVal sSql As String) As String
+        Dim db As New classHandleDatabase With {.ConnectionPath = sPath}
+        Scalar = db.ExecuteScalarStr(sSql)
+        db.ConnectionClose() : db.ConnectionDispose()
+    End Function
+
+    ' プログラムの接続で読む (保存前の値も見える)
+    Friend Function ValNow(ByVal sSql As String) As String
+        Return gclsDbVal.ExecuteScalarStr(sSql)
+    End Function
+
+    Friend Sub Pump(Optional ByVal nMs As Integer = 300)
+        Dim t As Date = Now.AddMilliseconds(nMs)
+        Do While Now < t
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+    End Sub
+
+    ' 画面 T が開いたら action を一度だけ動かす (action の中でモーダルが開いてもタイマーは止まらない)
+    Friend Sub OnShown(Of T As Form)(ByVal action As Action(Of T))
+        mActions.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) action(DirectCast(f, T))))
+        If mTimer Is Nothing Then mTimer = New Timer With {.Interval = 100}
+        mTimer.Start()
+    End Sub
+
+    ' 編集を入力して確定する (StartEdit, ValidateEdit, AfterEdit が起きる)
+    Friend Sub Type(ByVal grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal r As Integer, ByVal c As Integer, ByVal sText As String)
+        If mTimer Is Nothing Then mTimer = New Timer With {.Interval = 100}
+        mTimer.Start()
+        grid.Select(r, c)
+        grid.StartEditing()
+        If grid.Editor IsNot Nothing Then
+            grid.Editor.Text = sText
+            grid.FinishEditing()
+        End If
+        Pump()
+    End Sub
+
+    Private Sub mTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mTimer.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+            If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
+                Messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                f.DialogResult = If(Answers.Count > 0, CType(Answers.Dequeue(), DialogResult), DialogResult.OK)
+                Exit Sub
+            End If
+            For i As Integer = 0 To mActions.Count - 1
+                If mActions(i).Key Is f.GetType() AndAlso f.Visible Then
+                    Dim a As Action(Of Form) = mActions(i).Value
+                    mActions.RemoveAt(i)
+                    f.BeginInvoke(a, f)
+                    Exit Sub
+                End If
+            Next
+        Next
+    End Sub
+End Module

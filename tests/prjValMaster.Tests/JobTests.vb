@@ -1,0 +1,181 @@
+Option Strict Off
+Imports C1.Win.C1FlexGrid
+
+' 001 prjValMaster の各ジョブを、プログラムの起動 (frmMain の Load → Main) から、テスト用データで動かす
+Public Class JobTests
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CloseMain()
+    End Sub
+
+    <Fact> Public Sub Start_TwoDataFolders_AsksForFolder_StaffModeTitle()
+        OnShown(Of dlgFileOpen)(Sub(d)
+                                   d.lstDir.SelectedItem = "Data2"
+                                   d.cmdOK.PerformClick()
+                               End Sub)
+        Dim f = Start(bStaff:=True, sSecondDir:="Data2")
+        Assert.EndsWith("File\Data2", f.Text)
+        Assert.True(gbStaffMode)
+        Assert.True(f.gridValList.Cols(1).Visible)      ' コードの列はスタッフモードだけ
+        Assert.Equal(genmOyaType.geMit, geOyaType)
+        Assert.Equal(2012S, gnOyaYear)
+    End Sub
+
+    <Fact> Public Sub Navigate_ShowsList_HidesBasicRows_GreysLockedCells()
+        Dim f = Start()
+        Assert.Equal("全て表示", f.cboSuperTopValIndex.Text)
+        Assert.Equal("ユーザー代価", f.cboTopValIndex.Text)
+        Assert.Equal("ユーザー代価", f.gridBigValIndex(1, 1))
+        With f.gridValList
+            Assert.Equal(5, .Rows.Count)                ' 見出し 2 行 + 3 行 (基本形と ⇒ は隠れる)
+            Assert.Equal("特", .Item(4, 0))
+            Assert.Equal(&HC0C0C0, ColorTranslator.ToOle(.GetCellRange(4, 5).StyleDisplay.ForeColor))
+            Assert.NotEqual(&HC0C0C0, ColorTranslator.ToOle(.GetCellRange(2, 7).StyleDisplay.ForeColor))   ' 労務あり
+            Assert.Equal(&HC0C0C0, ColorTranslator.ToOle(.GetCellRange(3, 7).StyleDisplay.ForeColor))      ' 労務なし
+        End With
+    End Sub
+
+    <Fact> Public Sub EditList_WritesColumn_RejectsPriceOverLimit()
+        Dim f = Start()
+        Type(f.gridValList, 2, 5, "12345")
+        Assert.Equal("12345", ValNow("SELECT ValPrice1 FROM Val160 WHERE Code='1602100000100010'"))
+        Assert.Equal("12,345", f.gridValList(2, 5))
+        Assert.True(gbNeedSave)
+        Type(f.gridValList, 2, 6, "100000001")
+        Assert.Contains("0～100,000,000の範囲で入力して下さい", Messages)
+        Assert.Equal("", ValNow("SELECT ValPrice2 FROM Val160 WHERE Code='1602100000100010'"))
+        Type(f.gridValList, 3, 7, "50")                 ' 灰色 (労務なし) の実行率は編集できない
+        Assert.Equal("", ValNow("SELECT JPer FROM Val160 WHERE Code='1602100000100020'"))
+    End Sub
+
+    <Fact> Public Sub EditCode_Staff_MovesRowToTableOfNewFirstThreeDigits()
+        Dim f = Start(bStaff:=True)
+        Type(f.gridValList, 2, 1, "1502100000100010")
+        Assert.Equal("コンクリート打設", ValNow("SELECT vName FROM Val150 WHERE Code='1502100000100010'"))
+        Assert.Equal("0", ValNow("SELECT COUNT(*) FROM Val160 WHERE Code='1602100000100010'"))
+        Assert.Equal("1", ValNow("SELECT COUNT(*) FROM Val160s WHERE Code='1502100000100010'"))   ' 内訳の参照も付け替え
+    End Sub
+
+    <Fact> Public Sub EditIndex160_TypingIntoBlankLastRow_AddsIndexRow()
+        Dim f = Start()
+        Assert.Equal("20001", CStr(f.gridBigValIndex(2, 0)))
+        Type(f.gridBigValIndex, 2, 1, "排水工")
+        Assert.Equal("1602200000100000", ValNow("SELECT StrtCode FROM Val160_Ind WHERE BigIndex='排水工' AND ID=20001"))
+        Assert.Equal("排水工", f.gridBigValIndex(2, 1))
+    End Sub
+
+    <Fact> Public Sub MoveRow_Staff_GivesCodeBetweenTargetAndNextRow()
+        Dim f = Start(bStaff:=True)
+        f.gridValList.Select(6, 1)                      ' 1602100000100050
+        f.mnuEditLineCut.PerformClick()
+        f.gridValList.Select(2, 1)                      ' 100010 と 100020 の間へ
+        f.mnuEditLinePut.PerformClick()
+        Pump()
+        Assert.Equal("舗装", ValNow("SELECT vName FROM Val160 WHERE Code='1602100000100015'"))
+        Assert.Equal("1602100000100015", f.gridValList(3, 1))
+    End Sub
+
+    <Fact> Public Sub SaveOpenExit_CommitOnSave_AskOnOpen_RollbackOnExitWithoutSave()
+        Dim f = Start(sSecondDir:="Data2")
+        Type(f.gridValList, 2, 2, "保存する名称")
+        f.mnuFileSave.PerformClick()
+        Pump()
+        Assert.Equal("保存する名称", Scalar(ValMdb, "SELECT vName FROM Val160 WHERE Code='1602100000100010'"))
+        Type(f.gridValList, 2, 2, "保存しない名称")
+        Answers.Enqueue(MsgBoxResult.No)                ' 開く: 保存しない
+        OnShown(Of dlgFileOpen)(Sub(d)
+                                   d.lstDir.SelectedItem = "Data2"
+                                   d.cmdOK.PerformClick()
+                               End Sub)
+        f.mnuFileOpen.PerformClick()
+        Pump()
+        Assert.Contains("変更を保存しますか？", Messages(Messages.Count - 1))
+        Assert.EndsWith("File\Data2", f.Text)
+        Assert.Equal("保存する名称", Scalar(ValMdb, "SELECT vName FROM Val160 WHERE Code='1602100000100010'"))
+    End Sub
+
+    <Fact> Public Sub Find_TwoKeywordsAnd_GroupsPerTable_JumpsToRow()
+        Dim f = Start()
+        Dim nRows As Integer
+        OnShown(Of dlgFilter)(Sub(d)
+                                 d.cbo(0).Text = "型枠"
+                                 d.cbo(1).Text = "合板"
+                                 d.cmdFind.PerformClick()
+                                 nRows = d.grid.Rows.Count - d.grid.Rows.Fixed
+                                 Assert.Contains("ユーザー代価", CStr(d.grid(d.grid.Rows.Fixed, 0)) & CStr(d.grid(d.grid.Rows.Fixed, 1)))
+                                 d.Close()
+                             End Sub)
+        f.gridValList.Select(2, 5)
+        f.mnuEditFind.PerformClick()
+        Assert.Equal(2, nRows)                          ' 分類の見出しと 1 件
+        f.SetGridRowSearchCode(160, "1602100000100020")
+        Assert.Equal("型枠設置", f.gridValList(f.gridValList.Row, 2))
+    End Sub
+
+    <Fact> Public Sub CalcPrice_ComputesCompositePrices_ThenDeletes()
+        Dim f = Start()
+        OnShown(Of dlgCalcPrice)(Sub(d)
+                                    d.cmdCalc.PerformClick()
+                                    d.Close()
+                                End Sub)
+        f.mnuEditCalcPrice.PerformClick()
+        Assert.Contains("複合単価の計算が終了しました", Messages)
+        ' 労務 20000×0.5 + 材料 1500×1.2
+        Assert.Equal("11800", ValNow("SELECT ValPrice1 FROM Val160 WHERE Code='1602100000100010'"))
+        ' 同じ表の代価 11800×2 (+ 雑品 10%) + 材料 500×3
+        Assert.Equal("27460", ValNow("SELECT ValPrice1 FROM Val160 WHERE Code='1602100000100020'"))
+        ' 樹木 801×10 ÷ 2 (切り捨て)
+        Assert.Equal("4005", ValNow("SELECT ValPrice1 FROM Val160 WHERE Code='1602100000100030'"))
+        ' パッケージ (Special) は計算しない
+        Assert.Equal("", ValNow("SELECT ValPrice1 FROM Val160 WHERE Code='1602100000100050'"))
+        Assert.Equal("11,800", f.gridValList(2, 5))
+        OnShown(Of dlgCalcPrice)(Sub(d)
+                                    d.cmdDel.PerformClick()
+                                    d.Close()
+                                End Sub)
+        f.mnuEditCalcPrice.PerformClick()
+        Assert.Equal("0", ValNow("SELECT COUNT(ValPrice1) FROM Val160"))
+    End Sub
+
+    <Fact> Public Sub Print_PreviewShowsTickedRows()
+        Dim f = Start()
+        Dim nRows As Integer
+        OnShown(Of frmPrint)(Sub(p)
+                                nRows = p.doc.Body.Children.Count
+                                p.tlbClose.PerformClick()
+                            End Sub)
+        OnShown(Of dlgPrintSet)(Sub(d)
+                                   Assert.True(d._cmdPrint_1.Enabled)        ' 選択中の小分類にチェック
+                                   d._cmdPrint_1.PerformClick()
+                               End Sub)
+        f.mnuFilePrint.PerformClick()
+        Assert.Equal(1, nRows)
+    End Sub
+
+    <Fact> Public Sub ClipBoard_CopyAndPasteCell()
+        Dim f = Start()
+        f.gridValList.Select(2, 8)
+        f.gridValList.Focus()
+        Dim g = f.gridValList
+        Type(g, 2, 8, "U-01")
+        g.Select(2, 8)
+        HandleGridClipBoard(g, New KeyEventArgs(Keys.C Or Keys.Control), False)
+        g.Select(3, 8)
+        HandleGridClipBoard(g, New KeyEventArgs(Keys.V Or Keys.Control), False)
+        g.FinishEditing()
+        Pump()
+        Assert.Equal("U-01", ValNow("SELECT UserCode FROM Val160 WHERE Code='1602100000100020'"))
+    End Sub
+
+    <Fact> Public Sub Version_ShowsFileVersionAndParentType()
+        Dim f = Start()
+        Dim sText As String = ""
+        OnShown(Of dlgVersion)(Sub(d)
+                                  sText = String.Join("|", d.Controls.Cast(Of Control).Select(Function(c) c.Text))
+                                  d.Close()
+                              End Sub)
+        f.mnuHelpVersion.PerformClick()
+        Assert.Contains("Version " & GetMyFileVersion(True), sText)
+    End Sub
+End Class
