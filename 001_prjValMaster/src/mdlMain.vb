@@ -49,9 +49,9 @@ Module mdlMain
 
         gsAppPath = My.Application.Info.DirectoryPath
         If VB.Right(gsAppPath, 1) <> "\" Then gsAppPath = gsAppPath & "\"
-        ' ChDrive is skipped for UNC paths, which have no drive letter. The drive and folder
-        ' change must come before the LpStaff check, which uses a relative name.
-        If VB.Left(gsAppPath, 2) <> "\\" Then Call ChDrive(VB.Left(gsAppPath, 2))
+        ' ChDrive is skipped for paths without a drive letter (UNC, or a system without drives).
+        ' The drive and folder change must come before the LpStaff check, which uses a relative name.
+        If Mid(gsAppPath, 2, 1) = ":" Then Call ChDrive(VB.Left(gsAppPath, 2))
         Call ChDir(gsAppPath)
 
         ' Staff mode is on when a file named LpStaff sits in the program folder.

@@ -47,10 +47,10 @@ Friend Class frmHead
 		_GridHead_0.SetBounds(8, 40, 300, 540)
 		_GridHead_1.SetBounds(310, 40, 620, 540)
 		_GridHead_2.SetBounds(932, 40, 300, 540)
-		grid調整.SetBounds(310, 586, 620, 84)
+		grid調整.SetBounds(310, 586, 620, 90)
 		Me.Controls.AddRange(New Control() {lbl, cboExp, cmd経費条件, cmd計算, cmd経費率, lbl内訳, _GridHead_0, _GridHead_1, _GridHead_2, grid調整})
 		Me.Text = "経費計算"
-		Me.ClientSize = New Size(1240, 678)
+		Me.ClientSize = New Size(1240, 684)
 		Me.StartPosition = FormStartPosition.CenterScreen
 	End Sub
 

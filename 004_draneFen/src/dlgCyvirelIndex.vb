@@ -591,7 +591,6 @@ Friend Class dlgCyvirelIndex
 			End Select
 			
 			aTbl = gclsDbCyvirel.DataTable(sSql)
-			Try
 				If Not aTbl Is Nothing Then
 					If aTbl.Rows.Count > 0 Then
 						.Rows.Count = .Rows.Count + aTbl.Rows.Count
@@ -603,9 +602,7 @@ Friend Class dlgCyvirelIndex
 						Next lRow
 					End If
 				End If
-			Finally
 				If Not aTbl Is Nothing Then aTbl.Dispose()
-			End Try
 			If .Rows.Count > .Rows.Fixed Then
 				mbNoneRowColChange = True
 				.Row = .Rows.Fixed
@@ -647,7 +644,6 @@ Friend Class dlgCyvirelIndex
 				' own row is included as the first middle group.
 				sSql = "SELECT * FROM Cyvirel_Ind WHERE [ID]>=" & lBigID & " AND [ID]<" & lBigID + 10000 & " AND [ID] MOD 100=1 ORDER BY [ID];"
 				aTbl = gclsDbCyvirel.DataTable(sSql)
-				Try
 					If Not aTbl Is Nothing Then
 						If aTbl.Rows.Count > 0 Then
 							.Rows.Count = .Rows.Count + aTbl.Rows.Count
@@ -659,9 +655,7 @@ Friend Class dlgCyvirelIndex
 							Next lRow
 						End If
 					End If
-				Finally
 					If Not aTbl Is Nothing Then aTbl.Dispose()
-				End Try
 				If .Rows.Count > .Rows.Fixed Then
 					mbNoneRowColChange = True
 					.Row = .Rows.Fixed
@@ -699,7 +693,6 @@ Friend Class dlgCyvirelIndex
 				' own row.
 				sSql = "SELECT * FROM Cyvirel_Ind WHERE [ID]>=" & lMiddleID & " AND [ID]<" & lMiddleID + 100 & " ORDER BY [ID];"
 				aTbl = gclsDbCyvirel.DataTable(sSql)
-				Try
 					If Not aTbl Is Nothing Then
 						If aTbl.Rows.Count > 0 Then
 							.Rows.Count = .Rows.Count + aTbl.Rows.Count
@@ -713,9 +706,7 @@ Friend Class dlgCyvirelIndex
 							Next lRow
 						End If
 					End If
-				Finally
 					If Not aTbl Is Nothing Then aTbl.Dispose()
-				End Try
 				If .Rows.Count > .Rows.Fixed Then
 					mbNoneRowColChange = True
 					.Row = .Rows.Fixed
@@ -756,7 +747,6 @@ Friend Class dlgCyvirelIndex
 			' Wood large groups come from Woody_Index, not Cyvirel_Ind.
 			sSql = "SELECT * FROM Woody_Index ORDER BY [ID];"
 			aTbl = gclsDbCyvirel.DataTable(sSql)
-			Try
 				If Not aTbl Is Nothing Then
 					If aTbl.Rows.Count > 0 Then
 						.Rows.Count = .Rows.Count + aTbl.Rows.Count
@@ -768,9 +758,7 @@ Friend Class dlgCyvirelIndex
 						Next lRow
 					End If
 				End If
-			Finally
 				If Not aTbl Is Nothing Then aTbl.Dispose()
-			End Try
 			If .Rows.Count > .Rows.Fixed Then
 				mbNoneRowColChange = True
 				.Row = .Rows.Fixed
@@ -811,7 +799,6 @@ Friend Class dlgCyvirelIndex
 				sSql = sSql & "WHERE LEFT([CODE]," & VB.Len(CStr(lBigID)) & ")='" & lBigID & "' "
 				sSql = sSql & "ORDER BY [cName];"
 				aTbl = gclsDbCyvirel.DataTable(sSql)
-				Try
 					If Not aTbl Is Nothing Then
 						If aTbl.Rows.Count > 0 Then
 							.Rows.Count = .Rows.Count + aTbl.Rows.Count
@@ -823,9 +810,7 @@ Friend Class dlgCyvirelIndex
 							Next lRow
 						End If
 					End If
-				Finally
 					If Not aTbl Is Nothing Then aTbl.Dispose()
-				End Try
 				
 				.EndUpdate()
 				
@@ -865,7 +850,6 @@ Friend Class dlgCyvirelIndex
 			' characters of Code are kept as the ID.
 			sSql = "SELECT * FROM WoodySub WHERE RIGHT([CODE],4)='0000' ORDER BY [Code];"
 			aTbl = gclsDbCyvirel.DataTable(sSql)
-			Try
 				If Not aTbl Is Nothing Then
 					If aTbl.Rows.Count > 0 Then
 						.Rows.Count = .Rows.Count + aTbl.Rows.Count
@@ -877,9 +861,7 @@ Friend Class dlgCyvirelIndex
 						Next lRow
 					End If
 				End If
-			Finally
 				If Not aTbl Is Nothing Then aTbl.Dispose()
-			End Try
 			If .Rows.Count > .Rows.Fixed Then
 				mbNoneRowColChange = True
 				.Row = .Rows.Fixed

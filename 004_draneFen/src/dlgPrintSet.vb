@@ -151,7 +151,6 @@ Friend Class dlgPrintSet
 			' 樹木サブ
 			sSQL = "SELECT * FROM WoodySub WHERE RIGHT([CODE],4)='0000' ORDER BY [Code];"
 			rs = gclsDbCyvirel.DataTable(sSQL)
-			Try
 				If Not (rs Is Nothing) Then
 					If rs.Rows.Count > 0 Then
 						For r = 0 To rs.Rows.Count - 1
@@ -166,11 +165,9 @@ Friend Class dlgPrintSet
 						Next
 					End If
 				End If
-			Finally
 				If rs IsNot Nothing Then
 					rs.Dispose()
 				End If
-			End Try
 			' Runs after all rows exist, so that every row, including the root, gets a checkbox.
 			cr = .GetCellRange(.Rows.Fixed, 3, .Rows.Count - 1, 3)
 			cr.Checkbox = C1.Win.C1FlexGrid.CheckEnum.Unchecked
@@ -549,44 +546,35 @@ Friend Class dlgPrintSet
 			nMaxRows = 2
 			' 大分類="00000"分を追加
 			rs = gclsDbCyvirel.DataTable(sSQLTmp & " AND [ID] MOD 10000=1;")
-			Try
 				If Not (rs Is Nothing) Then
 					If rs.Rows.Count > 0 Then
 						nMaxRows += ThatsNullNum(rs.Rows(0).Item(0))
 					End If
 				End If
-			Finally
 				If rs IsNot Nothing Then
 					rs.Dispose()
 				End If
-			End Try
 			' 中分類="0000"分を追加
 			rs = gclsDbCyvirel.DataTable(sSQLTmp & " AND [ID] MOD 100=1;")
-			Try
 				If Not (rs Is Nothing) Then
 					If rs.Rows.Count > 0 Then
 						nMaxRows += ThatsNullNum(rs.Rows(0).Item(0))
 					End If
 				End If
-			Finally
 				If rs IsNot Nothing Then
 					rs.Dispose()
 				End If
-			End Try
 			' 小分類
 			If geKind = genmKind.geKindCyvirel Or geKind = genmKind.geKindUsr Or geKind = genmKind.geKindExt Then
 				rs = gclsDbCyvirel.DataTable(sSQLTmp)
-				Try
 					If Not (rs Is Nothing) Then
 						If rs.Rows.Count > 0 Then
 							nMaxRows += ThatsNullNum(rs.Rows(0).Item(0))
 						End If
 					End If
-				Finally
 					If rs IsNot Nothing Then
 						rs.Dispose()
 					End If
-				End Try
 			End If
 			' If these counts overshoot, trailing rows stay empty. Rows cannot be appended later
 			' without also changing the counts.
@@ -604,7 +592,6 @@ Friend Class dlgPrintSet
 					sSQLTmp = "SELECT * FROM Cyvirel_Ind WHERE StrtCode>='985' AND StrtCode<'990' ORDER BY [ID]"
 			End Select
 			rs = gclsDbCyvirel.DataTable(sSQLTmp)
-			Try
 				If Not (rs Is Nothing) Then
 					If rs.Rows.Count > 0 Then
 						nRow = .Rows.Fixed
@@ -654,11 +641,9 @@ Friend Class dlgPrintSet
 						Next r
 					End If
 				End If
-			Finally
 				If rs IsNot Nothing Then
 					rs.Dispose()
 				End If
-			End Try
 			' チェック
 			cr = .GetCellRange(.Rows.Fixed, 3, .Rows.Count - 1, 3)
 			cr.Checkbox = C1.Win.C1FlexGrid.CheckEnum.Unchecked
@@ -1106,7 +1091,6 @@ Friend Class dlgPrintSet
 			' 樹種
 			sSQL = "SELECT * FROM Cyvirel_Base_Ind ORDER BY 県ID,種別ID;"
 			rs = gclsDbCyvirel.DataTable(sSQL)
-			Try
 				If Not (rs Is Nothing) Then
 					If rs.Rows.Count > 0 Then
 						For r = 0 To rs.Rows.Count - 1
@@ -1166,11 +1150,9 @@ Friend Class dlgPrintSet
 						Next r
 					End If
 				End If
-			Finally
 				If rs IsNot Nothing Then
 					rs.Dispose()
 				End If
-			End Try
 			' チェック
 			cr = .GetCellRange(.Rows.Fixed, 3, .Rows.Count - 1, 3)
 			cr.Checkbox = C1.Win.C1FlexGrid.CheckEnum.Unchecked

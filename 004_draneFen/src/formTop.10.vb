@@ -60,7 +60,6 @@ Partial Friend Class formTop
 
             dt = gclsDbCyvirel.DataTable(sql)
 
-            Try
                 If dt IsNot Nothing Then
                     If dt.Rows.Count > 0 Then
                         ' Grow the grid once to its final size, then fill it row by row below the
@@ -77,11 +76,9 @@ Partial Friend Class formTop
                         Next
                     End If
                 End If
-            Finally
                 If dt IsNot Nothing Then
                     dt.Dispose()
                 End If
-            End Try
 
             If .Rows.Count > .Rows.Fixed Then
                 ' The flag is set only around this programmatic move to the first data row, so
@@ -153,7 +150,6 @@ Partial Friend Class formTop
 
                 dt = gclsDbCyvirel.DataTable(sql)
 
-                Try
                     If dt IsNot Nothing Then
                         If dt.Rows.Count > 0 Then
                             .Rows.Count = .Rows.Count + dt.Rows.Count
@@ -168,11 +164,9 @@ Partial Friend Class formTop
                             Next
                         End If
                     End If
-                Finally
                     If dt IsNot Nothing Then
                         dt.Dispose()
                     End If
-                End Try
 
                 If .Rows.Count > .Rows.Fixed Then
                     mbNoneRowColChange = True
@@ -240,7 +234,6 @@ Partial Friend Class formTop
 				
 				dt = gclsDbCyvirel.DataTable(sql)
 				
-				Try
 					If dt IsNot Nothing Then
 						If dt.Rows.Count > 0 Then
 							.Rows.Count = .Rows.Count + dt.Rows.Count
@@ -257,11 +250,9 @@ Partial Friend Class formTop
 							Next 
 						End If 
 					End If 
-				Finally
 					If dt IsNot Nothing Then
 						dt.Dispose()
 					End If 
-				End Try
 				
 				If .Rows.Count > .Rows.Fixed Then
 					mbNoneRowColChange = True

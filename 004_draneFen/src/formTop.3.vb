@@ -62,7 +62,6 @@ Partial Friend Class formTop
                         "WHERE [ID] BETWEEN " & idxRow & " AND " & idxRow + 10000 & " " & _
                         "ORDER BY [ID]"
                     dst = gclsDbCyvirel.DataTable(strOrder)
-                    Try
                         If Not dst Is Nothing AndAlso dst.Rows.Count > 0 Then
                             'この大分類で最後のIDをもっているレコードの直前のレコード(つまり大分類で2番め）の大分類名を求める。
                             nRet = Int(dst.Rows(0).Item("ID") * 0.01) * 100 + 1
@@ -82,9 +81,7 @@ Partial Friend Class formTop
                                 gclsDbCyvirel.Execute(strOrder)
                             End If
                         End If
-                    Finally
                         If Not dst Is Nothing Then dst.Dispose()
-                    End Try
                 Case 3
                     StrtID = Int(idxRow * 0.01) * 100 + 1
                     EndID = StrtID + 98
@@ -94,7 +91,6 @@ Partial Friend Class formTop
                         "WHERE [ID] BETWEEN " & idxRow & " AND " & (idxRow + 100) & " " & _
                         "ORDER BY [ID];"
                     dst = gclsDbCyvirel.DataTable(strOrder)
-                    Try
                         ' Row 0 is the heading being deleted and row 1 the next one, which may lie
                         ' in the following middle group because the range reaches idxRow+100.
                         If Not dst Is Nothing AndAlso dst.Rows.Count > 0 Then
@@ -119,9 +115,7 @@ Partial Friend Class formTop
                                 End If
                             End If
                         End If
-                    Finally
                         If Not dst Is Nothing Then dst.Dispose()
-                    End Try
             End Select
             ' Price records are counted for each index row that has both codes. EndCode is
             ' exclusive, matching the DELETE below.
@@ -129,7 +123,6 @@ Partial Friend Class formTop
             strOrder = "SELECT StrtCode,EndCode FROM Cyvirel_Ind " & _
                 "WHERE [ID] BETWEEN " & EstmID & " AND " & KbnID & ";"
             dst = gclsDbCyvirel.DataTable(strOrder)
-            Try
                 If Not dst Is Nothing AndAlso dst.Rows.Count > 0 Then
                     For I = 0 To dst.Rows.Count - 1
                         If Len(ThatsNull(dst.Rows(I).Item("StrtCode"), "")) > 0 And _
@@ -141,9 +134,7 @@ Partial Friend Class formTop
                         End If
                     Next I
                 End If
-            Finally
                 If Not dst Is Nothing Then dst.Dispose()
-            End Try
 
             ' The second confirmation only appears when price records exist, so an empty heading
             ' is deleted after the first one alone.
@@ -163,7 +154,6 @@ Partial Friend Class formTop
             strOrder = "SELECT StrtCode,EndCode FROM Cyvirel_Ind " & _
                 "WHERE [ID] BETWEEN " & EstmID & " AND " & KbnID & ";"
             dst = gclsDbCyvirel.DataTable(strOrder)
-            Try
                 If Not dst Is Nothing AndAlso dst.Rows.Count > 0 Then
                     For I = 0 To dst.Rows.Count - 1
                         If Len(ThatsNull(dst.Rows(I).Item("StrtCode"), "")) > 0 And _
@@ -182,9 +172,7 @@ Partial Friend Class formTop
                         End If
                     Next I
                 End If
-            Finally
                 If Not dst Is Nothing Then dst.Dispose()
-            End Try
 
             gclsDbCyvirel.Execute( _
                 "DELETE FROM Cyvirel_Ind " & _
@@ -200,7 +188,6 @@ Partial Friend Class formTop
                 strOrder = "SELECT * FROM Cyvirel_Ind " & _
                     "WHERE [ID] BETWEEN " & ChkStrtID & " AND " & ChkEndID & ";"
                 dst = gclsDbCyvirel.DataTable(strOrder)
-                Try
                     If dst Is Nothing OrElse dst.Rows.Count = 0 Then
                         nRet = MsgBox("大分類「" & vsgGroup1.Item(vsgGroup1.Row, 1) & "」の内容がなくなりました。" & vbCrLf & _
                             "大分類「" & vsgGroup1.Item(vsgGroup1.Row, 1) & "」も削除してよろしいですか？", MsgBoxStyle.YesNo, "確認メッセージ")
@@ -212,9 +199,7 @@ Partial Friend Class formTop
                         StrtID = Int(idxRow * 0.0001) * 10000 + 1
                         EndID = 9999999
                     End If
-                Finally
                     If Not dst Is Nothing Then dst.Dispose()
-                End Try
 
                 '中分類目次の削除（内容が0の場合）
                 If nRet = -1 And Index > 2 Then
@@ -223,15 +208,12 @@ Partial Friend Class formTop
                     strOrder = "SELECT * FROM Cyvirel_Ind " & _
                         "WHERE [ID] BETWEEN " & ChkStrtID & " AND " & ChkEndID & ";"
                     dst = gclsDbCyvirel.DataTable(strOrder)
-                    Try
                         If dst Is Nothing OrElse dst.Rows.Count = 0 Then
                             nRet = MsgBox("中分類「" & vsgGroup2.Item(vsgGroup2.Row, 1) & "」の内容がなくなりました。" & vbCrLf & _
                                 "中分類「" & vsgGroup2.Item(vsgGroup2.Row, 1) & "」も削除してよろしいですか？", MsgBoxStyle.YesNo, "確認メッセージ")
                             Index = 3
                         End If
-                    Finally
                         If Not dst Is Nothing Then dst.Dispose()
-                    End Try
                 End If
 
                 If nRet <> -1 Then

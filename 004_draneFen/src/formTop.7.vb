@@ -221,7 +221,6 @@ Partial Friend Class formTop
 			
 			drData = gclsDbCyvirel.DataTable("SELECT * FROM Woody_Index ORDER BY [ID];")
 			
-			Try 
 				If Not drData Is Nothing Then
 					If drData.Rows.Count > 0 Then
 						.Rows.Count = .Rows.Count + drData.Rows.Count
@@ -233,9 +232,7 @@ Partial Friend Class formTop
 						Next 
 					End If
 				End If
-			Finally
 				If drData Is Nothing = False Then drData.Dispose()
-			End Try
 			
 			If .Rows.Count > .Rows.Fixed Then
 				' The first row is selected without running the row/column change handling.
@@ -288,7 +285,6 @@ Partial Friend Class formTop
 				
 				drData = gclsDbCyvirel.DataTable(sSQL)
 				
-				Try 
 					If Not drData Is Nothing Then
 						If drData.Rows.Count > 0 Then
 							For nRecs = 0 To drData.Rows.Count - 1
@@ -302,16 +298,13 @@ Partial Friend Class formTop
 							Next 
 						End If
 					End If
-				Finally
 					If drData Is Nothing = False Then drData.Dispose()
-				End Try
 				
 				' The query runs a second time on purpose: the first pass has just cleared [Index]
 				' on replaced entries, and only a fresh read shows the grid those cleared values.
 				' Reusing the first table would show the old Index.
 				drData = gclsDbCyvirel.DataTable(sSQL)
 				
-				Try 
 					If Not drData Is Nothing Then
 						If drData.Rows.Count > 0 Then
 							shLoop = 0
@@ -365,9 +358,7 @@ Partial Friend Class formTop
 							.Rows.Count = .Rows.Count + 1
 						End If
 					End If
-				Finally
 					If drData Is Nothing = False Then drData.Dispose()
-				End Try
 				
 			End If
 			
@@ -418,7 +409,6 @@ Partial Friend Class formTop
 				
 				drData = gclsDbCyvirel.DataTable(sSQL)
 				
-				Try 
 					If Not drData Is Nothing Then
 						If drData.Rows.Count > 0 Then
 							.Rows.Count = .Rows.Count + drData.Rows.Count
@@ -430,9 +420,7 @@ Partial Friend Class formTop
 							Next 
 						End If
 					End If
-				Finally
 					If drData Is Nothing = False Then drData.Dispose()
-				End Try
 				.EndUpdate()
 				
 				If .Rows.Count > .Rows.Fixed Then

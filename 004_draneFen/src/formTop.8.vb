@@ -39,7 +39,6 @@ Partial Friend Class formTop
                 ' starting with "12" and 305 matches codes starting with "305". Quotes in the name
                 ' are doubled for the SQL literal.
                 table = gclsDbCyvirel.DataTable(sSql)
-                Try
                     ' This leaves one row beyond the fixed rows and the data, so the grid still
                     ' has a blank row when no record is found.
                     .Rows.Count = .Rows.Fixed + 1 + table.Rows.Count
@@ -77,11 +76,9 @@ Partial Friend Class formTop
                             lRow = lRow + 1
                         Next
                     End If
-                Finally
                     If Not table Is Nothing Then
                         table.Dispose()
                     End If
-                End Try
                 Call M_GridRowNumber()
 			Else
 				' This sets a literal count of two rather than Fixed plus one.
@@ -121,7 +118,6 @@ Partial Friend Class formTop
             ' 0000 are left out.
             sSql = "SELECT * FROM WoodySub WHERE LEFT([CODE],7)='" & Replace(sMiddleID, "'", "''") & "' AND RIGHT(" & "[CODE],4)<>'0000' ORDER BY [HC];"
             table = gclsDbCyvirel.DataTable(sSql)
-            Try
                 ' The extra row matches M_LoadWood, so the grid keeps a blank row after the data.
                 .Rows.Count = .Rows.Fixed + 1 + table.Rows.Count 'ﾁｪｯｸ行数
                 If (Not table Is Nothing) AndAlso table.Rows.Count > 0 Then
@@ -144,11 +140,9 @@ Partial Friend Class formTop
                         lRow = lRow + 1
                     Next
                 End If
-            Finally
                 If (Not table Is Nothing) Then
                     table.Dispose()
                 End If
-            End Try
 
             M_GridRowNumber()
             ' With no records this selects the blank row that follows the fixed rows.

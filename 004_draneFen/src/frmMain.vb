@@ -553,17 +553,14 @@ NextForm:
         '	ファイル選択
         '//********************************************************
         Dim dlg As New dlgFileOpen
-        Try
             dlg.MdbDir = gsMdbDir
             dlg.ShowDialog()
             ' A cancelled dialog leaves strTmp empty, which ends the handler below.
             If dlg.Cancel Then strTmp = "" Else strTmp = dlg.MdbDir
             dlg.Close()
-        Finally
             If Not (dlg Is Nothing) Then
                 dlg.Dispose()
             End If
-        End Try
 
 
         '//********************************************************

@@ -96,7 +96,8 @@ Module mdlMain
         ' A UNC path has no drive letter, so the current directory is left as is. The relative
         ' "File\" path in MS_DbName depends on this directory.
         If VB.Left(gsAppPath, 2) <> "\\" Then
-            VB.ChDrive(VB.Left(gsAppPath, 2))
+            ' ドライブ名のないパス (ドライブのない OS) では ChDrive しない
+            If Mid(gsAppPath, 2, 1) = ":" Then VB.ChDrive(VB.Left(gsAppPath, 2))
             VB.ChDir(gsAppPath)
         End If
 
@@ -395,7 +396,6 @@ ErrorHandler:
             .ConnectionPath = gsAppPath & "File\" & "LpSet.mdb"
             Dim dt As DataTable = clsDb2.DataTable("SELECT * FROM OpenChk")
 
-            Try
                 If dt IsNot Nothing AndAlso dt.Rows.Count > 0 Then
                     For i As Integer = 0 To dt.Rows.Count - 1
                         ' The MdbName-to-index mapping must match the genmMdb values, because the
@@ -412,11 +412,9 @@ ErrorHandler:
                         End Select
                     Next i
                 End If
-            Finally
                 If dt IsNot Nothing Then
                     dt.Dispose()
                 End If
-            End Try
 
         End With
         clsDb2.ConnectionClose()

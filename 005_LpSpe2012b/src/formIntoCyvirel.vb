@@ -86,7 +86,7 @@ Friend Class formIntoCyvirel
 	''' </summary>
 	Private Sub M_FindHistoryWrite(ByRef sFind As String, ByRef nStart As Short, ByRef nEnd As Short)
 		
-		On Error Resume Next
+		'On Error Resume Next
 		
 		Dim nAll As Integer
 		Dim sSQL As String
@@ -241,7 +241,7 @@ Friend Class formIntoCyvirel
 		Dim nDisp As Integer
 		Dim lPage As Integer
 		
-		On Error GoTo Err_Renamed
+		'On Error GoTo Err_Renamed
 		
 		If eventSender.Equals(cmdFind1) Then
 			Beep()
@@ -280,9 +280,9 @@ Friend Class formIntoCyvirel
 			cmdCancel.Enabled = False
 			cmdFind0.Visible = False
 			cmdFind1.Visible = True
-			On Error Resume Next
+			'On Error Resume Next
 			cmdFind1.Focus()
-			On Error GoTo Err_Renamed
+			'On Error GoTo Err_Renamed
 			gridFind.Rows.Count = gridFind.Rows.Fixed
 			
 			' 検索履歴を保存(***フィールド([_Public])テーブル使用***)
@@ -918,7 +918,7 @@ Err_Renamed:
 		Dim lRows As Short
 		Dim lColsMax As Short
 		sSql = ""
-		On Error GoTo ErrDispCyvirel
+		'On Error GoTo ErrDispCyvirel
 		Select Case Index
 			Case 1
 				'CRIの種類を出す
@@ -1046,12 +1046,12 @@ Err_Renamed:
 			' Excludes codes from 1405 to 1425. Outside staff mode it also hides 11-character
 			' codes whose standard contains ⇒.
 			If gbStaffMode Then
-				sSql = "LEN([Code])>=9 AND LEN([Code])<=14 AND NOT([Code]>='1405' AND [Code]<='1425') ORDER BY [Code];"
+				sSql = "LEN([Code])>=9 AND LEN([Code])<=14 AND NOT([Code]>='1405' AND [Code]<='1425')"
 			Else
-				sSql = "LEN([Code])>=9 AND LEN([Code])<=14 AND NOT([Code]>='1405' AND [Code]<='1425') AND (ISNULL([cStand]) OR NOT(LEN([Code])=11 AND INSTR([cStand],'⇒')>0)) ORDER BY [Code];"
+				sSql = "LEN([Code])>=9 AND LEN([Code])<=14 AND NOT([Code]>='1405' AND [Code]<='1425') AND ([cStand] IS NULL OR NOT(LEN([Code])=11 AND [cStand] LIKE '%⇒%'))"
 			End If
 			
-			drPrice = gdtUsedCyvirel.Select(sSql)
+			drPrice = gdtUsedCyvirel.Select(sSql, "Code")
 			If Not drPrice Is Nothing Then
 				If drPrice.Length > 0 Then
 					.Rows.Count = .Rows.Count + drPrice.Length
@@ -1138,7 +1138,7 @@ ErrLoadMade:
 		Dim dtCallBack() As System.Data.DataRow
 		Dim nVisible As Integer
 		
-		On Error Resume Next
+		'On Error Resume Next
 		
 		With gridCyvirelList
 			.BeginUpdate()
@@ -1743,7 +1743,7 @@ ErrJumpCyvirel:
 		Dim dtSet As System.Data.DataTable
 		Dim nIndex As Integer
 		
-		On Error GoTo ErrIgnore
+		'On Error GoTo ErrIgnore
 		
 		cboFind0.Items.Clear()
 		cboFind1.Items.Clear()

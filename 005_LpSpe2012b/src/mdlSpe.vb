@@ -139,6 +139,7 @@ Module mdlSpe
 
     Friend gsMakeInfo As String
     Friend gsSep As String
+    Friend gsKuginto As String = vbTab '履歴・単価リストの区切り (1 文字: String.Split と Split が同じに切る)
 
     Friend gsSpeCodeOya As String
     Friend gfrmParent As System.Windows.Forms.Form 'Ticket 435対応
@@ -593,7 +594,7 @@ Module mdlSpe
         Dim Class2() As Boolean
         Dim Class1 As Decimal
         Dim work1 As Decimal
-        Dim rs2 As OleDbDataReader
+        Dim rs2 As System.Data.Common.DbDataReader
         Dim vTbl2 As DataTable
         Dim vTbl3 As DataTable
         Dim nIdx As Integer

@@ -1303,7 +1303,7 @@ Namespace C1.Win.C1FlexGrid
             End If
             ' チェックボックス
             Dim chk As CheckEnum = GetCellCheck(r, c)
-            If chk <> CheckEnum.None Then
+            If chk <> CheckEnum.None AndAlso inner.Width > 0 Then
                 Dim box As New Rectangle(inner.X, inner.Y + (inner.Height - 13) \ 2, 13, 13)
                 Dim st As ButtonState = ButtonState.Flat
                 If chk = CheckEnum.Checked OrElse chk = CheckEnum.TSChecked Then st = st Or ButtonState.Checked
@@ -1313,7 +1313,7 @@ Namespace C1.Win.C1FlexGrid
             End If
             ' 画像
             Dim img As Image = GetCellImage(r, c)
-            If img IsNot Nothing AndAlso cs.ImageAlign <> ImageAlignEnum.Hide Then
+            If img IsNot Nothing AndAlso cs.ImageAlign <> ImageAlignEnum.Hide AndAlso inner.Width > 0 AndAlso inner.Height > 0 Then
                 Dim iw As Integer = Math.Min(img.Width, inner.Width), ih As Integer = Math.Min(img.Height, inner.Height)
                 Dim ix As Integer = inner.X, iy As Integer = inner.Y + (inner.Height - ih) \ 2
                 Select Case cs.ImageAlign
@@ -1331,7 +1331,8 @@ Namespace C1.Win.C1FlexGrid
             End If
             ' 文字
             Dim text As String = GetDataDisplay(r, c)
-            If text <> "" Then
+            ' 幅や高さの無い四角へは描かない (libgdiplus の DrawString が戻らなくなる)
+            If text <> "" AndAlso inner.Width > 0 AndAlso inner.Height > 0 Then
                 Using sf As New StringFormat()
                     Dim align As TextAlignEnum = cs.TextAlign
                     Select Case align

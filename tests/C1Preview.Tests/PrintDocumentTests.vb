@@ -15,7 +15,7 @@ Public Class PrintDocumentTests
     End Sub
 
     <Fact> Public Sub G_Print_DocumentHoldsTheRowsOfTheDatabase()
-        Dim sDir As String = AppDomain.CurrentDomain.BaseDirectory
+        Dim sDir As String = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c) & "/"
         If IO.Directory.Exists(sDir & "File") Then IO.Directory.Delete(sDir & "File", True)
         My.Computer.FileSystem.CopyDirectory(sDir & "Template", sDir & "File")
         Dim db As New classHandleDatabase With {.ConnectionPath = sDir & "File/Data/LpVal.mdb"}
@@ -33,7 +33,7 @@ Public Class PrintDocumentTests
         Dim dlg As Form = Activator.CreateInstance(asm.GetType("prjValMaster.dlgPrintSet"), True)
         dlg.Show()
         Pump()
-        Dim fPrint As Form = forms.frmPrint
+        Dim fPrint As Object = forms.frmPrint
         fPrint.G_Print(dlg)
         Dim doc As C1PrintDocument = fPrint.GetType().GetProperty("doc", ALL).GetValue(fPrint)
         dlg.Close()

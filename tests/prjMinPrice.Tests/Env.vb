@@ -6,7 +6,7 @@ Imports System.Reflection
 ''' プログラムの開始 (StartUp と frmHead)、モーダルの画面とメッセージボックスの操作 (タイマーから)。
 ''' </summary>
 Friend Module Env
-	Friend ReadOnly AppDir As String = AppDomain.CurrentDomain.BaseDirectory
+	Friend ReadOnly AppDir As String = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c, "\"c) & "/"
 	Friend Messages As New List(Of String)
 	Private ReadOnly mActions As New List(Of KeyValuePair(Of Type, Action(Of Form)))
 	Private WithEvents mTimer As Timer
@@ -55,6 +55,7 @@ Friend Module Env
 	Friend Sub Pump(Optional ByVal nMs As Integer = 200)
 		Dim t As Date = Now.AddMilliseconds(nMs)
 		Do While Now < t
+			Console.Error.WriteLine("pump " & Now.ToString("ss.fff"))
 			Application.DoEvents()
 			Threading.Thread.Sleep(10)
 		Loop

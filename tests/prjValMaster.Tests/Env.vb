@@ -6,7 +6,7 @@ Imports System.Reflection
 ''' モーダルの画面とメッセージボックスの操作 (モーダルのループの中で動くタイマーから)。
 ''' </summary>
 Friend Module Env
-    Friend ReadOnly AppDir As String = AppDomain.CurrentDomain.BaseDirectory
+    Friend ReadOnly AppDir As String = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c) & "/"
     Friend ReadOnly ValMdb As String = AppDir & "File/Data/LpVal.mdb"
     Friend Messages As New List(Of String)              ' 出たメッセージボックスの本文
     Friend Answers As New Queue(Of MsgBoxResult)        ' メッセージボックスへの答え (無ければ最初のボタン)
@@ -37,6 +37,8 @@ Friend Module Env
     Friend Function Start(Optional ByVal bStaff As Boolean = False, Optional ByVal sSecondDir As String = "") As frmMain
         CloseMain()
         Messages.Clear() : Answers.Clear() : mActions.Clear()
+        If mTimer Is Nothing Then mTimer = New Timer With {.Interval = 100}
+        mTimer.Start()
         If IO.Directory.Exists(AppDir & "File") Then IO.Directory.Delete(AppDir & "File", True)
         My.Computer.FileSystem.CopyDirectory(AppDir & "Template", AppDir & "File")
         If sSecondDir <> "" Then My.Computer.FileSystem.CopyDirectory(AppDir & "File/Data", AppDir & "File/" & sSecondDir)
@@ -90,14 +92,10 @@ Friend Module Env
     ' 画面 T が開いたら action を一度だけ動かす (action の中でモーダルが開いてもタイマーは止まらない)
     Friend Sub OnShown(Of T As Form)(ByVal action As Action(Of T))
         mActions.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) action(DirectCast(f, T))))
-        If mTimer Is Nothing Then mTimer = New Timer With {.Interval = 100}
-        mTimer.Start()
     End Sub
 
     ' 編集を入力して確定する (StartEdit, ValidateEdit, AfterEdit が起きる)
     Friend Sub Type(ByVal grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal r As Integer, ByVal c As Integer, ByVal sText As String)
-        If mTimer Is Nothing Then mTimer = New Timer With {.Interval = 100}
-        mTimer.Start()
         grid.Select(r, c)
         grid.StartEditing()
         If grid.Editor IsNot Nothing Then

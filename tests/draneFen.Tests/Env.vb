@@ -1,0 +1,132 @@
+Option Strict Off
+Imports System.Reflection
+
+''' <summary>
+''' テストの補助: テスト用データ (テストの出力フォルダの File\ を作り直す)、プログラムの起動 (一つのプロセスで一度だけ。
+''' frmTop は mdlMain の中で一度だけ作られるので、次からは 開く と同じ手順でデータベースを開き直す)、
+''' モーダルの画面とメッセージボックスの操作 (モーダルのループの中で動くタイマーから)。
+''' </summary>
+Friend Module Env
+    Friend ReadOnly AppDir As String = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c) & "/"
+    Friend ReadOnly CyvirelMdb As String = AppDir & "File/Data/LpCyvirel.mdb"
+    Friend ReadOnly BoxMdb As String = AppDir & "File/Data/LpBox.mdb"
+    Friend Messages As New List(Of String)              ' 出たメッセージボックスの本文
+    Friend Answers As New Queue(Of MsgBoxResult)        ' メッセージボックスへの答え (無ければ最初のボタン)
+    Private ReadOnly mActions As New List(Of KeyValuePair(Of Type, Action(Of Form)))
+    Private WithEvents mTimer As Timer
+    Private mfrmMain As frmMain
+
+    ' 各種類に数行ずつ: 資材・機械、労務、エクステリア、ユーザー設定 (目次と単価)、樹木、規格樹木、県単価、施工パッケージ
+    Private ReadOnly msRows() As String = {
+        "INSERT INTO Cyvirel_Ind VALUES  (10001,'1000000000','1001000000','資材','鋼材','鉄筋'),  (10002,'1001000000','1002000000','','','形鋼'),  (10101,'1010000000','1011000000','','木材','製材'),  (20001,'8100000000','8101000000','労務','普通作業員','一般'),  (30001,'9950000000','9951000000','エクステリア','門扉','アルミ'),  (40001,'9890000000','9890001000','ユーザー大','ユーザー中','ユーザー小')",
+        "INSERT INTO Cyvirel VALUES  ('1000000001','異形棒鋼','D10','t',80000,81000,0,0,0,0,0,0,0,0,1,NULL,'2012/04/01'),  ('10000000021','異形棒鋼','D13','t',82000,83000,0,0,0,0,0,0,0,0,2,NULL,'2012/04/01'),  ('100000000312','異形棒鋼','D16 自社','t',84000,85000,0,0,0,0,0,0,0,0,3,NULL,'2012/04/01'),  ('1001000001','H形鋼','100x100','t',90000,0,0,0,0,0,0,0,0,0,1,NULL,'2012/04/01'),  ('1010000001','杉板','15mm','m3',50000,0,0,0,0,0,0,0,0,0,1,NULL,'2012/04/01'),  ('8100000001','普通作業員','','人',15000,16000,0,0,0,0,0,0,0,0,1,NULL,'2012/04/01'),  ('8100000002','特殊作業員','','人',18000,19000,0,0,0,0,0,0,0,0,2,NULL,'2012/04/01'),  ('9950000001','アルミ門扉','W1000','基',120000,0,0,0,0,0,0,0,0,0,1,NULL,'2012/04/01'),  ('989000000012','ユーザー単価A','規格A','個',1000,1100,0,0,0,0,0,0,0,0,1,NULL,'2012/04/01'),  ('989000000022','ユーザー単価B','規格B','個',2000,2100,0,0,0,0,0,0,0,0,2,NULL,'2012/04/01')",
+        "INSERT INTO Cyvirel_Memo VALUES ('1000000001','メモ1')",
+        "INSERT INTO Woody_Index VALUES (1201,'高木')",
+        "INSERT INTO Woody VALUES  ('12010000001',300,'ケヤキ','H3.0','本',30000,0,0,0,0,0,0,0,0,0,'U1','B1','2012/04/01'),  ('12010000002',350,'ケヤキ','H3.5','本',35000,0,0,0,0,0,0,0,0,0,'','','2012/04/01'),  ('12010000011',250,'サクラ','H2.5','本',25000,0,0,0,0,0,0,0,0,0,'','','2012/04/01')",
+        "INSERT INTO WoodySub VALUES  ('13000000000',0,'規格樹木A','','','2012/04/01'),  ('13000000001',200,'規格樹木A','H2.0','本','2012/04/01'),  ('13000000002',300,'規格樹木A','H3.0','本','2012/04/01')",
+        "INSERT INTO Cyvirel_Base_Ind VALUES  (1,0,'東京都','',NULL,NULL,NULL,NULL,NULL,NULL,NULL,NULL,NULL,NULL,''),  (1,1,'資材','生コン','東京','多摩',NULL,NULL,NULL,NULL,NULL,NULL,NULL,NULL,'tokyo.html')",
+        "INSERT INTO Cyvirel_Base VALUES  ('12345678901234',1,1,0,1,'生コンクリート','18-8-25','m3',12000,11500,0,0,0,0,0,0,0,0,'T01')",
+        "INSERT INTO Cyvirel_PackageStand VALUES ('10001','パッケージA','標準','m2',1000,1100,1200)"}
+
+    ' テスト用データを作り直して、プログラムを起動する (起動済みなら開き直す)
+    Friend Function Start() As frmMain
+        Messages.Clear() : Answers.Clear() : mActions.Clear()
+        If mfrmMain Is Nothing Then
+            MakeData()
+            mfrmMain = Global.draneFen.My.MyProject.Forms.frmMain
+            mfrmMain.Show()
+        Else
+            gclsDbCyvirel.Rollback()
+            G_MdbOpenClose(False)
+            MakeData()
+            G_MdbOpenClose(True)
+            gclsDbCyvirel.BeginTrans()
+            gbNeedSave = False
+            gbHaveExterior = GetHaveExterior()
+            frmTop.RefreshAll()
+        End If
+        Pump()
+        Return mfrmMain
+    End Function
+
+    Private Sub MakeData()
+        If IO.Directory.Exists(AppDir & "File") Then IO.Directory.Delete(AppDir & "File", True)
+        My.Computer.FileSystem.CopyDirectory(AppDir & "Template", AppDir & "File")
+        Exec(CyvirelMdb, msRows)
+    End Sub
+
+    Friend Sub Exec(ByVal sPath As String, ByVal ParamArray sSql() As String)
+        Dim db As New classHandleDatabase With {.ConnectionPath = sPath}
+        For Each s As String In sSql
+            db.Execute(s)
+        Next
+        db.ConnectionClose() : db.ConnectionDispose()
+    End Sub
+
+    ' 別の接続で読む (保存済みの値)
+    Friend Function Scalar(ByVal sPath As String, ByVal sSql As String) As String
+        Dim db As New classHandleDatabase With {.ConnectionPath = sPath}
+        Scalar = db.ExecuteScalarStr(sSql)
+        db.ConnectionClose() : db.ConnectionDispose()
+    End Function
+
+    ' プログラムの接続で読む (保存前の値も見える)
+    Friend Function Now(ByVal sSql As String) As String
+        Return gclsDbCyvirel.ExecuteScalarStr(sSql)
+    End Function
+
+    Friend Sub Pump(Optional ByVal nMs As Integer = 300)
+        Dim t As Date = DateTime.Now.AddMilliseconds(nMs)
+        Do While DateTime.Now < t
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+    End Sub
+
+    ' 種類の木 (vsgGroup0) の行を選ぶ: 2 労務 3 資材・機械 4 エクステリア 5 樹木 6 規格樹木 7 ユーザー設定 8 県単価 9 施工パッケージ
+    Friend Sub Kind(ByVal nRow As Integer)
+        frmTop.vsgGroup0.Row = nRow
+        Pump(100)
+    End Sub
+
+    ' 画面 T が開いたら action を一度だけ動かす (action の中でモーダルが開いてもタイマーは止まらない)
+    Friend Sub OnShown(Of T As Form)(ByVal action As Action(Of T))
+        mActions.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) action(DirectCast(f, T))))
+        StartTimer()
+    End Sub
+
+    Friend Sub StartTimer()
+        If mTimer Is Nothing Then mTimer = New Timer With {.Interval = 100}
+        mTimer.Start()
+    End Sub
+
+    ' 編集を入力して確定する (StartEdit, ValidateEdit, AfterEdit が起きる)
+    Friend Sub Type(ByVal grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal r As Integer, ByVal c As Integer, ByVal sText As String)
+        StartTimer()
+        grid.Select(r, c)
+        grid.StartEditing()
+        If grid.Editor IsNot Nothing Then
+            grid.Editor.Text = sText
+            grid.FinishEditing()
+        End If
+        Pump()
+    End Sub
+
+    Private Sub mTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mTimer.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+            If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
+                Messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                f.DialogResult = If(Answers.Count > 0, CType(Answers.Dequeue(), DialogResult), DialogResult.OK)
+                Exit Sub
+            End If
+            For i As Integer = 0 To mActions.Count - 1
+                If mActions(i).Key Is f.GetType() AndAlso f.Visible Then
+                    Dim a As Action(Of Form) = mActions(i).Value
+                    mActions.RemoveAt(i)
+                    f.BeginInvoke(a, f)
+                    Exit Sub
+                End If
+            Next
+        Next
+    End Sub
+End Module
