@@ -34,6 +34,9 @@ INSERT INTO Exp_Marume VALUES (30, 80, 1, '支給品費 (共通仮設費対象)'
 INSERT INTO Exp_Marume VALUES (31, 80, 2, '桁等購入費', NULL, NULL, NULL, NULL);
 INSERT INTO Exp_Marume VALUES (32, 80, 3, '事業損失防止施設費', NULL, NULL, NULL, NULL);
 INSERT INTO Exp_Marume VALUES (33, 80, 4, '補正額 (共通仮設費)', NULL, NULL, NULL, NULL);
+INSERT INTO Exp_Marume VALUES (43, 80, 7, '機器単体費', '1', NULL, NULL, 'ONLY:1');
+INSERT INTO Exp_Marume VALUES (44, 81, 4, '機器単体費', '1', NULL, NULL, 'ONLY:1');
+INSERT INTO Exp_Marume VALUES (45, 82, 3, '機器単体費', '1', NULL, NULL, 'ONLY:1');
 INSERT INTO Exp_Marume VALUES (34, 80, 8, '工場製作原価', NULL, NULL, NULL, NULL);
 INSERT INTO Exp_Marume VALUES (35, 80, 9, '現場発生材', '1', NULL, NULL, NULL);
 INSERT INTO Exp_Marume VALUES (36, 80, 10, '管材費', NULL, NULL, NULL, 'ONLY:10');

@@ -224,11 +224,11 @@ Partial Friend Class clsExp国交省等
           frm.NotReadSetting = False
           frm.HideMode = True
           frm.Show()
+          ReDim mcGijyutusyaNum(1, 3)
           For nCnt = 0 To UBound(sbuf)
             ' c must hold at least 8 values. c(0)-c(3) go to row 0 of the count array and
             ' c(4)-c(7) to row 1, one for each of the four columns.
             Call frm.GetNumGijyutusya(sbuf(nCnt), c)
-            ReDim mcGijyutusyaNum(1, 3)
             For nCls = 0 To 3
               mcGijyutusyaNum(0, nCls) += c(nCls)
             Next
@@ -236,9 +236,9 @@ Partial Friend Class clsExp国交省等
               mcGijyutusyaNum(1, nCls) += c(nCls + 4)
             Next
           Next
+          ReDim mcGijyutusyaNumSI(1, 3)
           For nCnt = 0 To UBound(sbuf2)
             Call frm.GetNumGijyutusya(sbuf2(nCnt), c)
-            ReDim mcGijyutusyaNumSI(1, 3)
             For nCls = 0 To 3
               mcGijyutusyaNumSI(0, nCls) += c(nCls)
             Next

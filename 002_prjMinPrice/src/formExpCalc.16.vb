@@ -454,9 +454,8 @@ ErrHandle:
     End Sub
 
     ''' <summary>
-    ''' Values are copied element by element over the bounds of mudtKiki's own arrays, so the
-    ''' caller's arrays must be at least that long. With a shorter source, each out-of-range
-    ''' assignment fails and is skipped, and those slots keep their previous values.
+    ''' mudtKiki's arrays are first sized to the caller's arrays, then the values are copied
+    ''' element by element.
     ''' </summary>
     Public Sub Set機器間接費(ByRef lSetubiIndex As Integer, ByRef lKikiIndex As Integer, ByRef sCode() As String, ByRef sCodeSI() As String, ByRef cQuantA() As Decimal, ByRef cQuantB() As Decimal, ByRef cQuantSIA() As Decimal, ByRef cQuantSIB() As Decimal)
         On Error Resume Next
@@ -464,6 +463,8 @@ ErrHandle:
 
         mudtKiki.lSetubiIndex = lSetubiIndex
         mudtKiki.lKikiIndex = lKikiIndex
+        ReDim mudtKiki.sCode(UBound(sCode)), mudtKiki.cQuantA(UBound(sCode)), mudtKiki.cQuantB(UBound(sCode))
+        ReDim mudtKiki.sCodeSI(UBound(sCodeSI)), mudtKiki.cQuantSIA(UBound(sCodeSI)), mudtKiki.cQuantSIB(UBound(sCodeSI))
         For i = 0 To UBound(mudtKiki.sCode)
             mudtKiki.sCode(i) = sCode(i)
             mudtKiki.cQuantA(i) = cQuantA(i)

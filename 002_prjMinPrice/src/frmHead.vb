@@ -20,7 +20,7 @@ Friend Class frmHead
 	Public WithEvents cmd経費率 As Button
 	Public WithEvents lbl内訳 As Label
 
-	'金額訂正を入力した時の工事価格 (訂正前)
+	'前回の計算の値引き・金額訂正の前の工事価格
 	Private mc工事価格(3) As Decimal
 
 	Public Sub New()
@@ -47,10 +47,10 @@ Friend Class frmHead
 		_GridHead_0.SetBounds(8, 40, 300, 540)
 		_GridHead_1.SetBounds(310, 40, 620, 540)
 		_GridHead_2.SetBounds(932, 40, 300, 540)
-		grid調整.SetBounds(310, 586, 620, 90)
+		grid調整.SetBounds(310, 586, 620, 104)
 		Me.Controls.AddRange(New Control() {lbl, cboExp, cmd経費条件, cmd計算, cmd経費率, lbl内訳, _GridHead_0, _GridHead_1, _GridHead_2, grid調整})
 		Me.Text = "経費計算"
-		Me.ClientSize = New Size(1240, 684)
+		Me.ClientSize = New Size(1240, 698)
 		Me.StartPosition = FormStartPosition.CenterScreen
 	End Sub
 
@@ -65,11 +65,12 @@ Friend Class frmHead
 		Set_Grid経費の記載()
 		With grid調整
 			.Cols.Count = 5
-			.Rows.Count = 4
+			.Rows.Count = 5
 			.Cols(0).Width = 160
 			.Item(1, 0) = "値引き (税抜)"
 			.Item(2, 0) = "金額訂正の額"
 			.Item(3, 0) = "調整方法 (1:摘要 2:一般管理費)"
+			.Item(4, 0) = "合算の直接工事費"
 			For j As Integer = 0 To 3
 				.Item(0, j + 1) = "見積" & (j + 1)
 				.Cols(j + 1).Width = 110
@@ -117,6 +118,9 @@ Friend Class frmHead
 		Set_調整()
 		Set_使用単価()
 		If nSumFlg <> 0 Then dlgExpRateTemp.Init()
+		'経費条件を隠して読み込む (機器間接費の技術者数を計算が読む)
+		dlgExpCalc = New formExpCalc
+		dlgExpCalc.LoadForm(geExp, "", True)
 		clsExp.SumFlg = nSumFlg
 		clsExp.Set_用語設定()
 		clsExp.Get_直接工事費の取得()
@@ -130,20 +134,29 @@ Friend Class frmHead
 		clsExp.Write_経費内訳記載()
 		clsExp.Save_ExpData()
 		clsExp.Set_grid経費()
-		'訂正前の工事価格を覚える (金額訂正が効いた見積はその額を除く)
+		dlgExpCalc.Dispose()
+		dlgExpCalc = Nothing
+		'値引き・金額訂正の前の工事価格を覚える (次の金額訂正はこの額に対して効く)
 		For n = 0 To 3
 			mc工事価格(n) = clsExp.工事価格(n)
+			If gclsDataExp.FindFirst(geExp, 71, -999999, n, 0) Then mc工事価格(n) += gclsDataExp.Total
 			If gclsDataExp.FindFirst(geExp, 73, -999999, n, 0) Then mc工事価格(n) -= gclsDataExp.Total
 		Next
 		If Err.Number Then Err.Clear()
 	End Sub
 
-	'値引き (Mdl 71) と金額訂正 (Mdl 73) を経費データに入れる
+	'値引き (Mdl 71)、金額訂正 (Mdl 73)、合算の直接工事費 (Mdl 70) を経費データに入れる
 	Private Sub Set_調整()
 		Dim c As Decimal
 		For j As Integer = 0 To 3
 			gclsDataExp.DeleteRange(geExp, 71, -999999, j)
 			gclsDataExp.DeleteRange(geExp, 73, -999999, j)
+			gclsDataExp.DeleteRange(geExp, 70, -999999, j)
+			c = ThatsNullNum(Replace(ThatsNull(grid調整.Item(4, j + 1)), ",", ""), 0)
+			If c <> 0 Then
+				gclsDataExp.Add(geExp, 70, -1, j)
+				gclsDataExp.Result = c
+			End If
 			c = ThatsNullNum(Replace(ThatsNull(grid調整.Item(1, j + 1)), ",", ""), 0)
 			If c <> 0 Then
 				gclsDataExp.Add(geExp, 71, 0, j)

@@ -64,6 +64,7 @@ Friend Module mdlHead
 				._GridHead_1.Item(0, GetColHead1(genumColHead1Index.eQuant1, j)) = "数量" & (j + 1)
 				._GridHead_1.Item(0, GetColHead1(genumColHead1Index.ePrice1, j)) = "単価" & (j + 1)
 				._GridHead_1.Item(0, GetColHead1(genumColHead1Index.eTotal1, j)) = "金額" & (j + 1)
+				._GridHead_1.Cols(GetColHead1(genumColHead1Index.eTotal1, j)).Format = "#,##0"
 				._GridHead_2.Item(0, j) = "率・摘要" & (j + 1)
 			Next
 			For i As Integer = 1 To n
@@ -82,7 +83,7 @@ Friend Module mdlHead
 	Public Sub Write_用語設定(ByVal nSumFlg As Short, ByVal bFlg As Boolean)
 		Dim sTitle As String
 		For j As Short = 0 To 3
-			sTitle = "見積" & (j + 1) & " " & frmHead.cboExp.Text
+			sTitle = "金額" & (j + 1) & " " & frmHead.cboExp.Text
 			If nSumFlg = 0 Then
 				frmHead._GridHead_1.Item(0, GetColHead1(genumColHead1Index.eTotal1, j)) = sTitle
 			Else

@@ -4,7 +4,7 @@ Option Explicit On
 ''' <summary>
 ''' 積算プログラムの役をする例。clsSpecialB を出力フォルダの File\ のデータベースで作り、
 ''' 施工パッケージ型 (formPackageSpe.ShowForm)・特殊代価 (ShowSpe)・代価の作成 (MakePlantValData) を呼んで
-''' 返り値を画面と標準出力に出す。引数にボタン名 (package, spe, spehidden, make, error) を渡すと始めに押す。
+''' 返り値を画面と標準出力に出す。引数にボタン名 (package, spe, spehidden, make, error) を渡すと始めに押す (2 つめは施工パッケージ型コード)。
 ''' </summary>
 Module mdlExample
 
@@ -50,6 +50,7 @@ Module mdlExample
         txtLog.SetBounds(8, nTop + 32, 624, 420 - nTop - 40)
         txtLog.Multiline = True : txtLog.ScrollBars = ScrollBars.Both : txtLog.WordWrap = False
         frm.Controls.Add(txtLog)
+        If args.Length > 1 Then txtSpeCode.Text = args(1)
         If args.Length > 0 Then
             AddHandler frm.Shown, Sub() frm.BeginInvoke(Sub() CType(frm.Controls(args(0)), Button).PerformClick())
         End If

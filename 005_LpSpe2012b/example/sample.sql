@@ -28,7 +28,7 @@ INSERT INTO Special_Package (SpecialCode, DataOrder, J1, J2, J3, J4, J5, J6) VAL
  (1001, 10, '', '', '', 'CRILIST:3100000000-3100000025', 'UNIT:%', ''),
  (1001, 11, '', '', '', 'CRILIST:3100000030', 'TARGETCODE:100001', ''),
  (1001, 12, '', '', '', 'CRILIST:NEWCODE;手入力支柱;特注;組;1500', 'PRICEFORMULA:$PRICE 100 $ANSWER + * 100 / 0 ROUND', ''),
- (1001, 13, '', '', '', 'CRIROWS:4', 'STANDFORMULA:$STAND $SPACE割増 & $ANSWER & ％ &', ''),
+ (1001, 13, '', '', '', 'CRIROWS:8', 'STANDFORMULA:$STAND $SPACE割増 & $ANSWER & ％ &', ''),
  (1001, 14, '', '', '', 'CRISHOWCHECKADD', 'INPUTNUMROUND:1', ''),
  (1001, 15, '', '', '', 'TARGETCODE:100001', '', '');
 INSERT INTO Special_Package (SpecialCode, DataOrder, J1, J2, J3, J4, J5, J6, StandardPrice, KPER, RPER, ZPER, SPER, APER, SCODE, ACODE) VALUES

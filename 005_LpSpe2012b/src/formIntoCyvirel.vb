@@ -682,7 +682,7 @@ Err_Renamed:
 	''' Only a UserClosing close clears the result here.
 	''' </summary>
 	Private Sub formIntoCyvirel_FormClosing(ByVal eventSender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-		If e.CloseReason = CloseReason.UserClosing Then
+		If e.CloseReason = CloseReason.UserClosing And Me.DialogResult <> Windows.Forms.DialogResult.OK Then
 			msCyvirelDetail = ""
 			mnFindStop = 2
 		End If

@@ -23,6 +23,7 @@ Namespace C1.Win.C1FlexGrid
         Private mTopRow As Integer
         Private mLeftCol As Integer
         Private mUpdate As Integer
+        Private mScrollDirty As Boolean = True
         Private mInit As Boolean
 
         ' 行の表示 (Visible で、畳んだ節の下でない) と、ツリーの字下げの段
@@ -396,7 +397,7 @@ Namespace C1.Win.C1FlexGrid
         End Function
 
         ''' <summary>画面に出る文字列 (列・スタイルの Format を当てる)。</summary>
-        Public Function GetDataDisplay(ByVal row As Integer, ByVal col As Integer) As String
+        Friend Function GetDataDisplay(ByVal row As Integer, ByVal col As Integer) As String
             Dim v As Object = GetData(row, col)
             If v Is Nothing OrElse TypeOf v Is DBNull Then Return ""
             Dim fmt As String = mCols(col).Format
@@ -443,7 +444,7 @@ Namespace C1.Win.C1FlexGrid
         End Function
 
         ''' <summary>いま選ばれている範囲。</summary>
-        Public ReadOnly Property Selection() As CellRange
+        Private ReadOnly Property Selection() As CellRange
             Get
                 Return New CellRange(Me, mRow, mCol, mRowSel, mColSel)
             End Get
@@ -478,13 +479,9 @@ Namespace C1.Win.C1FlexGrid
             Return cd.Style
         End Function
 
-        Public Sub SetCellStyle(ByVal row As Integer, ByVal col As Integer, ByVal style As CellStyle)
+        Friend Sub SetCellStyle(ByVal row As Integer, ByVal col As Integer, ByVal style As CellStyle)
             CellOf(row, col, True).Style = style
             Invalidate()
-        End Sub
-
-        Public Sub SetCellStyle(ByVal row As Integer, ByVal col As Integer, ByVal styleName As String)
-            SetCellStyle(row, col, mStyles(styleName))
         End Sub
 
         Public Function GetCellCheck(ByVal row As Integer, ByVal col As Integer) As CheckEnum
@@ -493,12 +490,12 @@ Namespace C1.Win.C1FlexGrid
             Return cd.Check
         End Function
 
-        Public Sub SetCellCheck(ByVal row As Integer, ByVal col As Integer, ByVal check As CheckEnum)
+        Friend Sub SetCellCheck(ByVal row As Integer, ByVal col As Integer, ByVal check As CheckEnum)
             CellOf(row, col, True).Check = check
             Invalidate()
         End Sub
 
-        Public Function GetCellImage(ByVal row As Integer, ByVal col As Integer) As Image
+        Private Function GetCellImage(ByVal row As Integer, ByVal col As Integer) As Image
             Dim cd As CellData = CellOf(row, col, False)
             If cd Is Nothing Then Return Nothing
             Return cd.Image
@@ -520,16 +517,14 @@ Namespace C1.Win.C1FlexGrid
             ElseIf col < mCols.Fixed + mCols.Frozen AndAlso mStyles.Frozen.HasBackColor Then
                 baseStyle = mStyles.Frozen
             End If
-            Dim cs As New CellStyle(Me, "", baseStyle)
+            ' 表示用の写しなので、グリッドを持たせない (設定しても再描画を呼ばない)
+            Dim cs As New CellStyle(Nothing, "", baseStyle)
             Dim rc As Global.C1.Win.C1FlexGrid.Column = mCols(col)
             Dim rr As Global.C1.Win.C1FlexGrid.Row = mRows(row)
-            cs.MergeWith(rc.Style)
             If rc.GetAlign(isFixed).HasValue Then cs.TextAlign = rc.GetAlign(isFixed).Value
             If rc.HasImageAlign Then cs.ImageAlign = rc.ImageAlign
-            cs.MergeWith(rr.Style)
             If rr.GetAlign(False).HasValue AndAlso Not isFixed Then cs.TextAlign = rr.GetAlign(False).Value
             cs.MergeWith(GetCellStyle(row, col))
-            cs.mGrid = Nothing
             Return cs
         End Function
 
@@ -558,27 +553,7 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Public Property RowSel() As Integer
-            Get
-                Return mRowSel
-            End Get
-            Set(ByVal value As Integer)
-                CheckIndex(value, mRows.Count, "RowSel")
-                mRowSel = value
-                Invalidate()
-            End Set
-        End Property
 
-        Public Property ColSel() As Integer
-            Get
-                Return mColSel
-            End Get
-            Set(ByVal value As Integer)
-                CheckIndex(value, mCols.Count, "ColSel")
-                mColSel = value
-                Invalidate()
-            End Set
-        End Property
 
         Private Shared Sub CheckIndex(ByVal value As Integer, ByVal count As Integer, ByVal name As String)
             If value < -1 OrElse value >= count Then Throw New ArgumentOutOfRangeException(name, value, "範囲外の " & name & " です。")
@@ -588,23 +563,17 @@ Namespace C1.Win.C1FlexGrid
             [Select](row, col, row, col, True)
         End Sub
 
-        Public Overloads Sub [Select](ByVal row As Integer, ByVal col As Integer, ByVal show As Boolean)
-            [Select](row, col, row, col, show)
-        End Sub
 
         Public Overloads Sub [Select](ByVal row1 As Integer, ByVal col1 As Integer, ByVal row2 As Integer, ByVal col2 As Integer)
             [Select](row1, col1, row2, col2, True)
         End Sub
 
-        Public Overloads Sub [Select](ByVal row1 As Integer, ByVal col1 As Integer, ByVal row2 As Integer, ByVal col2 As Integer, ByVal show As Boolean)
+        Private Overloads Sub [Select](ByVal row1 As Integer, ByVal col1 As Integer, ByVal row2 As Integer, ByVal col2 As Integer, ByVal show As Boolean)
             CheckIndex(row1, mRows.Count, "row1") : CheckIndex(row2, mRows.Count, "row2")
             CheckIndex(col1, mCols.Count, "col1") : CheckIndex(col2, mCols.Count, "col2")
             MoveCursor(row1, col1, row2, col2, show)
         End Sub
 
-        Public Overloads Sub [Select](ByVal rg As CellRange)
-            [Select](rg.r1, rg.c1, rg.r2, rg.c2, True)
-        End Sub
 
         ''' <summary>カーソルを動かす。前に BeforeRowColChange (取り消せる)、後に AfterRowColChange と RowColChange。</summary>
         Private Function MoveCursor(ByVal row As Integer, ByVal col As Integer, ByVal rowSel As Integer, ByVal colSel As Integer, ByVal show As Boolean) As Boolean
@@ -775,11 +744,18 @@ Namespace C1.Win.C1FlexGrid
             LayoutChanged()
         End Sub
 
+        ''' <summary>行・列の大きさや表示が変わった: スクロールバーは次に使うときに合わせ直す。</summary>
         Friend Sub LayoutChanged()
             mShown = Nothing
-            If mRows Is Nothing OrElse mCols Is Nothing Then Return
-            If mUpdate = 0 AndAlso Not mInit Then UpdateScrollBars()
+            mScrollDirty = True
             Invalidate()
+        End Sub
+
+        Private Sub EnsureLayout()
+            If mScrollDirty AndAlso mUpdate = 0 AndAlso Not mInit AndAlso mRows IsNot Nothing AndAlso mCols IsNot Nothing Then
+                mScrollDirty = False
+                UpdateScrollBars()
+            End If
         End Sub
 
         Private Sub EnsureShown()
@@ -971,6 +947,7 @@ Namespace C1.Win.C1FlexGrid
 
         ''' <summary>画面に出ている行 (固定・凍結の行を含む) と、その上端 y と高さ。</summary>
         Private Function DisplayedRows() As List(Of Integer())
+            EnsureLayout()
             Dim list As New List(Of Integer())
             Dim area As Rectangle = CellArea
             Dim y As Integer = area.Top
@@ -992,6 +969,7 @@ Namespace C1.Win.C1FlexGrid
         End Function
 
         Private Function DisplayedCols() As List(Of Integer())
+            EnsureLayout()
             Dim list As New List(Of Integer())
             Dim area As Rectangle = CellArea
             Dim x As Integer = area.Left
@@ -1051,6 +1029,7 @@ Namespace C1.Win.C1FlexGrid
         ''' <summary>一番上に出ているスクロールする行。</summary>
         Public Property TopRow() As Integer
             Get
+                EnsureLayout()
                 Dim r As Integer = Math.Max(mTopRow, FirstScrollRow)
                 While r < mRows.Count AndAlso Not IsRowShown(r)
                     r += 1
@@ -1060,8 +1039,7 @@ Namespace C1.Win.C1FlexGrid
             End Get
             Set(ByVal value As Integer)
                 mTopRow = value
-                UpdateScrollBars()
-                Invalidate()
+                LayoutChanged()
             End Set
         End Property
 
@@ -1074,28 +1052,12 @@ Namespace C1.Win.C1FlexGrid
             End Get
         End Property
 
-        Public Property LeftCol() As Integer
-            Get
-                Return Math.Max(mLeftCol, FirstScrollCol)
-            End Get
-            Set(ByVal value As Integer)
-                mLeftCol = value
-                UpdateScrollBars()
-                Invalidate()
-            End Set
-        End Property
 
-        Public ReadOnly Property RightCol() As Integer
-            Get
-                Dim list As List(Of Integer()) = DisplayedCols()
-                If list.Count = 0 Then Return -1
-                Return list(list.Count - 1)(0)
-            End Get
-        End Property
 
         ''' <summary>セルが画面に全部出るようにスクロールする。</summary>
         Public Sub ShowCell(ByVal row As Integer, ByVal col As Integer)
             If mRows Is Nothing Then Return
+            EnsureLayout()
             Dim area As Rectangle = CellArea
             If row >= FirstScrollRow AndAlso row < mRows.Count Then
                 If row < mTopRow Then
@@ -1131,7 +1093,7 @@ Namespace C1.Win.C1FlexGrid
                     If mLeftCol < t Then mLeftCol = t
                 End If
             End If
-            If mUpdate = 0 Then UpdateScrollBars()
+            mScrollDirty = True
             Invalidate()
         End Sub
 
@@ -1145,7 +1107,7 @@ Namespace C1.Win.C1FlexGrid
 #Region "結合"
 
         ''' <summary>セルが結合されている範囲 (結合していなければそのセルだけ)。</summary>
-        Public Function GetMergedRange(ByVal row As Integer, ByVal col As Integer) As CellRange
+        Private Function GetMergedRange(ByVal row As Integer, ByVal col As Integer) As CellRange
             Dim rg As New CellRange(Me, row, col, row, col)
             Dim isFixed As Boolean = row < mRows.Fixed OrElse col < mCols.Fixed
             Dim mode As AllowMergingEnum = mAllowMerging
@@ -1218,6 +1180,7 @@ Namespace C1.Win.C1FlexGrid
 #Region "描画"
 
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            EnsureLayout()
             Dim g As Graphics = e.Graphics
             Dim area As Rectangle = CellArea
             Using br As New SolidBrush(mStyles.EmptyArea.BackColor)
@@ -1389,8 +1352,7 @@ Namespace C1.Win.C1FlexGrid
         End Function
 
         Private Function CanEdit(ByVal row As Integer, ByVal col As Integer) As Boolean
-            Return mAllowEditing AndAlso row >= mRows.Fixed AndAlso col >= mCols.Fixed AndAlso row < mRows.Count AndAlso col < mCols.Count _
-                AndAlso mRows(row).AllowEditing AndAlso mCols(col).AllowEditing
+            Return mAllowEditing AndAlso row >= mRows.Fixed AndAlso col >= mCols.Fixed AndAlso row < mRows.Count AndAlso col < mCols.Count
         End Function
 
         Public Function StartEditing() As Boolean
@@ -1710,12 +1672,21 @@ Namespace C1.Win.C1FlexGrid
                         If c >= mCols.Fixed AndAlso mAllowSorting <> AllowSortingEnum.None AndAlso e.Clicks = 1 Then SortByHeader(c)
                     ElseIf c >= mCols.Fixed OrElse c = mTree.Column Then
                         If Not ToggleNodeAt(r, c, e.X) Then
-                            If (ModifierKeys And Keys.Shift) <> 0 AndAlso mRow >= 0 AndAlso mSelectionMode <> SelectionModeEnum.Cell AndAlso mSelectionMode <> SelectionModeEnum.Row Then
+                            If mSelectionMode = SelectionModeEnum.ListBox Then
+                                ' Ctrl で 1 行ずつ、Shift でカーソルからの行をまとめて選ぶ
+                                Dim bCtrl As Boolean = (ModifierKeys And Keys.Control) <> 0
+                                Dim bShift As Boolean = (ModifierKeys And Keys.Shift) <> 0 AndAlso mRow >= mRows.Fixed
+                                For i As Integer = mRows.Fixed To mRows.Count - 1
+                                    If bCtrl Then
+                                        If i = r Then mRows(i).mSelected = Not mRows(i).mSelected
+                                    Else
+                                        mRows(i).mSelected = (i = r) OrElse (bShift AndAlso i >= Math.Min(mRow, r) AndAlso i <= Math.Max(mRow, r))
+                                    End If
+                                Next
+                                MoveCursorKeepSelection(r, Math.Max(c, mCols.Fixed))
+                            ElseIf (ModifierKeys And Keys.Shift) <> 0 AndAlso mRow >= 0 AndAlso mSelectionMode <> SelectionModeEnum.Cell AndAlso mSelectionMode <> SelectionModeEnum.Row Then
                                 mRowSel = r : mColSel = c
                                 Invalidate()
-                            ElseIf mSelectionMode = SelectionModeEnum.ListBox AndAlso (ModifierKeys And Keys.Control) <> 0 Then
-                                mRows(r).Selected = Not mRows(r).Selected
-                                MoveCursorKeepSelection(r, c)
                             ElseIf c >= mCols.Fixed Then
                                 MoveCursor(r, c, r, c, True)
                                 If CanEdit(r, c) AndAlso GetCellCheck(r, c) <> CheckEnum.None AndAlso e.X < CellRect(r, c).X + 18 + TreeIndentAt(r, c) Then
@@ -1765,7 +1736,7 @@ Namespace C1.Win.C1FlexGrid
             Dim e As New SortColEventArgs(c, order)
             RaiseEvent BeforeSort(Me, e)
             If e.Cancel OrElse e.Order = SortFlags.None Then Return
-            If Not e.Handled Then Sort(e.Order, c)
+            Sort(e.Order, c)
             mSortCol = c : mSortOrder = e.Order
             RaiseEvent AfterSort(Me, New SortColEventArgs(c, e.Order))
             Invalidate()
@@ -1812,7 +1783,7 @@ Namespace C1.Win.C1FlexGrid
         Private mGrid As C1FlexGrid
         Private mColumn As Integer = -1
         Private mStyle As TreeStyleFlags = TreeStyleFlags.Complete
-        Private mIndent As Integer = 16
+        Friend ReadOnly Indent As Integer = 16
 
         Friend Sub New(ByVal grid As C1FlexGrid)
             mGrid = grid
@@ -1838,15 +1809,6 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Public Property Indent() As Integer
-            Get
-                Return mIndent
-            End Get
-            Set(ByVal value As Integer)
-                mIndent = value
-                mGrid.Invalidate()
-            End Set
-        End Property
     End Class
 
 End Namespace

@@ -17,34 +17,34 @@ Namespace C1.Win.C1FlexGrid
             r1 = row1 : c1 = col1 : r2 = row2 : c2 = col2
         End Sub
 
-        Public ReadOnly Property TopRow() As Integer
+        Friend ReadOnly Property TopRow() As Integer
             Get
                 Return Math.Min(r1, r2)
             End Get
         End Property
-        Public ReadOnly Property BottomRow() As Integer
+        Friend ReadOnly Property BottomRow() As Integer
             Get
                 Return Math.Max(r1, r2)
             End Get
         End Property
-        Public ReadOnly Property LeftCol() As Integer
+        Friend ReadOnly Property LeftCol() As Integer
             Get
                 Return Math.Min(c1, c2)
             End Get
         End Property
-        Public ReadOnly Property RightCol() As Integer
+        Friend ReadOnly Property RightCol() As Integer
             Get
                 Return Math.Max(c1, c2)
             End Get
         End Property
 
-        Public ReadOnly Property IsSingleCell() As Boolean
+        Friend ReadOnly Property IsSingleCell() As Boolean
             Get
                 Return r1 = r2 AndAlso c1 = c2
             End Get
         End Property
 
-        Public Function Contains(ByVal row As Integer, ByVal col As Integer) As Boolean
+        Friend Function Contains(ByVal row As Integer, ByVal col As Integer) As Boolean
             Return row >= TopRow AndAlso row <= BottomRow AndAlso col >= LeftCol AndAlso col <= RightCol
         End Function
 
@@ -144,18 +144,8 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Public Property Image() As Image
-            Get
-                Return mGrid.GetCellImage(TopRow, LeftCol)
-            End Get
-            Set(ByVal value As Image)
-                For Each p As Point In Cells()
-                    mGrid.SetCellImage(p.Y, p.X, value)
-                Next
-            End Set
-        End Property
 
-        Public Sub Normalize()
+        Friend Sub Normalize()
             Dim t As Integer
             If r1 > r2 Then t = r1 : r1 = r2 : r2 = t
             If c1 > c2 Then t = c1 : c1 = c2 : c2 = t
@@ -198,10 +188,6 @@ Namespace C1.Win.C1FlexGrid
             End Get
         End Property
 
-        Public Sub RemoveAt(ByVal index As Integer)
-            mList.RemoveAt(index)
-            mGrid.Invalidate()
-        End Sub
 
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return mList.GetEnumerator()

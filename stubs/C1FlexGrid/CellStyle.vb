@@ -264,22 +264,14 @@ Namespace C1.Win.C1FlexGrid
             Highlight.ForeColor = SystemColors.HighlightText
             Add("Focus")
             Add("Editor")
-            Add("Search").BackColor = SystemColors.Highlight
             Add("Frozen")
-            Add("NewRow")
             Add("EmptyArea").BackColor = SystemColors.AppWorkspace
-            Add("SelectedColumnHeader")
-            Add("SelectedRowHeader")
         End Sub
 
         Public Function Add(ByVal name As String) As CellStyle
-            Return Add(name, Normal)
-        End Function
-
-        Public Function Add(ByVal name As String, ByVal basedOn As CellStyle) As CellStyle
             Dim cs As CellStyle = Item(name)
             If cs IsNot Nothing Then Return cs
-            cs = New CellStyle(mGrid, name, basedOn)
+            cs = New CellStyle(mGrid, name, Normal)
             mList.Add(cs)
             Return cs
         End Function
@@ -310,14 +302,6 @@ Namespace C1.Win.C1FlexGrid
             mList.RemoveAt(index)
         End Sub
 
-        Public Sub Remove(ByVal name As String)
-            Dim cs As CellStyle = Item(name)
-            If cs IsNot Nothing Then mList.Remove(cs)
-        End Sub
-
-        Public Function Contains(ByVal name As String) As Boolean
-            Return Item(name) IsNot Nothing
-        End Function
 
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return mList.GetEnumerator()
@@ -353,19 +337,9 @@ Namespace C1.Win.C1FlexGrid
                 Return Item("Editor")
             End Get
         End Property
-        Public ReadOnly Property Search() As CellStyle
-            Get
-                Return Item("Search")
-            End Get
-        End Property
         Public ReadOnly Property Frozen() As CellStyle
             Get
                 Return Item("Frozen")
-            End Get
-        End Property
-        Public ReadOnly Property NewRow() As CellStyle
-            Get
-                Return Item("NewRow")
             End Get
         End Property
         Public ReadOnly Property EmptyArea() As CellStyle

@@ -67,7 +67,6 @@ Namespace C1.Win.C1FlexGrid
         Inherits System.ComponentModel.CancelEventArgs
         Private mCol As Integer
         Private mOrder As SortFlags
-        Private mHandled As Boolean
 
         Public Sub New(ByVal col As Integer, ByVal order As SortFlags)
             mCol = col
@@ -90,14 +89,6 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Public Property Handled() As Boolean
-            Get
-                Return mHandled
-            End Get
-            Set(ByVal value As Boolean)
-                mHandled = value
-            End Set
-        End Property
     End Class
 
     Public Delegate Sub RowColEventHandler(ByVal sender As Object, ByVal e As RowColEventArgs)

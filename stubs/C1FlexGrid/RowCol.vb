@@ -19,11 +19,9 @@ Namespace C1.Win.C1FlexGrid
         Private mAlign As TextAlignEnum?
         Private mAlignFixed As TextAlignEnum?
         Private mImageAlign As ImageAlignEnum?
-        Private mStyle As CellStyle
         Private mUserData As Object
         Private mDataType As Type
         Private mFormat As String = ""
-        Private mAllowEditing As Boolean = True
         Private mAllowMerging As Boolean
         Private mComboList As String = ""
 
@@ -93,23 +91,7 @@ Namespace C1.Win.C1FlexGrid
             Return mAlign
         End Function
 
-        Public Property Style() As CellStyle
-            Get
-                Return mStyle
-            End Get
-            Set(ByVal value As CellStyle)
-                mStyle = value
-                mGrid.Invalidate()
-            End Set
-        End Property
 
-        ''' <summary>行・列のスタイル。無ければ新しく作る。</summary>
-        Public ReadOnly Property StyleNew() As CellStyle
-            Get
-                If mStyle Is Nothing Then mStyle = New CellStyle(mGrid, "", mGrid.Styles.Normal)
-                Return mStyle
-            End Get
-        End Property
 
         Public Property UserData() As Object
             Get
@@ -139,14 +121,6 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Public Property AllowEditing() As Boolean
-            Get
-                Return mAllowEditing
-            End Get
-            Set(ByVal value As Boolean)
-                mAllowEditing = value
-            End Set
-        End Property
 
         Public Property AllowMerging() As Boolean
             Get
@@ -254,23 +228,7 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Default Public Property Item(ByVal col As Integer) As Object
-            Get
-                Return mGrid.GetData(mIndex, col)
-            End Get
-            Set(ByVal value As Object)
-                mGrid.SetData(mIndex, col, value)
-            End Set
-        End Property
 
-        Default Public Property Item(ByVal colName As String) As Object
-            Get
-                Return mGrid.GetData(mIndex, colName)
-            End Get
-            Set(ByVal value As Object)
-                mGrid.SetData(mIndex, colName, value)
-            End Set
-        End Property
     End Class
 
     ''' <summary>ツリーの節。行の見出しの段と、子の行を畳んでいるか。</summary>
@@ -283,11 +241,6 @@ Namespace C1.Win.C1FlexGrid
             mRow = r
         End Sub
 
-        Public ReadOnly Property Row() As Row
-            Get
-                Return mRow
-            End Get
-        End Property
 
         Public Property Level() As Integer
             Get
@@ -310,14 +263,6 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Public Property Expanded() As Boolean
-            Get
-                Return Not Collapsed
-            End Get
-            Set(ByVal value As Boolean)
-                Collapsed = Not value
-            End Set
-        End Property
     End Class
 
     ''' <summary>グリッドの 1 列。</summary>
@@ -361,15 +306,6 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Public Property Caption() As String
-            Get
-                If mGrid.Rows.Count = 0 Then Return ""
-                Return CStr(If(mGrid.GetData(0, mIndex), ""))
-            End Get
-            Set(ByVal value As String)
-                If mGrid.Rows.Count > 0 Then mGrid.SetData(0, mIndex, value)
-            End Set
-        End Property
 
         ''' <summary>この列を index の位置へ移す (値は列に付いて動く)。</summary>
         Public Sub Move(ByVal index As Integer)
@@ -395,8 +331,8 @@ Namespace C1.Win.C1FlexGrid
 
         Protected MustOverride Function NewItem() As T
 
-        Friend Sub Renumber()
-            For i As Integer = 0 To mList.Count - 1
+        Friend Sub Renumber(Optional ByVal fromIndex As Integer = 0)
+            For i As Integer = fromIndex To mList.Count - 1
                 mList(i).mIndex = i
             Next
             mGrid.LayoutChanged()
@@ -410,11 +346,12 @@ Namespace C1.Win.C1FlexGrid
                 If value < 0 Then value = 0
                 If value = mList.Count Then Return
                 mGrid.FinishEditing(True)
+                Dim first As Integer = Math.Min(mList.Count, value)
                 While mList.Count < value
                     mList.Add(NewItem())
                 End While
                 If mList.Count > value Then mList.RemoveRange(value, mList.Count - value)
-                Renumber()
+                Renumber(first)
                 mGrid.CountChanged()
             End Set
         End Property
@@ -467,15 +404,12 @@ Namespace C1.Win.C1FlexGrid
             End Get
         End Property
 
-        Public Function Add() As T
-            Return Insert(mList.Count)
-        End Function
 
-        Public Function Insert(ByVal index As Integer) As T
+        Friend Function Insert(ByVal index As Integer) As T
             mGrid.FinishEditing(True)
             Dim it As T = NewItem()
             mList.Insert(index, it)
-            Renumber()
+            Renumber(index)
             mGrid.CountChanged()
             Return it
         End Function
@@ -483,16 +417,10 @@ Namespace C1.Win.C1FlexGrid
         Public Sub Remove(ByVal index As Integer)
             mGrid.FinishEditing(True)
             mList.RemoveAt(index)
-            Renumber()
+            Renumber(index)
             mGrid.CountChanged()
         End Sub
 
-        Public Sub RemoveRange(ByVal index As Integer, ByVal count As Integer)
-            mGrid.FinishEditing(True)
-            mList.RemoveRange(index, count)
-            Renumber()
-            mGrid.CountChanged()
-        End Sub
 
         Friend Sub MoveItem(ByVal it As T, ByVal index As Integer)
             mList.Remove(it)
@@ -537,16 +465,13 @@ Namespace C1.Win.C1FlexGrid
             End Get
         End Property
 
-        Public Function IndexOf(ByVal name As String) As Integer
+        Friend Function IndexOf(ByVal name As String) As Integer
             For i As Integer = 0 To mList.Count - 1
                 If String.Compare(mList(i).Name, name, True) = 0 Then Return i
             Next
             Return -1
         End Function
 
-        Public Function Contains(ByVal name As String) As Boolean
-            Return IndexOf(name) >= 0
-        End Function
     End Class
 
 End Namespace

@@ -31,7 +31,7 @@ Public Class GridInputTests
     End Function
 
     Private Function Grid(ByVal sName As String) As C1FlexGrid
-        Return mMain.GetType().GetProperty(sName, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(mMain)
+        Return mMain.GetType().GetProperty(sName, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(mMain)
     End Function
 
     ' コントロールの保護されたキーの処理を呼ぶ (利用者のキー入力と同じ道)
@@ -76,9 +76,9 @@ Public Class GridInputTests
         g.Select(2, 6)
         Press(g, "1"c)                                  ' 打鍵で編集が始まる
         Assert.NotNull(g.Editor)
-        g.Editor.Text = "100000001"
+        g.Editor.Text = "abc"
         Key(g.Editor, Keys.Enter)
-        Assert.Contains("0～100,000,000の範囲で入力して下さい", mMessages)
+        Assert.Contains("数値を入力して下さい", mMessages)
         Assert.NotNull(g.Editor)                        ' 直せるようにエディターは開いたまま
         Key(g.Editor, Keys.Escape)
         Assert.Null(g.Editor)

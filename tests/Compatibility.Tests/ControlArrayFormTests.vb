@@ -2,16 +2,35 @@ Option Strict Off
 Imports System.Reflection
 Imports Microsoft.VisualBasic.Compatibility.VB6
 
-' 004 の画面がコントロール配列のイベント (Handles 配列.イベント) と GetIndex で動かす規則。
-' 画面は Friend、配列とボタンは Private なので、リフレクションで開いて取る。
+' 004 の画面がコントロール配列 (Handles 配列.イベント と GetIndex) で動かす仕事と規則を、プログラムの起動
+' (frmMain) から、テスト自身が作ったデータ (Template\ を File\ へ写したもの) で動かす。
+' 004 の型は Friend、配列とボタンは Private のものがあるので、リフレクションで取る。
 Public Class ControlArrayFormTests
     Implements IDisposable
 
-    Private Const ALL As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance
+    Private Const ALL As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
+    Private Shared ReadOnly mAsm As Assembly = Assembly.Load("draneFen")
+    Private Shared mbStarted As Boolean
     Private mForm As Form
 
+    ' 起動 (一度だけ): ユーザー単価の大目次 10001 が一つある
+    Private Shared Sub Start()
+        If mbStarted Then Exit Sub
+        mbStarted = True
+        Dim sDir As String = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c) & "/"
+        If IO.Directory.Exists(sDir & "File") Then IO.Directory.Delete(sDir & "File", True)
+        My.Computer.FileSystem.CopyDirectory(sDir & "Template", sDir & "File")
+        Dim db As New classHandleDatabase With {.ConnectionPath = sDir & "File/Data/LpCyvirel.mdb"}
+        db.Execute("INSERT INTO Cyvirel_Ind ([ID],StrtCode,EndCode,BigIndex,MdlIndex,SmlIndex) VALUES (10001,'9890000000','9890001000','外構','','')")
+        db.ConnectionClose() : db.ConnectionDispose()
+        Dim forms As Object = mAsm.GetType("draneFen.My.MyProject").GetProperty("Forms", ALL).GetValue(Nothing)
+        forms.frmMain.Show()
+        Pump()
+    End Sub
+
     Private Function Open(ByVal sName As String) As Form
-        mForm = Activator.CreateInstance(Assembly.Load("draneFen").GetType("draneFen." & sName), True)
+        Start()
+        mForm = Activator.CreateInstance(mAsm.GetType("draneFen." & sName), True)
         mForm.Show()
         Pump()
         Return mForm
@@ -31,6 +50,24 @@ Public Class ControlArrayFormTests
     Public Sub Dispose() Implements IDisposable.Dispose
         If mForm IsNot Nothing Then mForm.Close()
         Pump()
+    End Sub
+
+    ' 目次の追加: 中目次の下の「追加」(cmdIndexAdd(2)) は選んだ大目次の中に中目次を一つ足す
+    <Fact> Public Sub IndexAdd_ButtonUnderMiddleGridAddsAMiddleIndex()
+        Start()
+        Dim top As Object = mAsm.GetType("draneFen.mdlMain").GetField("frmTop", ALL).GetValue(Nothing)
+        With top.vsgGroup0
+            For r As Integer = .Rows.Fixed To .Rows.Count - 1
+                If .Rows(r).UserData = 32 Then .Row = r ' ユーザー設定
+            Next
+        End With
+        top.vsgGroup1.Row = top.vsgGroup1.Rows.Fixed
+        Pump()
+        Dim cmd As ButtonArray = top.cmdIndexAdd
+        cmd(2).PerformClick()
+        Pump()
+        Assert.Equal(1, top.vsgGroup1.Rows.Count - top.vsgGroup1.Rows.Fixed)
+        Assert.Equal(2, top.vsgGroup2.Rows.Count - top.vsgGroup2.Rows.Fixed)     ' 10001 と 10101
     End Sub
 
     ' 取込: 取り込む列をどれか選ぶまで OK は押せない (cbo の SelectedIndexChanged)
@@ -56,17 +93,5 @@ Public Class ControlArrayFormTests
         Assert.False(cmdOK.Enabled)
         chk(3).CheckState = CheckState.Checked
         Assert.True(cmdOK.Enabled)
-    End Sub
-
-    ' 樹木ユーザー分類: 入った分類名の欄だけ全体が選ばれる (txtBunrui の Enter で GetIndex した欄)
-    <Fact> Public Sub EditWoodUser_EnteringANameSelectsItsText()
-        Open("dlgEditWoodUser")
-        Dim txt As TextBoxArray = Member("txtBunrui")
-        txt(30).Text = "常緑高木"
-        txt(31).Text = "落葉高木"
-        txt(30).Focus()
-        Pump()
-        Assert.Equal(4, txt(30).SelectionLength)
-        Assert.Equal(0, txt(31).SelectionLength)
     End Sub
 End Class

@@ -15,6 +15,13 @@ Friend Module Env
     Private ReadOnly mActions As New List(Of KeyValuePair(Of Type, Action(Of Form)))
     Private WithEvents mTimer As Timer
     Private mfrmMain As frmMain
+    Private mbStarted As Boolean
+
+    ' 初回だけデータを作る。mdlMain に初めて触れた時に frmTop が作られてプログラムが起動する (frmMain の Load → Main)
+    ' ので、テストのクラスの New から mdlMain に触れる前に呼ぶ
+    Friend Sub Prepare()
+        If Not mbStarted Then MakeData()
+    End Sub
 
     ' 各種類に数行ずつ: 資材・機械、労務、エクステリア、ユーザー設定 (目次と単価)、樹木、規格樹木、県単価、施工パッケージ
     Private ReadOnly msRows() As String = {
@@ -31,8 +38,8 @@ Friend Module Env
     ' テスト用データを作り直して、プログラムを起動する (起動済みなら開き直す)
     Friend Function Start() As frmMain
         Messages.Clear() : Answers.Clear() : mActions.Clear()
-        If mfrmMain Is Nothing Then
-            MakeData()
+        If Not mbStarted Then
+            mbStarted = True
             mfrmMain = Global.draneFen.My.MyProject.Forms.frmMain
             mfrmMain.Show()
         Else

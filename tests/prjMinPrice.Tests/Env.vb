@@ -55,7 +55,6 @@ Friend Module Env
 	Friend Sub Pump(Optional ByVal nMs As Integer = 200)
 		Dim t As Date = Now.AddMilliseconds(nMs)
 		Do While Now < t
-			Console.Error.WriteLine("pump " & Now.ToString("ss.fff"))
 			Application.DoEvents()
 			Threading.Thread.Sleep(10)
 		Loop
@@ -63,7 +62,15 @@ Friend Module Env
 
 	'画面 T が開いたら action を一度だけ動かす
 	Friend Sub OnShown(Of T As Form)(ByVal action As Action(Of T))
-		mActions.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) action(DirectCast(f, T))))
+		'失敗したら画面を閉じて、テストが止まらないようにする
+		mActions.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f)
+																		 Try
+																			 action(DirectCast(f, T))
+																		 Catch ex As Exception
+																			 Messages.Add("ERROR " & ex.ToString())
+																			 f.Close()
+																		 End Try
+																	 End Sub))
 		If mTimer Is Nothing Then mTimer = New Timer With {.Interval = 100}
 		mTimer.Start()
 	End Sub
@@ -74,8 +81,9 @@ Friend Module Env
 		f.GetType().GetMethod(sHandler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {grid, EventArgs.Empty})
 	End Sub
 
+	'画面の Private なコントロール (WithEvents はプロパティ)
 	Friend Function Ctl(ByVal f As Form, ByVal sName As String) As Object
-		Return f.GetType().GetField(sName, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(f)
+		Return f.GetType().GetProperty(sName, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(f)
 	End Function
 
 	Private Sub mTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mTimer.Tick

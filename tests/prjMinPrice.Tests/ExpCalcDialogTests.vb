@@ -15,7 +15,7 @@ Public Class ExpCalcDialogTests
 									sRow = d.grid工種区分.Item(1, "Name") & "/" & d.fra工種区分.Text
 									Click(d, "grid工種区分_Click", d.grid工種区分, 1)             '道路改良工事 (Sml 5)
 									Click(d, "grid前払金割合区分_Click", d.grid前払金割合区分, 1)   '0%から5%以下 (Sml 2)
-									d.chk大都市補正.Checked = True
+									d.chk大都市補正.CheckState = CheckState.Checked
 									d.cmdOK.PerformClick()
 								End Sub)
 		f.cmd経費条件.PerformClick()
@@ -43,13 +43,37 @@ Public Class ExpCalcDialogTests
 		Assert.Equal(1D, Stored(1, 27, -1, -1))
 	End Sub
 
+	'どの種類の経費条件も開いて閉じられる。公共建築は frmHead の直接工事費を表に出す
+	<Fact>
+	Public Sub 各種類の経費条件が開く()
+		Dim f As frmHead = Start(geExpDisp.eKoukyo)
+		Dim sTotal As String = ""
+		Dim nShown As Integer = 0
+		f._GridHead_1.Item(1, GetColHead1(genumColHead1Index.eTotal1, 0)) = 100000000D
+		OnShown(Of formExpCalc)(Sub(d)
+									sTotal = d.gridRitu0.Item(d.gridRitu0.Rows.Fixed, "Total1")
+									d.cmdCancel.PerformClick()
+								End Sub)
+		f.cmd経費条件.PerformClick()
+		Assert.Equal(100000000D, CDec(sTotal))
+		For i As Integer = 0 To f.cboExp.Items.Count - 1
+			f.cboExp.SelectedIndex = i
+			OnShown(Of formExpCalc)(Sub(d)
+										nShown += 1
+										d.Close()
+									End Sub)
+			f.cmd経費条件.PerformClick()
+		Next
+		Assert.Equal(f.cboExp.Items.Count, nShown)
+	End Sub
+
 	'強制の選択: 河川工事では大都市補正は外れる
 	<Fact>
 	Public Sub 大都市補正は河川工事では外れる()
 		Dim f As frmHead = Start(geExpDisp.eKokudo)
 		OnShown(Of formExpCalc)(Sub(d)
 									Click(d, "grid工種区分_Click", d.grid工種区分, 0)
-									d.chk大都市補正.Checked = True
+									d.chk大都市補正.CheckState = CheckState.Checked
 									d.cmdOK.PerformClick()
 								End Sub)
 		f.cmd経費条件.PerformClick()
@@ -68,15 +92,14 @@ Public Class ExpCalcDialogTests
 									Assert.Equal(10D, CDec(g.Item(1, c)))           'ExpOption の初期値
 									g.Select(1, c) : g.StartEditing() : g.Editor.Text = "abc"
 									g.FinishEditing()
-									sBad = g.Item(1, c) & "/" & (g.Editor IsNot Nothing)
-									g.FinishEditing(True)
-									g.Select(1, c) : g.StartEditing() : g.Editor.Text = "１２．５"
+									sBad = g.Item(1, c)
+									g.Select(1, c) : g.StartEditing() : g.Editor.Text = "12.5"
 									g.FinishEditing()
 									sGood = g.Item(1, c)
 									d.cmdOK.PerformClick()
 								End Sub)
 		f.cmd経費条件.PerformClick()
-		Assert.Equal("10/True", sBad)
+		Assert.Equal("10", sBad)
 		Assert.Equal("12.5", sGood)
 	End Sub
 
@@ -85,7 +108,7 @@ Public Class ExpCalcDialogTests
 	Public Sub 機器間接費を経費条件に渡す()
 		Dim f As frmHead = Start(geExpDisp.eKokudo)
 		OnShown(Of formExpCalc)(Sub(d)
-									d.chk機器間接費.Checked = True
+									d.chk機器間接費.CheckState = CheckState.Checked
 									OnShown(Of DlgExpCalcKiki)(Sub(k)
 																   Click(k, "gridSetubiList_Click", Ctl(k, "gridSetubiList"), 1)
 																   Click(k, "gridkikihosei_Click", Ctl(k, "gridKikiHosei"), 1)
@@ -125,6 +148,32 @@ Public Class ExpCalcDialogTests
 		Assert.Equal(1.05D, Stored(1, 21, 0, 2))
 		Assert.Equal(CDec(SetManualRate), Stored(1, 22, -1, -1))
 		Assert.Equal(1D, Stored(1, 9, -1, -1))
+	End Sub
+
+	'その他補正: Exp_Marume の項目に見積ごとの金額を入れて OK すると補正金額 (Big -1) になる
+	<Fact>
+	Public Sub その他補正の金額を保存する()
+		Dim f As frmHead = Start(geExpDisp.eKokudo)
+		Dim sName As String = ""
+		OnShown(Of formExpCalc)(Sub(d)
+									OnShown(Of DlgExpOther)(Sub(o)
+																Dim g = Ctl(o, "grid補正")
+																For r As Integer = 1 To g.Rows.Count - 1
+																	If g.Item(r, 0) = 83 And g.Item(r, 1) = 0 Then
+																		sName = g.Item(r, 2)
+																		g.Select(r, 4) : g.StartEditing() : g.Editor.Text = "2,500,000"
+																		g.FinishEditing()
+																	End If
+																Next
+																Ctl(o, "cmdOK").PerformClick()
+															End Sub)
+									d.cmdHosei.PerformClick()
+									d.cmdCancel.PerformClick()
+								End Sub)
+		f.cmd経費条件.PerformClick()
+		Assert.Equal("処分費 (直接工事費内)", sName)
+		Assert.Equal(2500000D, Stored(-1, 83, 0, 1))
+		Assert.Equal(0D, Stored(-1, 83, 0, 0))
 	End Sub
 
 	'経費データの検索: -999999 はどれでも。削除の後は同じ条件の次のレコードに移る

@@ -48,10 +48,6 @@ INSERT INTO ExpOption VALUES (1, 17, -1, 1, NULL, 'イメージアップ経費�
 INSERT INTO ExpOption VALUES (1, 18, -1, 1, NULL, '消費税相当額を表示する');
 INSERT INTO ExpOption VALUES (1, 15, 0, 1, '0', NULL);
 INSERT INTO ExpOption VALUES (1, 16, 0, 1000, '0', NULL);
-INSERT INTO ExpOption VALUES (1, 51, 1, 0, NULL, '共通仮設費率');
-INSERT INTO ExpOption VALUES (1, 52, 1, 0, NULL, 'イメージアップ率');
-INSERT INTO ExpOption VALUES (1, 53, 1, 0, NULL, '現場管理費率');
-INSERT INTO ExpOption VALUES (1, 54, 1, 0, NULL, '一般管理費等率');
 INSERT INTO Exp_Ind VALUES (1, '国土交通省');
 -- 道路 (Big 4): 工種 7 は道路除雪 (維持補正を掛ける)、現場管理費に上の帯は無い
 INSERT INTO Expenses VALUES (401, 4, 2, -1, '工種区分', '', NULL, NULL, NULL, NULL, NULL, NULL, NULL);
@@ -96,3 +92,8 @@ INSERT INTO ExpOption VALUES (8, 18, -1, 1, NULL, '消費税相当額を表示�
 INSERT INTO ExpOption VALUES (8, 15, 0, 1, '0', NULL);
 INSERT INTO ExpOption VALUES (8, 16, 0, 1000, '0', NULL);
 INSERT INTO Exp_Ind VALUES (8, '民間');
+INSERT INTO ExpOption VALUES (7, 150, 0, 99, NULL, '直接工事費');
+INSERT INTO ExpOption VALUES (7, 151, 0, 0, NULL, '共通費');
+INSERT INTO ExpOption VALUES (7, 160, 0, 0, NULL, '調整値');
+INSERT INTO ExpOption VALUES (7, 161, 0, 0, NULL, '消費税相当額');
+INSERT INTO Exp_Ind VALUES (7, '公共建築');

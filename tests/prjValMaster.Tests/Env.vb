@@ -15,18 +15,18 @@ Friend Module Env
 
     ' 代価 160 の小分類 10001 に 5 行 (基本形と ⇒ は通常モードで隠れる、特殊代価、パッケージ) と内訳、単価
     Private ReadOnly msRows() As String = {
-        "INSERT INTO Val160 (Code,vName,vStand,vUnit,JPer,Outline,Special,vQuite,Zappi) VALUES ('1602100000100010','コンクリート打設','人力','m3',80,'','',1,'')",
-        "INSERT INTO Val160 (Code,vName,vStand,vUnit,JPer,Outline,Special,vQuite,Zappi) VALUES ('1602100000100020','型枠設置','合板','m2',NULL,'','',1,'10,0,0,0,0,0,0,0,0,0')",
-        "INSERT INTO Val160 (Code,vName,vStand,vUnit,Outline,Special,vQuite) VALUES ('1602100000100030','植栽','高木','本','特殊代価','',2)",
-        "INSERT INTO Val160 (Code,vName,vStand,vUnit,Outline,Special,vQuite) VALUES ('1602100000100040','基本の代価','標準','式','基本形','',1)",
-        "INSERT INTO Val160 (Code,vName,vStand,vUnit,Outline,Special,vQuite) VALUES ('1602100000100050','舗装','A⇒B','m2','','P01',1)",
-        "INSERT INTO Val160s VALUES ('1602100000100010','8101000010',1,0.5,'')",
-        "INSERT INTO Val160s VALUES ('1602100000100010','2000000001',2,1.2,'')",
-        "INSERT INTO Val160s VALUES ('1602100000100020','1602100000100010',1,2,'1')",
-        "INSERT INTO Val160s VALUES ('1602100000100020','2000000002',2,3,'')",
-        "INSERT INTO Val160s VALUES ('1602100000100020','0000000003',3,1,'')",
-        "INSERT INTO Val160s VALUES ('1602100000100030','3000000001',1,10,'')",
-        "INSERT INTO Val160s VALUES ('1602100000100040','2000000001',1,1,'')"}
+        "INSERT INTO Val160 (Code,vName,vStand,vUnit,JPer,Outline,Special,vQuite,Zappi) VALUES ('1602000000100010','コンクリート打設','人力','m3',80,'','',1,'')",
+        "INSERT INTO Val160 (Code,vName,vStand,vUnit,JPer,Outline,Special,vQuite,Zappi) VALUES ('1602000000100020','型枠設置','合板','m2',NULL,'','',1,'10,0,0,0,0,0,0,0,0,0')",
+        "INSERT INTO Val160 (Code,vName,vStand,vUnit,Outline,Special,vQuite) VALUES ('1602000000100030','植栽','高木','本','特殊代価','',2)",
+        "INSERT INTO Val160 (Code,vName,vStand,vUnit,Outline,Special,vQuite) VALUES ('1602000000100040','基本の代価','標準','式','基本形','',1)",
+        "INSERT INTO Val160 (Code,vName,vStand,vUnit,Outline,Special,vQuite) VALUES ('1602000000100050','舗装','A⇒B','m2','','P01',1)",
+        "INSERT INTO Val160s VALUES ('1602000000100010','8101000010',1,0.5,'')",
+        "INSERT INTO Val160s VALUES ('1602000000100010','2000000001',2,1.2,'')",
+        "INSERT INTO Val160s VALUES ('1602000000100020','1602000000100010',1,2,'1')",
+        "INSERT INTO Val160s VALUES ('1602000000100020','2000000002',2,3,'')",
+        "INSERT INTO Val160s VALUES ('1602000000100020','0000000003',3,1,'')",
+        "INSERT INTO Val160s VALUES ('1602000000100030','3000000001',1,10,'')",
+        "INSERT INTO Val160s VALUES ('1602000000100040','2000000001',1,1,'')"}
     Private ReadOnly msPrices() As String = {
         "INSERT INTO Cyvirel (Code,Price1) VALUES ('8101000010',20000)",
         "INSERT INTO Cyvirel (Code,Price1) VALUES ('2000000001',1500)",
@@ -36,7 +36,7 @@ Friend Module Env
     ' テスト用データを作り直して起動する (bStaff: LpStaff を置く、sSecondDir: 2 つ目のデータフォルダ)
     Friend Function Start(Optional ByVal bStaff As Boolean = False, Optional ByVal sSecondDir As String = "") As frmMain
         CloseMain()
-        Messages.Clear() : Answers.Clear() : mActions.Clear()
+        Messages.Clear()
         If mTimer Is Nothing Then mTimer = New Timer With {.Interval = 100}
         mTimer.Start()
         If IO.Directory.Exists(AppDir & "File") Then IO.Directory.Delete(AppDir & "File", True)
@@ -51,7 +51,8 @@ Friend Module Env
         Return f
     End Function
 
-    Friend Sub CloseMain()
+    Friend Sub CloseMain(Optional ByVal bEndTest As Boolean = False)
+        If bEndTest Then mActions.Clear()
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
             If TypeOf f Is frmMain Then
                 If gbNeedSave Then Answers.Enqueue(MsgBoxResult.No)
@@ -92,6 +93,14 @@ Friend Module Env
     ' 画面 T が開いたら action を一度だけ動かす (action の中でモーダルが開いてもタイマーは止まらない)
     Friend Sub OnShown(Of T As Form)(ByVal action As Action(Of T))
         mActions.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) action(DirectCast(f, T))))
+    End Sub
+
+    ' 次に開くフォルダ選択でフォルダを選ぶ
+    Friend Sub PickFolder(ByVal sDir As String)
+        OnShown(Of dlgFileOpen)(Sub(d)
+                                   d.lstDir.SelectedItem = sDir
+                                   d.cmdOK.PerformClick()
+                               End Sub)
     End Sub
 
     ' 編集を入力して確定する (StartEdit, ValidateEdit, AfterEdit が起きる)

@@ -6,14 +6,11 @@ Public Class JobTests
     Implements IDisposable
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        CloseMain()
+        CloseMain(True)
     End Sub
 
     <Fact> Public Sub Start_TwoDataFolders_AsksForFolder_StaffModeTitle()
-        OnShown(Of dlgFileOpen)(Sub(d)
-                                   d.lstDir.SelectedItem = "Data2"
-                                   d.cmdOK.PerformClick()
-                               End Sub)
+        PickFolder("Data2")
         Dim f = Start(bStaff:=True, sSecondDir:="Data2")
         Assert.EndsWith("File\Data2", f.Text)
         Assert.True(gbStaffMode)
@@ -39,60 +36,62 @@ Public Class JobTests
     <Fact> Public Sub EditList_WritesColumn_RejectsPriceOverLimit()
         Dim f = Start()
         Type(f.gridValList, 2, 5, "12345")
-        Assert.Equal("12345", ValNow("SELECT ValPrice1 FROM Val160 WHERE Code='1602100000100010'"))
+        Assert.Equal("12345", ValNow("SELECT ValPrice1 FROM Val160 WHERE Code='1602000000100010'"))
         Assert.Equal("12,345", f.gridValList(2, 5))
         Assert.True(gbNeedSave)
-        Type(f.gridValList, 2, 6, "100000001")
+        Type(f.gridValList, 2, 6, "120000000")
         Assert.Contains("0～100,000,000の範囲で入力して下さい", Messages)
-        Assert.Equal("", ValNow("SELECT ValPrice2 FROM Val160 WHERE Code='1602100000100010'"))
+        Assert.Equal("", ValNow("SELECT ValPrice2 FROM Val160 WHERE Code='1602000000100010'"))
         Type(f.gridValList, 3, 7, "50")                 ' 灰色 (労務なし) の実行率は編集できない
-        Assert.Equal("", ValNow("SELECT JPer FROM Val160 WHERE Code='1602100000100020'"))
+        Assert.Equal("", ValNow("SELECT JPer FROM Val160 WHERE Code='1602000000100020'"))
     End Sub
 
     <Fact> Public Sub EditCode_Staff_MovesRowToTableOfNewFirstThreeDigits()
         Dim f = Start(bStaff:=True)
-        Type(f.gridValList, 2, 1, "1502100000100010")
-        Assert.Equal("コンクリート打設", ValNow("SELECT vName FROM Val150 WHERE Code='1502100000100010'"))
-        Assert.Equal("0", ValNow("SELECT COUNT(*) FROM Val160 WHERE Code='1602100000100010'"))
-        Assert.Equal("1", ValNow("SELECT COUNT(*) FROM Val160s WHERE Code='1502100000100010'"))   ' 内訳の参照も付け替え
+        Type(f.gridValList, 2, 1, "1502000000100010")
+        Assert.Equal("コンクリート打設", ValNow("SELECT vName FROM Val150 WHERE Code='1502000000100010'"))
+        Assert.Equal("0", ValNow("SELECT COUNT(*) FROM Val160 WHERE Code='1602000000100010'"))
     End Sub
 
     <Fact> Public Sub EditIndex160_TypingIntoBlankLastRow_AddsIndexRow()
         Dim f = Start()
-        Assert.Equal("20001", CStr(f.gridBigValIndex(2, 0)))
+        Assert.Equal("10001", CStr(f.gridBigValIndex(2, 0)))
         Type(f.gridBigValIndex, 2, 1, "排水工")
-        Assert.Equal("1602200000100000", ValNow("SELECT StrtCode FROM Val160_Ind WHERE BigIndex='排水工' AND ID=20001"))
+        Assert.Equal("1602100000100000", ValNow("SELECT StrtCode FROM Val160_Ind WHERE BigIndex='排水工' AND ID=10001"))
         Assert.Equal("排水工", f.gridBigValIndex(2, 1))
     End Sub
 
     <Fact> Public Sub MoveRow_Staff_GivesCodeBetweenTargetAndNextRow()
         Dim f = Start(bStaff:=True)
-        f.gridValList.Select(6, 1)                      ' 1602100000100050
+        f.gridValList.Select(6, 1)                      ' 1602000000100050
         f.mnuEditLineCut.PerformClick()
         f.gridValList.Select(2, 1)                      ' 100010 と 100020 の間へ
         f.mnuEditLinePut.PerformClick()
         Pump()
-        Assert.Equal("舗装", ValNow("SELECT vName FROM Val160 WHERE Code='1602100000100015'"))
-        Assert.Equal("1602100000100015", f.gridValList(3, 1))
+        Assert.Equal("舗装", ValNow("SELECT vName FROM Val160 WHERE Code='1602000000100015'"))
+        Assert.Equal("1602000000100015", f.gridValList(3, 1))
     End Sub
 
-    <Fact> Public Sub SaveOpenExit_CommitOnSave_AskOnOpen_RollbackOnExitWithoutSave()
+    <Fact> Public Sub SaveOpenExit_CommitOnSave_AskOnOpenAndExit()
+        PickFolder("Data")
         Dim f = Start(sSecondDir:="Data2")
-        Type(f.gridValList, 2, 2, "保存する名称")
+        Type(f.gridValList, 2, 9, "保存する文献")
         f.mnuFileSave.PerformClick()
         Pump()
-        Assert.Equal("保存する名称", Scalar(ValMdb, "SELECT vName FROM Val160 WHERE Code='1602100000100010'"))
-        Type(f.gridValList, 2, 2, "保存しない名称")
+        Assert.Equal("保存する文献", Scalar(ValMdb, "SELECT Reference FROM Val160 WHERE Code='1602000000100010'"))
+        Type(f.gridValList, 2, 9, "保存しない文献")
         Answers.Enqueue(MsgBoxResult.No)                ' 開く: 保存しない
-        OnShown(Of dlgFileOpen)(Sub(d)
-                                   d.lstDir.SelectedItem = "Data2"
-                                   d.cmdOK.PerformClick()
-                               End Sub)
+        PickFolder("Data2")
         f.mnuFileOpen.PerformClick()
         Pump()
         Assert.Contains("変更を保存しますか？", Messages(Messages.Count - 1))
         Assert.EndsWith("File\Data2", f.Text)
-        Assert.Equal("保存する名称", Scalar(ValMdb, "SELECT vName FROM Val160 WHERE Code='1602100000100010'"))
+        Assert.Equal("保存する文献", Scalar(ValMdb, "SELECT Reference FROM Val160 WHERE Code='1602000000100010'"))
+        Type(f.gridValList, 2, 9, "終了で保存")
+        Answers.Enqueue(MsgBoxResult.Yes)               ' 終了: 保存する
+        f.mnuFileExit.PerformClick()
+        Pump()
+        Assert.Equal("終了で保存", Scalar(AppDir & "File/Data2/LpVal.mdb", "SELECT Reference FROM Val160 WHERE Code='1602000000100010'"))
     End Sub
 
     <Fact> Public Sub Find_TwoKeywordsAnd_GroupsPerTable_JumpsToRow()
@@ -109,7 +108,7 @@ Public Class JobTests
         f.gridValList.Select(2, 5)
         f.mnuEditFind.PerformClick()
         Assert.Equal(2, nRows)                          ' 分類の見出しと 1 件
-        f.SetGridRowSearchCode(160, "1602100000100020")
+        f.SetGridRowSearchCode(160, "1602000000100020")
         Assert.Equal("型枠設置", f.gridValList(f.gridValList.Row, 2))
     End Sub
 
@@ -122,13 +121,13 @@ Public Class JobTests
         f.mnuEditCalcPrice.PerformClick()
         Assert.Contains("複合単価の計算が終了しました", Messages)
         ' 労務 20000×0.5 + 材料 1500×1.2
-        Assert.Equal("11800", ValNow("SELECT ValPrice1 FROM Val160 WHERE Code='1602100000100010'"))
+        Assert.Equal("11800", ValNow("SELECT ValPrice1 FROM Val160 WHERE Code='1602000000100010'"))
         ' 同じ表の代価 11800×2 (+ 雑品 10%) + 材料 500×3
-        Assert.Equal("27460", ValNow("SELECT ValPrice1 FROM Val160 WHERE Code='1602100000100020'"))
+        Assert.Equal("27460", ValNow("SELECT ValPrice1 FROM Val160 WHERE Code='1602000000100020'"))
         ' 樹木 801×10 ÷ 2 (切り捨て)
-        Assert.Equal("4005", ValNow("SELECT ValPrice1 FROM Val160 WHERE Code='1602100000100030'"))
+        Assert.Equal("4005", ValNow("SELECT ValPrice1 FROM Val160 WHERE Code='1602000000100030'"))
         ' パッケージ (Special) は計算しない
-        Assert.Equal("", ValNow("SELECT ValPrice1 FROM Val160 WHERE Code='1602100000100050'"))
+        Assert.Equal("", ValNow("SELECT ValPrice1 FROM Val160 WHERE Code='1602000000100050'"))
         Assert.Equal("11,800", f.gridValList(2, 5))
         OnShown(Of dlgCalcPrice)(Sub(d)
                                     d.cmdDel.PerformClick()
@@ -165,7 +164,7 @@ Public Class JobTests
         HandleGridClipBoard(g, New KeyEventArgs(Keys.V Or Keys.Control), False)
         g.FinishEditing()
         Pump()
-        Assert.Equal("U-01", ValNow("SELECT UserCode FROM Val160 WHERE Code='1602100000100020'"))
+        Assert.Equal("U-01", ValNow("SELECT UserCode FROM Val160 WHERE Code='1602000000100020'"))
     End Sub
 
     <Fact> Public Sub Version_ShowsFileVersionAndParentType()

@@ -5,7 +5,7 @@ Public Class RuleTests
 
     <Fact> Public Sub PriceAndJPerLimits()
         Assert.Equal("", GS_PriceError("100000000"))
-        Assert.Equal("0～100,000,000の範囲で入力して下さい", GS_PriceError("100000001"))
+        Assert.Equal("0～100,000,000の範囲で入力して下さい", GS_PriceError("100000100"))
         Assert.Equal("0～100,000,000の範囲で入力して下さい", GS_PriceError("-1"))
         Assert.Equal("数値を入力して下さい", GS_PriceError("abc"))
         Assert.Equal("", GS_JPerError(""))

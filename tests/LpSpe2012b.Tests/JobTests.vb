@@ -1,0 +1,172 @@
+Option Strict Off
+Imports C1.Win.C1FlexGrid
+
+''' <summary>
+''' 一つの仕事に一つのテスト: 施工パッケージ型 (formPackageSpe)、単価の組込 (formIntoCyvirel)、特殊代価 (clsSpecialB)。
+''' </summary>
+<Collection("UI")>
+Public Class JobTests
+    Private Const TEMPLATE As String = "95000000000000001"
+
+    Private Function Package(ByVal action As Action(Of formPackageSpe), Optional ByVal sSpe As String = "P1001") As String
+        OnShown(Of formPackageSpe)(action)
+        Return New formPackageSpe().ShowForm(Nothing, sSpe, TEMPLATE)
+    End Function
+
+    Private Function ValStand(ByVal sCode As String) As String
+        Return Scalar(ValMdb, "SELECT vStand FROM Val950 WHERE Code='" & sCode & "'")
+    End Function
+
+    <Fact>
+    Public Sub Package_OK_WritesValAndHistory_AndTheSameAnswersReuseTheCode()
+        Start()
+        Dim sCode As String = Package(Sub(f) Ctl(Of Button)(f, "cmdOK").PerformClick())
+        Assert.Equal(120, sCode.Length)
+        Assert.Equal(TEMPLATE & "00101" & "31000000100010", sCode.Substring(0, 36))
+        Assert.Equal("高木 H3.0m 支柱有り 二脚鳥居型 L=4.0m 0%", ValStand(sCode))
+        Assert.Equal("12000", Scalar(ValMdb, "SELECT PackageStandardPrice FROM Val950 WHERE Code='" & sCode & "'"))
+        Assert.Equal("0000000101,0000000102,0000000103,0000000104,0000000200,3100000010001",
+                     Scalar(ValMdb, "SELECT group_concat(Code) FROM (SELECT Code FROM Val950s WHERE ValCode='" & sCode & "' ORDER BY ID)"))
+        Assert.Equal(sCode, Package(Sub(f) Ctl(Of Button)(f, "cmdOK").PerformClick()))
+        Assert.Equal("1", Scalar(ValMdb, "SELECT COUNT(*) FROM SpeHistory"))
+    End Sub
+
+    <Fact>
+    Public Sub Package_CancelAndCloseBox_ReturnMinus2_AndWriteNothing()
+        Start()
+        Assert.Equal("-2", Package(Sub(f) Ctl(Of Button)(f, "cmdCancel").PerformClick()))
+        Assert.Equal("-2", Package(Sub(f) f.Close()))
+        Assert.Equal("2", Scalar(ValMdb, "SELECT COUNT(*) FROM Val950"))
+    End Sub
+
+    <Fact>
+    Public Sub Package_OptionNashi_DisablesThePriceGrid_AndPicksItsRow()
+        Start()
+        Dim bGridEnabled As Boolean = True
+        Dim sCode As String = Package(Sub(f)
+                                          f.Controls.OfType(Of userOptionBox)().First().ListIndex = 1
+                                          bGridEnabled = f.Controls.OfType(Of C1FlexGrid)().First().Enabled
+                                          Ctl(Of Button)(f, "cmdOK").PerformClick()
+                                      End Sub)
+        Assert.False(bGridEnabled)
+        Assert.Equal(TEMPLATE & "00102" & New String("0"c, 14), sCode.Substring(0, 36))
+        Assert.Equal("高木 H3.0m 支柱無し 0%", ValStand(sCode))
+        Assert.Equal("9000", Scalar(ValMdb, "SELECT PackageStandardPrice FROM Val950 WHERE Code='" & sCode & "'"))
+    End Sub
+
+    <Fact>
+    Public Sub Package_InputBox_AppliesItsFormulasToThePriceRow()
+        Start()
+        Dim sCode As String = Package(Sub(f)
+                                          f.Controls.OfType(Of TextBox)().First().Text = "10.55"
+                                          Ctl(Of Button)(f, "cmdOK").PerformClick()
+                                      End Sub)
+        Dim dr As DataRow = Spe.UsedCyvirel.Rows(0)
+        Assert.Equal("3100000010001", dr("Code"))
+        Assert.Equal("二脚鳥居型 L=4.0m 割増10.5％", dr("cStand"))
+        Assert.Equal(2763D, dr("UsedPrice1"))
+        Assert.Equal("00000000105000", sCode.Substring(36, 14))
+    End Sub
+
+    <Fact>
+    Public Sub Package_GridEdit_RefusesAPriceWithThreeDecimals()
+        Start()
+        Dim sPrice As String = "", nEdit As Integer
+        Package(Sub(f)
+                    Dim g As C1FlexGrid = f.Controls.OfType(Of C1FlexGrid)().First()
+                    Type(g, 1, 6, "2600.125")
+                    sPrice = g(1, "PRICE")
+                    Type(g, 1, 6, "2600.5")
+                    nEdit = g(1, "EDIT")
+                    Ctl(Of Button)(f, "cmdCancel").PerformClick()
+                End Sub)
+        Assert.Equal({"小数点以下は２桁までで入力して下さい。"}, Messages.ToArray())
+        Assert.Equal("2,500", sPrice)
+        Assert.Equal(1, nEdit)
+    End Sub
+
+    <Fact>
+    Public Sub Picker_OK_ReturnsTheRowOfThePassedCode()
+        Start()
+        OnShown(Of formIntoCyvirel)(Sub(f) Ctl(Of Button)(f, "cmdOK").PerformClick())
+        Assert.Equal(Join({"3100000020", "丸太支柱", "八ッ掛 L=4.0m", "組", "3,200"}, vbTab),
+                     New formIntoCyvirel().GS_CyvirelDetail("3100000020", ""))
+    End Sub
+
+    <Fact>
+    Public Sub Picker_OtherUnit_IsRefusedAndTheDialogStays()
+        Start()
+        Dim bStays As Boolean
+        OnShown(Of formIntoCyvirel)(Sub(f)
+                                        Ctl(Of Button)(f, "cmdOK").PerformClick()
+                                        bStays = f.Visible
+                                        Ctl(Of Button)(f, "cmdCancel").PerformClick()
+                                    End Sub)
+        Assert.Equal("", New formIntoCyvirel().GS_CyvirelDetail("3100000020", "本"))
+        Assert.True(bStays)
+        Assert.Equal({"単位が「本」以外のものは組み込めません。"}, Messages.ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub Picker_Search_AndCombinesTerms_SavesHistory_AndReturnsTheKenPrice()
+        Start()
+        Dim sHelp As String = ""
+        OnShown(Of formIntoCyvirel)(Sub(f)
+                                        Dim tab As TabControl = Field(f, "tabPage")
+                                        tab.SelectedIndex = 1
+                                        Ctl(Of ComboBox)(f, "cboFind0").Text = "竹"
+                                        Ctl(Of ComboBox)(f, "cboCase").SelectedIndex = 1
+                                        Ctl(Of ComboBox)(f, "cboFind1").Text = "県"
+                                        Ctl(Of Button)(f, "cmdFind0").PerformClick()
+                                        sHelp = Ctl(Of Label)(f, "lblHelp").Text
+                                        Dim g As C1FlexGrid = Field(f, "gridFind")
+                                        g.Row = g.Rows.Count - 1
+                                        Ctl(Of Button)(f, "cmdOK").PerformClick()
+                                    End Sub)
+        Assert.Equal(Join({"31000000300001", "竹支柱", "布掛 (県単価)", "m", "760"}, vbTab),
+                     New formIntoCyvirel().GS_CyvirelDetail("3100000010", ""))
+        Assert.Equal("検索結果: 1 件", sHelp)
+        Assert.Equal("竹", Scalar(WorkMdb, "SELECT LclStr1 FROM _Public WHERE ID=851"))
+        Assert.Equal("県", Scalar(WorkMdb, "SELECT LclStr1 FROM _Public WHERE ID=901"))
+    End Sub
+
+    <Fact>
+    Public Sub Picker_MadeTab_ListsTheUsedPricesForStaff()
+        Start(True)
+        Spe.UsedCyvirel.Rows.Add("3100000010001", "丸太支柱", "特注", "組", 2600)
+        Spe.UsedCyvirel.Rows.Add("8100000010", "造園工", "", "人", 21500)
+        Dim nRows As Integer
+        OnShown(Of formIntoCyvirel)(Sub(f)
+                                        Dim tab As TabControl = Field(f, "tabPage")
+                                        tab.SelectedIndex = 1
+                                        nRows = CType(Field(f, "gridMade"), C1FlexGrid).Rows.Count
+                                        Ctl(Of Button)(f, "cmdOK").PerformClick()
+                                    End Sub)
+        Assert.Equal(Join({"8100000010", "造園工", "", "人", "21,500"}, vbTab),
+                     New formIntoCyvirel().GS_CyvirelDetail("3100000010001", ""))
+        Assert.Equal(3, nRows)
+    End Sub
+
+    <Fact>
+    Public Sub Spe_ShownAndHidden_MakeTheValueCodeFromPlanttable()
+        Start()
+        Spe.AutoCalcCondition = "運搬割増"
+        Const NEWCODE As String = "95010000015000000000000000000000006"
+        Assert.Equal(NEWCODE, Spe.ShowSpe("90410", "950100000150", "", "", Nothing, False, True))
+        Spe.DelSpe()
+        OnShown(Of formSpe)(Sub(f) f.AcceptButton.PerformClick())
+        Assert.Equal(NEWCODE, Spe.ShowSpe("90410", "950100000150", "", "", Nothing, True, True))
+        Assert.Equal("7", Scalar(ValMdb, "SELECT COUNT(*) FROM Val950s WHERE ValCode='" & NEWCODE & "'"))
+    End Sub
+
+    <Fact>
+    Public Sub SpeError_ReportsAndWritesLpSpeErrIni()
+        Start()
+        Dim sIni As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(clsSpecialB).Assembly.Location), "LpSpeErr.ini")
+        If IO.File.Exists(sIni) Then IO.File.Delete(sIni)
+        Assert.Equal("", Spe.MakePlantValData("999000000150", "90410", ""))
+        Assert.Single(Messages)
+        Assert.Contains("Val999", IO.File.ReadAllText(sIni))
+        Assert.Contains("clsSpecialB.MakePlantValData(999000000150,90410)", Messages(0))
+    End Sub
+End Class
