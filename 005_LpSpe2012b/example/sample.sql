@@ -29,7 +29,7 @@ INSERT INTO Special_Package (SpecialCode, DataOrder, J1, J2, J3, J4, J5, J6) VAL
  (1001, 11, '', '', '', 'CRILIST:3100000030', 'TARGETCODE:100001', ''),
  (1001, 12, '', '', '', 'CRILIST:NEWCODE;手入力支柱;特注;組;1500', 'PRICEFORMULA:$PRICE 100 $ANSWER + * 100 / 0 ROUND', ''),
  (1001, 13, '', '', '', 'CRIROWS:8', 'STANDFORMULA:$STAND $SPACE割増 & $ANSWER & ％ &', ''),
- (1001, 14, '', '', '', 'CRISHOWCHECKADD', 'INPUTNUMROUND:1', ''),
+ (1001, 14, '', '', '', '', 'INPUTNUMROUND:1', ''),
  (1001, 15, '', '', '', 'TARGETCODE:100001', '', '');
 INSERT INTO Special_Package (SpecialCode, DataOrder, J1, J2, J3, J4, J5, J6, StandardPrice, KPER, RPER, ZPER, SPER, APER, SCODE, ACODE) VALUES
  (1001, 101, '高木', 'H3.0m', '有り', '', '0', '高木 H3.0m 支柱あり', 12000, 1, 0.5, 0.2, 1, 1, 'S00001', '100001'),
@@ -37,10 +37,11 @@ INSERT INTO Special_Package (SpecialCode, DataOrder, J1, J2, J3, J4, J5, J6, Sta
  (1001, 103, '高木', 'H4.0m', '有り', '', '0', '高木 H4.0m 支柱あり', 15000, 1, 0.6, 0.2, 1, 1, 'S00001', '100001'),
  (1001, 104, '中木', 'H2.0m', '無し', '-', '0', '中木 H2.0m', 5000, 1, 0.3, 0.1, 1, 0, 'S00001', '100001'),
  (1001, 105, '低木', 'H0.5m', '無し', '-', '0', '低木 H0.5m', 800, 1, 0.1, 0, 1, 0, 'S00001', '100001');
--- 1002 (P1002): 誤りを一つ含む (単価コードに区切り文字が二つ: 読込みで知らせて飛ばす)
+-- 1002 (P1002): 計上するのチェック付き。誤りを一つ含む (単価コードに区切り文字が二つ: 読込みで知らせて飛ばす)
 INSERT INTO Special_Package (SpecialCode, DataOrder, J1, J2) VALUES
  (1002, 0, '竹支柱', '1m'), (1002, 1, '種類', '単価'), (1002, 2, 'COMBO', 'CYVIREL'),
- (1002, 10, '', 'CRILIST:3100000030-3100000031-3100000032'), (1002, 11, '', 'CRILIST:3100000030');
+ (1002, 10, '', 'CRILIST:3100000030-3100000031-3100000032'), (1002, 11, '', 'CRILIST:3100000030'),
+ (1002, 12, '', 'CRISHOWCHECKADD');
 INSERT INTO Special_Package (SpecialCode, DataOrder, J1, J2, StandardPrice, KPER, SPER, SCODE) VALUES
  (1002, 101, '布掛', '', 800, 1, 1, 'S00001');
 -- 施工パッケージ型の元の代価と、特殊代価 90410 (枯木撤去) の元の代価 (7-12 桁目 = 規模 1.50)

@@ -129,9 +129,10 @@ Namespace C1.C1Preview
             End Set
         End Property
 
+        ''' <summary>数を超える番号は表に加えない (読むだけ)</summary>
         Default Public ReadOnly Property Item(ByVal index As Integer) As TableRow
             Get
-                If index >= mItems.Count Then Count = index + 1
+                If index >= mItems.Count Then Return New TableRow
                 Return mItems(index)
             End Get
         End Property
@@ -152,9 +153,10 @@ Namespace C1.C1Preview
             End Set
         End Property
 
+        ''' <summary>数を超える番号は表に加えない (読むだけ)</summary>
         Default Public ReadOnly Property Item(ByVal index As Integer) As TableCol
             Get
-                If index >= mItems.Count Then Count = index + 1
+                If index >= mItems.Count Then Return New TableCol
                 Return mItems(index)
             End Get
         End Property

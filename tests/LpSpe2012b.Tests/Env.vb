@@ -1,5 +1,4 @@
 Option Strict Off
-Imports System.Reflection
 
 ''' <summary>
 ''' テストの補助: データ (Template を File\ にコピーし、例の sample.sql を入れる)、clsSpecialB を例と同じに作る、
@@ -34,6 +33,8 @@ Friend Module Env
         Spe.UsedCyvirel = dt
         Spe.Sep = vbTab
         Spe.StaffMode = bStaff
+        If mTimer Is Nothing Then mTimer = New Timer With {.Interval = 100}
+        mTimer.Start()
         Return Spe
     End Function
 
@@ -45,19 +46,19 @@ Friend Module Env
 
     ' 画面 T が見えたら action を一度だけ動かす
     Friend Sub OnShown(Of T As Form)(ByVal action As Action(Of T))
-        mActions.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) action(DirectCast(f, T))))
-        If mTimer Is Nothing Then mTimer = New Timer With {.Interval = 100}
-        mTimer.Start()
+        mActions.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f)
+                                                                                 Try
+                                                                                     action(DirectCast(f, T))
+                                                                                 Catch ex As Exception
+                                                                                     Messages.Add(ex.ToString())
+                                                                                     f.Close()
+                                                                                 End Try
+                                                                             End Sub))
     End Sub
 
     ' 画面の中の名前 (Name) の部品
     Friend Function Ctl(Of T As Control)(ByVal parent As Control, ByVal sName As String) As T
         Return DirectCast(parent.Controls.Find(sName, True)(0), T)
-    End Function
-
-    ' 画面のフィールド (デザイナの部品など)
-    Friend Function Field(ByVal obj As Object, ByVal sName As String) As Object
-        Return obj.GetType().GetField(sName, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(obj)
     End Function
 
     ' グリッドのセルに入力して確定する (BeforeEdit, ValidateEdit, AfterEdit が起きる)
@@ -79,7 +80,7 @@ Friend Module Env
     Private Sub mTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mTimer.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
             If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
-                Messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                Messages.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
                 f.DialogResult = DialogResult.OK
                 Exit Sub
             End If

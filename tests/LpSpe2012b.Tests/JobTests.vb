@@ -55,6 +55,18 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub Package_UncheckedKeijou_WritesTheNotNeededCode_AfterReportingTheBadListCode()
+        Start()
+        Dim sCode As String = Package(Sub(f)
+                                          f.Controls.OfType(Of CheckBox)().First().Checked = False
+                                          Ctl(Of Button)(f, "cmdOK").PerformClick()
+                                      End Sub, "P1002")
+        Assert.Equal({"単価コードの区切り文字が複数あります。"}, Messages.ToArray())
+        Assert.Equal(TEMPLATE & "00101" & "00000001050000", sCode.Substring(0, 36))
+        Assert.Equal("布掛 単価不要", ValStand(sCode))
+    End Sub
+
+    <Fact>
     Public Sub Package_InputBox_AppliesItsFormulasToThePriceRow()
         Start()
         Dim sCode As String = Package(Sub(f)
@@ -112,14 +124,14 @@ Public Class JobTests
         Start()
         Dim sHelp As String = ""
         OnShown(Of formIntoCyvirel)(Sub(f)
-                                        Dim tab As TabControl = Field(f, "tabPage")
+                                        Dim tab As TabControl = Ctl(Of TabControl)(f, "tabPage")
                                         tab.SelectedIndex = 1
                                         Ctl(Of ComboBox)(f, "cboFind0").Text = "竹"
                                         Ctl(Of ComboBox)(f, "cboCase").SelectedIndex = 1
                                         Ctl(Of ComboBox)(f, "cboFind1").Text = "県"
                                         Ctl(Of Button)(f, "cmdFind0").PerformClick()
                                         sHelp = Ctl(Of Label)(f, "lblHelp").Text
-                                        Dim g As C1FlexGrid = Field(f, "gridFind")
+                                        Dim g As C1FlexGrid = Ctl(Of C1FlexGrid)(f, "gridFind")
                                         g.Row = g.Rows.Count - 1
                                         Ctl(Of Button)(f, "cmdOK").PerformClick()
                                     End Sub)
@@ -137,9 +149,9 @@ Public Class JobTests
         Spe.UsedCyvirel.Rows.Add("8100000010", "造園工", "", "人", 21500)
         Dim nRows As Integer
         OnShown(Of formIntoCyvirel)(Sub(f)
-                                        Dim tab As TabControl = Field(f, "tabPage")
+                                        Dim tab As TabControl = Ctl(Of TabControl)(f, "tabPage")
                                         tab.SelectedIndex = 1
-                                        nRows = CType(Field(f, "gridMade"), C1FlexGrid).Rows.Count
+                                        nRows = Ctl(Of C1FlexGrid)(f, "gridMade").Rows.Count
                                         Ctl(Of Button)(f, "cmdOK").PerformClick()
                                     End Sub)
         Assert.Equal(Join({"8100000010", "造園工", "", "人", "21,500"}, vbTab),

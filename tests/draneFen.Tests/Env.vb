@@ -15,14 +15,6 @@ Friend Module Env
     Private ReadOnly mActions As New List(Of KeyValuePair(Of Type, Action(Of Form)))
     Private WithEvents mTimer As Timer
     Private mfrmMain As frmMain
-    Private mbStarted As Boolean
-
-    ' 初回だけデータを作る。mdlMain に初めて触れた時に frmTop が作られてプログラムが起動する (frmMain の Load → Main)
-    ' ので、テストのクラスの New から mdlMain に触れる前に呼ぶ
-    Friend Sub Prepare()
-        If Not mbStarted Then MakeData()
-    End Sub
-
     ' 各種類に数行ずつ: 資材・機械、労務、エクステリア、ユーザー設定 (目次と単価)、樹木、規格樹木、県単価、施工パッケージ
     Private ReadOnly msRows() As String = {
         "INSERT INTO Cyvirel_Ind VALUES  (10001,'1000000000','1001000000','資材','鋼材','鉄筋'),  (10002,'1001000000','1002000000','','','形鋼'),  (10101,'1010000000','1011000000','','木材','製材'),  (20001,'8100000000','8101000000','労務','普通作業員','一般'),  (30001,'9950000000','9951000000','エクステリア','門扉','アルミ'),  (40001,'9890000000','9890001000','ユーザー大','ユーザー中','ユーザー小')",
@@ -33,15 +25,27 @@ Friend Module Env
         "INSERT INTO WoodySub VALUES  ('13000000000',0,'規格樹木A','','','2012/04/01'),  ('13000000001',200,'規格樹木A','H2.0','本','2012/04/01'),  ('13000000002',300,'規格樹木A','H3.0','本','2012/04/01')",
         "INSERT INTO Cyvirel_Base_Ind VALUES  (1,0,'東京都','',NULL,NULL,NULL,NULL,NULL,NULL,NULL,NULL,NULL,NULL,''),  (1,1,'資材','生コン','東京','多摩',NULL,NULL,NULL,NULL,NULL,NULL,NULL,NULL,'tokyo.html')",
         "INSERT INTO Cyvirel_Base VALUES  ('12345678901234',1,1,0,1,'生コンクリート','18-8-25','m3',12000,11500,0,0,0,0,0,0,0,0,'T01')",
-        "INSERT INTO Cyvirel_PackageStand VALUES ('10001','パッケージA','標準','m2',1000,1100,1200)"}
+        "INSERT INTO Cyvirel_PackageStand (PStandCode,pName,pStand,pUnit,Price,PriceKen,PriceKei) VALUES ('10001','パッケージA','標準','m2',1000,1100,1200)"}
 
-    ' テスト用データを作り直して、プログラムを起動する (起動済みなら開き直す)
-    Friend Function Start() As frmMain
-        Messages.Clear() : Answers.Clear() : mActions.Clear()
-        If Not mbStarted Then
-            mbStarted = True
+    Private mbJustStarted As Boolean
+
+    ' 初回だけデータを作って起動する (frmMain の Load → Main)。mdlMain に初めて触れた時に frmTop が作られるので、
+    ' mdlMain に触れる前 (テストのクラスの New) に呼ぶ
+    Friend Sub Prepare()
+        If mfrmMain Is Nothing Then
+            MakeData()
             mfrmMain = Global.draneFen.My.MyProject.Forms.frmMain
             mfrmMain.Show()
+            mbJustStarted = True
+            Pump()
+        End If
+    End Sub
+
+    ' テスト用データを作り直して開き直す (開く と同じ手順。起動したばかりならそのまま)
+    Friend Function Start() As frmMain
+        Messages.Clear() : Answers.Clear() : mActions.Clear()
+        If mbJustStarted Then
+            mbJustStarted = False
         Else
             gclsDbCyvirel.Rollback()
             G_MdbOpenClose(False)
@@ -55,6 +59,16 @@ Friend Module Env
         Pump()
         Return mfrmMain
     End Function
+
+    ' データを変えずに開き直す (別の接続で書いたデータを読ませる)
+    Friend Sub Start_KeepData()
+        gclsDbCyvirel.Rollback()
+        G_MdbOpenClose(False)
+        G_MdbOpenClose(True)
+        gclsDbCyvirel.BeginTrans()
+        frmTop.RefreshAll()
+        Pump()
+    End Sub
 
     Private Sub MakeData()
         If IO.Directory.Exists(AppDir & "File") Then IO.Directory.Delete(AppDir & "File", True)
@@ -135,5 +149,38 @@ Friend Module Env
                 End If
             Next
         Next
+    End Sub
+End Module
+
+Friend Module Ui
+    Friend ReadOnly Property frmMain_ As frmMain
+        Get
+            Return Global.draneFen.My.MyProject.Forms.frmMain
+        End Get
+    End Property
+
+    ' Private の手続きを呼ぶ (利用者の操作の入口のハンドラ)
+    Friend Sub CallPrivate(ByVal o As Object, ByVal sName As String, ByVal ParamArray args() As Object)
+        o.GetType().GetMethod(sName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(o, args)
+    End Sub
+
+    ' 画面の中の名前のコントロール (Private の部品もテストから使う)
+    Friend Function Ctl(Of T As Control)(ByVal f As Control, ByVal sName As String) As T
+        Return DirectCast(f.Controls.Find(sName, True)(0), T)
+    End Function
+
+    ' マウスをグリッドの行 r、列 c の上に置く (MouseRow / MouseCol を使う操作の前に)
+    Friend Sub MouseAt(ByVal g As C1.Win.C1FlexGrid.C1FlexGrid, ByVal r As Integer, ByVal c As Integer)
+        For x As Integer = 0 To g.Width Step 4
+            For y As Integer = 0 To g.Height Step 2
+                Raise(g, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, x, y, 0))
+                If g.MouseRow = r AndAlso g.MouseCol = c Then Exit Sub
+            Next
+        Next
+    End Sub
+
+    ' コントロールの On... を呼んで、利用者の操作と同じイベントを起こす (例: "OnDoubleClick")
+    Friend Sub Raise(ByVal c As Control, ByVal sOn As String, ByVal e As EventArgs)
+        c.GetType().GetMethod(sOn, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {e.GetType()}, Nothing).Invoke(c, New Object() {e})
     End Sub
 End Module

@@ -10,9 +10,143 @@ Public Class JobTests
 
     <Fact> Public Sub Start_OpensDatabases_ShowsUserIndexes()
         Dim f = Start()
-        Assert.EndsWith("File\Data", f.Text)
+        Assert.StartsWith("単価管理2012", f.Text)
+        Assert.Equal("Data", gsMdbDir)
+        Assert.Equal(genmOyaType.geMit, geOyaType)
+        Assert.Equal(2012S, gnOyaYear)
         Assert.Equal(genmKind.geKindUsr, geKind)
+        Assert.True(gbHaveExterior)
         Assert.Equal("ユーザー大", frmTop.vsgGroup1(frmTop.vsgGroup1.Rows.Fixed, 1))
+        Assert.Equal("ユーザー単価A", frmTop.vsgList(1, "cName"))
+    End Sub
+
+    <Theory>
+    <InlineData(2, "労務", "普通作業員")>
+    <InlineData(3, "資材", "異形棒鋼")>
+    <InlineData(4, "エクステリア", "アルミ門扉")>
+    <InlineData(5, "高木", "ケヤキ")>
+    <InlineData(6, "規格樹木A", "規格樹木A")>
+    <InlineData(8, "東京都", "生コンクリート")>
+    <InlineData(9, "", "パッケージA")>
+    Public Sub Kinds_DrillDownToList(ByVal nRow As Integer, ByVal sBig As String, ByVal sName As String)
+        Start()
+        Kind(nRow)
+        If sBig <> "" Then Assert.Equal(sBig, frmTop.vsgGroup1(1, 1))
+        Assert.Equal(sName, frmTop.vsgList(1, "cName"))
+        ' 最後の行は入力用の空の行
+        Assert.Equal("", frmTop.vsgList(frmTop.vsgList.Rows.Count - 1, "cName") & "")
+    End Sub
+
+    <Fact> Public Sub Drill_MiddleAndSmall_LoadTheirRange_Filter_HidesStandardRows()
+        Start()
+        Kind(3)
+        With frmTop
+            Assert.Equal(3, .vsgList.Rows.Count - 2)             ' 鉄筋: 10, 11, 12 桁の 3 行
+            .vsgGroup3.Row = 2                                  ' 形鋼
+            Pump(100)
+            Assert.Equal("H形鋼", .vsgList(1, "cName"))
+            .vsgGroup2.Row = 2                                  ' 木材 → 製材
+            Pump(100)
+            Assert.Equal("製材", .vsgGroup3(1, 3))
+            Assert.Equal("杉板", .vsgList(1, "cName"))
+            .vsgGroup2.Row = 1
+            Pump(100)
+            .chkFilter0Stan.CheckState = CheckState.Unchecked                     ' 基準単価 (10 桁) を隠す
+            Assert.False(.vsgList.Rows(1).Visible)
+            Assert.True(.vsgList.Rows(2).Visible)
+            .chkFilter0Stan.CheckState = CheckState.Checked
+            Assert.True(.vsgList.Rows(1).Visible)
+        End With
+    End Sub
+
+    <Fact> Public Sub UserIndex_Add_Edit_Delete()
+        Start()
+        Kind(7)
+        With frmTop
+            ._cmdIndexAdd_3.PerformClick()                      ' 小目次の追加
+            Pump()
+            Assert.Equal("2", Now("SELECT COUNT(*) FROM Cyvirel_Ind WHERE [ID] BETWEEN 40001 AND 40099"))
+            Assert.Equal("9890001000", Now("SELECT StrtCode FROM Cyvirel_Ind WHERE [ID]=40002"))
+            ' 編集: 32 バイトを超える名前は断られ、正しい名前は保存される
+            Type(.vsgGroup3, 2, 3, New String("あ"c, 17))
+            Assert.Contains("入力した文字が長すぎます。", Messages)
+            Type(.vsgGroup3, 2, 3, "新しい小目次")
+            Assert.Equal("新しい小目次", Now("SELECT SmlIndex FROM Cyvirel_Ind WHERE [ID]=40002"))
+            Assert.True(gbNeedSave)
+            ' 削除 (確認に はい)
+            .vsgGroup3.Row = 2
+            For i As Integer = 1 To 3 : Answers.Enqueue(MsgBoxResult.Yes) : Next
+            StartTimer()
+            ._cmdIndexDelete_3.PerformClick()
+            Pump()
+            Assert.Equal("1", Now("SELECT COUNT(*) FROM Cyvirel_Ind WHERE [ID] BETWEEN 40001 AND 40099"))
+        End With
+    End Sub
+
+    <Fact> Public Sub Find_Keyword_ListsRows_DoubleClickJumps()
+        Start()
+        OnShown(Of dlgFind)(Sub(d)
+                                Ctl(Of ComboBox)(d, "cbo0").Text = "ケヤキ"
+                                Ctl(Of Button)(d, "cmdFind").PerformClick()
+                                Dim g = Ctl(Of C1FlexGrid)(d, "vsg")
+                                Assert.True(g.Rows.Count > 2)
+                                Dim r = g.FindRow("12010000002", 1, 1, False, True, False)
+                                g.Row = r
+                                MouseAt(g, r, 2)
+                                Raise(g, "OnDoubleClick", EventArgs.Empty)
+                                d.Close()
+                            End Sub)
+        frmMain_.mnuEditFind.PerformClick()
+        Assert.Equal(genmKind.geKindWod, geKind)
+        Assert.Equal("12010000002", frmTop.vsgList(frmTop.vsgList.Row, "Code"))
+    End Sub
+
+    <Fact> Public Sub Gomi_DeleteToBin_Restore()
+        Start()
+        Kind(3)
+        frmTop.vsgList.Row = 3                                 ' 12 桁 (ユーザー) の行
+        frmTop.G_LineDel(1, True)
+        Assert.Equal("", Now("SELECT Code FROM Cyvirel WHERE Code='100000000312'"))
+        Assert.Equal("D16 自社", Scalar(BoxMdb, "SELECT bStand FROM Cyvirel WHERE Code='100000000312'"))
+        OnShown(Of dlgGomi)(Sub(d)
+                                Dim g = Ctl(Of C1FlexGrid)(d, "vsg")
+                                g.Row = g.FindRow("100000000312", 1, 1, False, True, False)
+                                Ctl(Of Button)(d, "cmdUndo").PerformClick()
+                                d.Close()
+                            End Sub)
+        Kind(10)
+        Assert.Equal("D16 自社", Now("SELECT cStand FROM Cyvirel WHERE Code='100000000312'"))
+        Assert.Equal("", Scalar(BoxMdb, "SELECT Code FROM Cyvirel WHERE Code='100000000312'"))
+    End Sub
+
+    <Fact> Public Sub PriceName_Edit_SavedWithSave()
+        Start()
+        OnShown(Of dlgPriceName)(Sub(d)
+                                     Type(Ctl(Of C1FlexGrid)(d, "vsg"), 1, 1, "東京")
+                                     Ctl(Of Button)(d, "cmdOK").PerformClick()
+                                 End Sub)
+        frmMain_.mnuEditPriceName.PerformClick()
+        Assert.Equal("東京", gsPriceName(0))
+        Assert.True(gbNeedSave)
+        frmMain_.mnuFileSave.PerformClick()
+        Assert.Equal("東京", Scalar(CyvirelMdb, "SELECT 地区名 FROM 地区名 WHERE ID=1"))
+        Assert.False(gbNeedSave)
+    End Sub
+
+    <Fact> Public Sub KenInfo_CellButton_OpensInfoWindow()
+        Start()
+        IO.Directory.CreateDirectory(AppDir & "File/Data/InfoCyvirel")
+        IO.File.WriteAllText(AppDir & "File/Data/InfoCyvirel/tokyo.html", "<html>東京</html>")
+        Kind(8)
+        Dim bShown As Boolean
+        OnShown(Of dlgInfoKen)(Sub(d)
+                                   bShown = True
+                                   d.Close()
+                               End Sub)
+        frmTop.vsgGroup3.Row = 1
+        CallPrivate(frmTop, "vsgGroup_CellButtonClick", frmTop.vsgGroup3, New RowColEventArgs(1, 2))
+        Assert.True(bShown)
+        Assert.Equal("1", Scalar(AppDir & "File/LpSet.mdb", "SELECT COUNT(*) FROM SetPlace WHERE FormName='Dlg県単価Info'"))
     End Sub
 
 End Class

@@ -13,7 +13,7 @@ Friend Module Env
     Private ReadOnly mActions As New List(Of KeyValuePair(Of Type, Action(Of Form)))
     Private WithEvents mTimer As Timer
 
-    ' 代価 160 の小分類 10001 に 5 行 (基本形と ⇒ は通常モードで隠れる、特殊代価、パッケージ) と内訳、単価
+    ' 代価 160 の小分類 (ID 1) に 5 行 (基本形と ⇒ は通常モードで隠れる、特殊代価、パッケージ) と内訳、単価
     Private ReadOnly msRows() As String = {
         "INSERT INTO Val160 (Code,vName,vStand,vUnit,JPer,Outline,Special,vQuite,Zappi) VALUES ('1602000000100010','コンクリート打設','人力','m3',80,'','',1,'')",
         "INSERT INTO Val160 (Code,vName,vStand,vUnit,JPer,Outline,Special,vQuite,Zappi) VALUES ('1602000000100020','型枠設置','合板','m2',NULL,'','',1,'10,0,0,0,0,0,0,0,0,0')",
@@ -41,10 +41,10 @@ Friend Module Env
         mTimer.Start()
         If IO.Directory.Exists(AppDir & "File") Then IO.Directory.Delete(AppDir & "File", True)
         My.Computer.FileSystem.CopyDirectory(AppDir & "Template", AppDir & "File")
-        If sSecondDir <> "" Then My.Computer.FileSystem.CopyDirectory(AppDir & "File/Data", AppDir & "File/" & sSecondDir)
         If bStaff Then IO.File.WriteAllText(AppDir & "LpStaff", "") Else IO.File.Delete(AppDir & "LpStaff")
         Exec(ValMdb, msRows)
         Exec(AppDir & "File/Data/LpCyvirel.mdb", msPrices)
+        If sSecondDir <> "" Then My.Computer.FileSystem.CopyDirectory(AppDir & "File/Data", AppDir & "File/" & sSecondDir)
         Dim f As frmMain = Global.prjValMaster.My.MyProject.Forms.frmMain
         f.Show()
         Pump()

@@ -139,9 +139,14 @@ Public Class JobTests
 
     <Fact> Public Sub Print_PreviewShowsTickedRows()
         Dim f = Start()
-        Dim nRows As Integer
+        Dim sCells As String = ""
         OnShown(Of frmPrint)(Sub(p)
-                                nRows = p.doc.Body.Children.Count
+                                Dim t = p.doc.Body.Children.OfType(Of C1.C1Preview.RenderTable)().First()
+                                For r As Integer = 0 To t.Rows.Count - 1
+                                    For c As Integer = 0 To t.Cols.Count - 1
+                                        sCells &= t.Cells(r, c).Text & "|"
+                                    Next
+                                Next
                                 p.tlbClose.PerformClick()
                             End Sub)
         OnShown(Of dlgPrintSet)(Sub(d)
@@ -149,19 +154,19 @@ Public Class JobTests
                                    d._cmdPrint_1.PerformClick()
                                End Sub)
         f.mnuFilePrint.PerformClick()
-        Assert.Equal(1, nRows)
+        Assert.Contains("コンクリート打設|人力", sCells)
+        Assert.DoesNotContain("基本の代価", sCells)       ' 通常モードでは基本形を印刷しない
     End Sub
 
-    <Fact> Public Sub ClipBoard_CopyAndPasteCell()
+    <Fact> Public Sub ClipBoard_CopyAndPasteCellWithKeys()
         Dim f = Start()
-        f.gridValList.Select(2, 8)
-        f.gridValList.Focus()
         Dim g = f.gridValList
+        Dim keyDown = GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Type(g, 2, 8, "U-01")
         g.Select(2, 8)
-        HandleGridClipBoard(g, New KeyEventArgs(Keys.C Or Keys.Control), False)
+        keyDown.Invoke(g, {New KeyEventArgs(Keys.C Or Keys.Control)})
         g.Select(3, 8)
-        HandleGridClipBoard(g, New KeyEventArgs(Keys.V Or Keys.Control), False)
+        keyDown.Invoke(g, {New KeyEventArgs(Keys.V Or Keys.Control)})
         g.FinishEditing()
         Pump()
         Assert.Equal("U-01", ValNow("SELECT UserCode FROM Val160 WHERE Code='1602000000100020'"))
@@ -176,5 +181,6 @@ Public Class JobTests
                               End Sub)
         f.mnuHelpVersion.PerformClick()
         Assert.Contains("Version " & GetMyFileVersion(True), sText)
+        Assert.Contains("for 見積ランド2012", sText)       ' Environ 60 = 0 (geMit)
     End Sub
 End Class
