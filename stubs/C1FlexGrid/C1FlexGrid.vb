@@ -988,11 +988,21 @@ Namespace C1.Win.C1FlexGrid
                 c2 += 1
             End While
             If mExtendLastCol AndAlso list.Count > 0 AndAlso x < area.Right Then
+                ' 幅のある最後の列を右端まで広げる (幅 0 の列は見えないので広げない)
                 Dim lastVisible As Integer = -1
                 For c As Integer = mCols.Count - 1 To 0 Step -1
-                    If mCols(c).Visible Then lastVisible = c : Exit For
+                    If mCols(c).Visible AndAlso ColWidth(c) > 0 Then lastVisible = c : Exit For
                 Next
-                If list(list.Count - 1)(0) = lastVisible Then list(list.Count - 1)(2) += area.Right - x
+                Dim extra As Integer = area.Right - x
+                For i As Integer = 0 To list.Count - 1
+                    If list(i)(0) = lastVisible Then
+                        list(i)(2) += extra
+                        For j As Integer = i + 1 To list.Count - 1
+                            list(j)(1) += extra
+                        Next
+                        Exit For
+                    End If
+                Next
             End If
             Return list
         End Function
@@ -1745,7 +1755,21 @@ Namespace C1.Win.C1FlexGrid
         Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
             mMouse = e.Location
             mResizeCol = -1
+            ' 右ボタンのメニューは、MouseUp の処理が ContextMenuStrip を設定した後に出す (捨てられていれば出さない)
+            If e.Button = MouseButtons.Right AndAlso IsHandleCreated Then
+                Dim p As Point = e.Location
+                BeginInvoke(New MethodInvoker(Sub()
+                                                  Dim cms As ContextMenuStrip = ContextMenuStrip
+                                                  If cms IsNot Nothing AndAlso Not cms.IsDisposed Then cms.Show(Me, p)
+                                              End Sub))
+            End If
             MyBase.OnMouseUp(e)
+        End Sub
+
+        Protected Overrides Sub WndProc(ByRef m As Message)
+            ' WM_CONTEXTMENU: メニューは OnMouseUp から出す (Mono は捨てたメニューも出そうとする)
+            If m.Msg = &H7B Then Return
+            MyBase.WndProc(m)
         End Sub
 
         Protected Overrides Sub OnDoubleClick(ByVal e As EventArgs)
