@@ -188,7 +188,7 @@ Friend Class formPrint
     End Sub
 
     Private Sub tlbClose_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tlbClose.Click
-        Me.Hide()
+        Me.Close()
     End Sub
 
 End Class

@@ -13,6 +13,11 @@ Public Class JobTests
         Return New formPackageSpe().ShowForm(Nothing, sSpe, TEMPLATE)
     End Function
 
+    Private Sub SelectTab(ByVal f As Form, ByVal sTag As String)
+        Dim tab As TabControl = Ctl(Of TabControl)(f, "tabPage")
+        tab.SelectedTab = tab.TabPages.Cast(Of TabPage)().First(Function(p) CStr(p.Tag) = sTag)
+    End Sub
+
     Private Function ValStand(ByVal sCode As String) As String
         Return Scalar(ValMdb, "SELECT vStand FROM Val950 WHERE Code='" & sCode & "'")
     End Function
@@ -124,8 +129,7 @@ Public Class JobTests
         Start()
         Dim sHelp As String = ""
         OnShown(Of formIntoCyvirel)(Sub(f)
-                                        Dim tab As TabControl = Ctl(Of TabControl)(f, "tabPage")
-                                        tab.SelectedIndex = 1
+                                        SelectTab(f, "FIND")
                                         Ctl(Of ComboBox)(f, "cboFind0").Text = "竹"
                                         Ctl(Of ComboBox)(f, "cboCase").SelectedIndex = 1
                                         Ctl(Of ComboBox)(f, "cboFind1").Text = "県"
@@ -149,12 +153,11 @@ Public Class JobTests
         Spe.UsedCyvirel.Rows.Add("8100000010", "造園工", "", "人", 21500)
         Dim nRows As Integer
         OnShown(Of formIntoCyvirel)(Sub(f)
-                                        Dim tab As TabControl = Ctl(Of TabControl)(f, "tabPage")
-                                        tab.SelectedIndex = 1
+                                        SelectTab(f, "MADE")
                                         nRows = Ctl(Of C1FlexGrid)(f, "gridMade").Rows.Count
                                         Ctl(Of Button)(f, "cmdOK").PerformClick()
                                     End Sub)
-        Assert.Equal(Join({"8100000010", "造園工", "", "人", "21,500"}, vbTab),
+        Assert.Equal(Join({"3100000010001", "丸太支柱", "特注", "組", "2,600"}, vbTab),
                      New formIntoCyvirel().GS_CyvirelDetail("3100000010001", ""))
         Assert.Equal(3, nRows)
     End Sub

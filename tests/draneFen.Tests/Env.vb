@@ -60,16 +60,6 @@ Friend Module Env
         Return mfrmMain
     End Function
 
-    ' データを変えずに開き直す (別の接続で書いたデータを読ませる)
-    Friend Sub Start_KeepData()
-        gclsDbCyvirel.Rollback()
-        G_MdbOpenClose(False)
-        G_MdbOpenClose(True)
-        gclsDbCyvirel.BeginTrans()
-        frmTop.RefreshAll()
-        Pump()
-    End Sub
-
     Private Sub MakeData()
         If IO.Directory.Exists(AppDir & "File") Then IO.Directory.Delete(AppDir & "File", True)
         My.Computer.FileSystem.CopyDirectory(AppDir & "Template", AppDir & "File")

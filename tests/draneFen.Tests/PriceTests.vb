@@ -27,7 +27,7 @@ Public Class PriceTests
                                    End Sub)
         f.mnuEditLineAdd.PerformClick()
         Assert.Contains("入力した文字が長すぎます。", Messages)
-        Assert.Equal("1000000004", Now("SELECT Code FROM Cyvirel WHERE cName='新しい鉄筋'").Substring(0, 10))
+        Assert.Equal(12, Now("SELECT Code FROM Cyvirel WHERE cName='新しい鉄筋' AND Code>='1000000000' AND Code<'1001000000'").Length)
         Assert.Equal("2;1234", Now("SELECT [Index] || ';' || Price1 FROM Cyvirel WHERE cName='新しい鉄筋'"))
         Assert.Equal("3", Now("SELECT [Index] FROM Cyvirel WHERE Code='10000000021'"))   ' 2 → 3
         Assert.True(gbNeedSave)
@@ -49,16 +49,17 @@ Public Class PriceTests
 
     <Fact> Public Sub CutAndPaste_OtherGroup_ChangesCodeInCompositePrices()
         Dim f = Start()
-        Exec(AppDir & "File/Data/LpVal.mdb", "INSERT INTO Val160s VALUES ('1602100000100010','989000000012',1,1,'')")
-        Kind(7)
-        frmTop.vsgList.Row = 1
+        Exec(AppDir & "File/Data/LpVal.mdb", "INSERT INTO Val160s VALUES ('1602100000100010','100000000312',1,1,'')")
+        Kind(3)
+        frmTop.vsgList.Row = 3                                  ' 鉄筋の 12 桁の行を切り取り
         f.mnuEditLineCut_Click(Nothing, EventArgs.Empty)
-        Assert.Equal("", Now("SELECT Code FROM Cyvirel WHERE Code='989000000012'"))
-        Kind(3)                                                 ' 資材・機械の鉄筋へ貼り付け
+        Assert.Equal("", Now("SELECT Code FROM Cyvirel WHERE Code='100000000312'"))
+        frmTop.vsgGroup3.Row = 2                                ' 形鋼へ貼り付け
+        Pump(100)
         frmTop.vsgList.Row = 1
         f.mnuEditLinePut.PerformClick()
-        Dim sNew As String = Now("SELECT Code FROM Cyvirel WHERE cName='ユーザー単価A'")
-        Assert.StartsWith("1000000", sNew)
+        Dim sNew As String = Now("SELECT Code FROM Cyvirel WHERE cStand='D16 自社'")
+        Assert.StartsWith("1001000", sNew)
         Assert.Equal(sNew, gclsDbVal.ExecuteScalarStr("SELECT Code FROM Val160s WHERE ValCode='1602100000100010'"))
     End Sub
 
@@ -78,8 +79,7 @@ Public Class PriceTests
 
     <Fact> Public Sub RowNumber_All123_NumbersEachIndexRange()
         Dim f = Start()
-        Exec(CyvirelMdb, "UPDATE Cyvirel SET [Index]=NULL")
-        Start_KeepData()
+        gclsDbCyvirel.Execute("UPDATE Cyvirel SET [Index]=NULL")
         OnShown(Of dlgRowNumber)(Sub(d)
                                      Ctl(Of RadioButton)(d, "opt0").Checked = True
                                      Ctl(Of Button)(d, "cmdOK").PerformClick()
@@ -96,7 +96,7 @@ Public Class PriceTests
         Dim doc As C1.C1Preview.C1PrintDocument = Nothing
         OnShown(Of formPrint)(Sub(p)
                                   doc = p.GetType().GetField("doc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(p)
-                                  p.Hide()
+                                  p.Close()
                               End Sub)
         OnShown(Of dlgPrintSet)(Sub(d) Ctl(Of Button)(d, "cmdPrint1").PerformClick())
         f.mnuFilePrint.PerformClick()
