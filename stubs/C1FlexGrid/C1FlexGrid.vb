@@ -1760,7 +1760,19 @@ Namespace C1.Win.C1FlexGrid
                 Dim p As Point = e.Location
                 BeginInvoke(New MethodInvoker(Sub()
                                                   Dim cms As ContextMenuStrip = ContextMenuStrip
-                                                  If cms IsNot Nothing AndAlso Not cms.IsDisposed Then cms.Show(Me, p)
+                                                  If cms Is Nothing OrElse cms.IsDisposed Then Return
+                                                  ' Mono は他のメニューから Add した項目を元のメニューにも残し、そちらが親のままで
+                                                  ' 項目が描かれず押せない。元のメニューから外して付け直す (Windows では何もしない)
+                                                  Dim items As ToolStripItem() = cms.Items.Cast(Of ToolStripItem)().ToArray()
+                                                  Dim moved As Boolean = False
+                                                  For Each it As ToolStripItem In items
+                                                      Dim own As ToolStripDropDownItem = TryCast(it.OwnerItem, ToolStripDropDownItem)
+                                                      If own IsNot Nothing AndAlso own.DropDownItems.Contains(it) Then own.DropDownItems.Remove(it) : moved = True
+                                                  Next
+                                                  If moved Then cms.Items.Clear() : cms.Items.AddRange(items)
+                                                  cms.Show(Me, p)
+                                                  ' MouseUp の処理が終わるまでグリッドが握るマウスをメニューへ移す (項目のクリックと外のクリックで閉じる)
+                                                  cms.Capture = True
                                               End Sub))
             End If
             MyBase.OnMouseUp(e)
@@ -1769,6 +1781,10 @@ Namespace C1.Win.C1FlexGrid
         Protected Overrides Sub WndProc(ByRef m As Message)
             ' WM_CONTEXTMENU: メニューは OnMouseUp から出す (Mono は捨てたメニューも出そうとする)
             If m.Msg = &H7B Then Return
+            ' MouseUp の処理が右ボタンのメニューを開いたまま DoEvents で待つ間 (Mono) は、メッセージループに代わり
+            ' キー (WM_KEYDOWN, WM_CHAR) をメニューへ回す (Esc で閉じる、矢印・Enter で選ぶ)
+            Dim cms As ContextMenuStrip = ContextMenuStrip
+            If (m.Msg = &H100 OrElse m.Msg = &H102) AndAlso cms IsNot Nothing AndAlso cms.Visible Then cms.PreProcessMessage(Message.Create(cms.Handle, m.Msg, m.WParam, m.LParam)) : Return
             MyBase.WndProc(m)
         End Sub
 

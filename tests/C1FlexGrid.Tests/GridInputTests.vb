@@ -13,7 +13,8 @@ Public Class GridInputTests
     Private mMain As Form
 
     ' テスト用データ (大分類 2 つ、2 つ目に中分類 1 つ、代価 1 行) を作って frmMain を起動する
-    Private Function Start() As Form
+    Private Function Start(Optional ByVal bStaff As Boolean = False) As Form
+        If bStaff Then IO.File.WriteAllText(AppDir & "LpStaff", "")
         If IO.Directory.Exists(AppDir & "File") Then IO.Directory.Delete(AppDir & "File", True)
         My.Computer.FileSystem.CopyDirectory(AppDir & "Template", AppDir & "File")
         Dim db As New classHandleDatabase With {.ConnectionPath = AppDir & "File/Data/LpVal.mdb"}
@@ -53,8 +54,17 @@ Public Class GridInputTests
         Loop
     End Sub
 
-    ' メッセージボックスを本文を控えて閉じる
+    Private Function Member(ByVal sName As String) As Object
+        Return mMain.GetType().GetProperty(sName, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(mMain)
+    End Function
+
+    ' メッセージボックスを本文を控えて閉じる。右クリックのメニューが開いたら mOnMenu を一度呼ぶ
+    Private mOnMenu As Action
     Private Sub mTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mTimer.Tick
+        Dim cms As ContextMenuStrip = If(mMain Is Nothing, Nothing, Grid("gridValList").ContextMenuStrip)
+        If mOnMenu IsNot Nothing AndAlso cms IsNot Nothing AndAlso Not cms.IsDisposed AndAlso cms.Visible Then
+            Dim a As Action = mOnMenu : mOnMenu = Nothing : a()
+        End If
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
             If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
                 mMessages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
@@ -65,6 +75,7 @@ Public Class GridInputTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If mMain IsNot Nothing Then mMain.Close()
+        IO.File.Delete(AppDir & "LpStaff")
         Pump()
         mTimer.Stop()
     End Sub
@@ -102,5 +113,27 @@ Public Class GridInputTests
         g.Select(2, 5)
         Key(g, Keys.Left)                               ' 列 4 以下は通常モードでは入れない
         Assert.Equal(5, g.Col)
+    End Sub
+
+    ' スタッフモードで単価の欄を右クリックすると、編集メニューの項目を移したメニューが開き (項目が見えて押せる)、
+    ' Esc で閉じると MouseUp の処理が戻って項目が編集メニューへ同じ順に返る
+    <Fact> Public Sub RightClickPriceCell_MenuShowsEditItems_EscGivesThemBack()
+        Start(True)
+        Dim g As C1FlexGrid = Grid("gridValList")
+        Dim find As ToolStripItem = Member("mnuEditFind")
+        Dim shown As Boolean = False, closed As Boolean = False
+        mOnMenu = Sub()
+                      Dim cms As ContextMenuStrip = g.ContextMenuStrip
+                      shown = find.Visible AndAlso find.Owner Is cms
+                      GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {Message.Create(g.Handle, &H100, New IntPtr(Keys.Escape), IntPtr.Zero)})
+                      closed = Not cms.Visible
+                      cms.Close()                                 ' Esc が効かなくてもテストが止まらないように
+                  End Sub
+        Dim rc As Rectangle = GetType(C1FlexGrid).GetMethod("CellRect", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {2, 3})
+        GetType(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New MouseEventArgs(MouseButtons.Right, 1, rc.X + 3, rc.Y + 3, 0)})
+        Assert.True(shown)
+        Assert.True(closed)
+        Assert.Equal(3, g.Col)
+        Assert.Same(find, CType(Member("mnuEdit"), ToolStripMenuItem).DropDownItems(2))
     End Sub
 End Class

@@ -63,6 +63,7 @@ Public Class JobTests
         Start()
         Kind(7)
         With frmTop
+            .vsgGroup3.Row = 1
             ._cmdIndexAdd_3.PerformClick()                      ' 小目次の追加
             Pump()
             Assert.Equal("2", Now("SELECT COUNT(*) FROM Cyvirel_Ind WHERE [ID] BETWEEN 40001 AND 40099"))

@@ -1,7 +1,7 @@
 Option Strict Off
 Imports C1.Win.C1FlexGrid
 
-' 004 draneFen 単価の行のジョブ (追加、編集、貼り付け、一覧の編集、並順、印刷) を起動から、テスト用データで
+' 004 draneFen 単価の行のジョブ (追加、編集、貼り付け、一覧の編集、並順) を起動から、テスト用データで
 Public Class PriceTests
 
     Public Sub New()
@@ -98,11 +98,56 @@ Public Class PriceTests
                                   doc = p.GetType().GetField("doc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(p)
                                   p.Close()
                               End Sub)
-        OnShown(Of dlgPrintSet)(Sub(d) Ctl(Of Button)(d, "cmdPrint1").PerformClick())
+        OnShown(Of dlgPrintSet)(Sub(d)
+                                    Ctl(Of RadioButton)(d, "optOrientationYoko").Checked = True     ' 縦は 5 種類まで
+                                    ' Xvfb にはウィンドウマネージャが無く Activated が来ないので、来た時と同じに呼ぶ (目次を読む)
+                                    CallPrivate(d, "dlgPrintSet_Activated", d, EventArgs.Empty)
+                                    Ctl(Of Button)(d, "cmdPrint1").PerformClick()
+                                    If d.Visible Then d.Close()
+                                End Sub)
         f.mnuFilePrint.PerformClick()
         Dim rt As C1.C1Preview.RenderTable = doc.Body.Children(0)
-        Assert.Equal("単価1", rt.Cells(0, 3).Text)
+        Assert.Equal(gsPriceName(0), rt.Cells(0, 3).Text)
         Assert.Contains("異形棒鋼", Enumerable.Range(0, rt.Rows.Count).Select(Function(r) rt.Cells(r, 0).Text))
+    End Sub
+
+    <Fact> Public Sub Uniform_Rate_OverCheckedKinds_LabourAndUserBoxes()
+        Dim f = Start()
+        Kind(2)
+        OnShown(Of dlgUniformly)(Sub(d)
+                                     Ctl(Of TabControl)(d, "tabUniformly").SelectedIndex = 0
+                                     Ctl(Of RadioButton)(d, "_opt_0").Checked = True             ' チェックした種類
+                                     For i As Integer = 0 To 4
+                                         Ctl(Of CheckBox)(d, "_chkTarget_" & i).Checked = (i = 0 Or i = 2)   ' 労務とユーザー
+                                     Next
+                                     Ctl(Of ComboBox)(d, "_cboSource_0").SelectedIndex = 0       ' 単価1 の
+                                     Ctl(Of ComboBox)(d, "_cboTarget_0").SelectedIndex = 2       ' → 単価3
+                                     Ctl(Of ComboBox)(d, "cboRate").Text = "50"
+                                     Ctl(Of Button)(d, "cmdOK").PerformClick()
+                                 End Sub)
+        f.mnuEditUniform.PerformClick()
+        Assert.Equal("7500", Now("SELECT Price3 FROM Cyvirel WHERE Code='8100000001'"))
+        Assert.Equal("500", Now("SELECT Price3 FROM Cyvirel WHERE Code='989000000012'"))
+        Assert.Equal("0", Now("SELECT Price3 FROM Cyvirel WHERE Code='1000000001'"))     ' 資材・機械はチェックしていない
+        Assert.True(gbNeedSave)
+    End Sub
+
+    <Fact> Public Sub Import_MapsSourcePriceColumn_ResetsUnmatched()
+        Dim f = Start()
+        Dim sSrc As String = AppDir & "File/平成23年度/LpCyvirel.mdb"
+        IO.Directory.CreateDirectory(AppDir & "File/平成23年度")
+        IO.File.Copy(AppDir & "Template/Data/LpCyvirel.mdb", sSrc)
+        Exec(sSrc, "INSERT INTO Cyvirel (Code,Price1,Price3) VALUES ('8100000001',20000,30000)")
+        Answers.Enqueue(MsgBoxResult.Yes)
+        OnShown(Of dlgImport)(Sub(d)
+                                  Ctl(Of ComboBox)(d, "_cbo_1").SelectedIndex = 3     ' こちらの単価2 ← 元の単価3
+                                  Ctl(Of Button)(d, "cmdOK").PerformClick()
+                              End Sub)
+        f.mnuEditImport.PerformClick()
+        Assert.Equal("30000", Now("SELECT Price2 FROM Cyvirel WHERE Code='8100000001'"))
+        Assert.Equal("0", Now("SELECT Price2 FROM Cyvirel WHERE Code='8100000002'"))       ' 元に無い行は 0
+        Assert.Equal("15000", Now("SELECT Price1 FROM Cyvirel WHERE Code='8100000001'"))   ' 割り当てない列はそのまま
+        Assert.Equal("単価3", gsPriceName(1))                   ' 単価2 の名前は元の列の名前に
     End Sub
 
 End Class
