@@ -108,6 +108,7 @@ Public Class PriceTests
         f.mnuFilePrint.PerformClick()
         Dim rt As C1.C1Preview.RenderTable = doc.Body.Children(0)
         Assert.Equal(gsPriceName(0), rt.Cells(0, 3).Text)
+        Assert.True(f.Enabled And frmTop.Enabled And frmTop._cmdIndexAdd_3.Enabled, f.Enabled & " " & frmTop.Enabled)
         Assert.Contains("異形棒鋼", Enumerable.Range(0, rt.Rows.Count).Select(Function(r) rt.Cells(r, 0).Text))
     End Sub
 
