@@ -42,9 +42,7 @@ Friend Module Env
     End Sub
 
     ' テスト用データを作り直して開き直す (開く と同じ手順。起動したばかりならそのまま)
-    Friend LastTest As String = ""
-    Friend Function Start(<Runtime.CompilerServices.CallerMemberName> Optional ByVal sTest As String = "") As frmMain
-        LastTest &= sTest & (frmMain_.Enabled And frmTop.Enabled) & ","
+    Friend Function Start() As frmMain
         Messages.Clear() : Answers.Clear() : mActions.Clear()
         If mbJustStarted Then
             mbJustStarted = False

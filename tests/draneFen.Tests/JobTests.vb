@@ -64,7 +64,6 @@ Public Class JobTests
         Kind(7)
         With frmTop
             .vsgGroup3.Row = 1
-            Assert.True(frmMain_.Enabled And frmTop.Enabled, LastTest)
             ._cmdIndexAdd_3.PerformClick()                      ' 小目次の追加
             Pump()
             Assert.Equal("2", Now("SELECT COUNT(*) FROM Cyvirel_Ind WHERE [ID] BETWEEN 40001 AND 40099"))

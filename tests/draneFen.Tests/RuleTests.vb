@@ -30,7 +30,6 @@ Public Class RuleTests
         frmTop._cmdIndexAdd_3.PerformClick()
         frmTop._cmdIndexAdd_3.PerformClick()
         Pump()
-        Assert.Equal("", geKind & "|" & frmTop.vsgGroup3.Rows.Count & "|" & frmTop.vsgGroup3.Row & "|" & frmTop.vsgGroup3(1, 0) & "|" & frmTop._cmdIndexAdd_3.Visible & frmTop._cmdIndexAdd_3.Enabled & "|" & Now("SELECT group_concat(ID) FROM Cyvirel_Ind"))
         Assert.Equal("9890001000;9890002000", Now("SELECT StrtCode || ';' || EndCode FROM Cyvirel_Ind WHERE [ID]=40002"))
         Assert.Equal("9890002000;9890003000", Now("SELECT StrtCode || ';' || EndCode FROM Cyvirel_Ind WHERE [ID]=40003"))
         ' 大目次の追加は次の 10000 の区切り
