@@ -23,7 +23,8 @@ Friend Class dlgEditCyvirel
     Protected txtPrice() As TextBox
     Private WithEvents cmdOK As Button
     Private WithEvents cmdCancel As Button
-    Private mnTop As Integer
+    '表示する入力欄 (画面を出す前は Visible が読めないので、ここに持つ)
+    Protected mShow As New Dictionary(Of TextBox, Boolean)
 
     Public Sub New()
         MyBase.New()
@@ -33,7 +34,6 @@ Friend Class dlgEditCyvirel
         Me.ShowInTaskbar = False
         Me.StartPosition = FormStartPosition.CenterParent
         Me.Font = New Font("ＭＳ ゴシック", 9)
-        mnTop = 12
         txtCode = M_AddText("コード", 120)
         txtCode.ReadOnly = True
         txtName = M_AddText("名称", 320)
@@ -70,12 +70,14 @@ Friend Class dlgEditCyvirel
     Private Sub M_Layout()
         Dim nTop As Integer = 12
         For Each txt As TextBox In New TextBox() {txtCode, txtName, txtStand, txtUnit, txtHC, txtUserCode, txtBasicCode, txtChangeCode, txtKenCode, txtMemo}.Concat(txtPrice)
-            If txt.Visible Then
+            Dim bShow As Boolean = Not mShow.ContainsKey(txt) OrElse mShow(txt)
+            txt.Visible = bShow
+            CType(txt.Tag, Label).Visible = bShow
+            If bShow Then
                 CType(txt.Tag, Label).SetBounds(12, nTop + 3, 110, 20)
                 txt.Location = New Point(124, nTop)
                 nTop = nTop + 24
             End If
-            CType(txt.Tag, Label).Visible = txt.Visible
         Next
         cmdOK.Location = New Point(460, 12)
         cmdCancel.Location = New Point(460, 42)
@@ -88,12 +90,12 @@ Friend Class dlgEditCyvirel
         Dim nCount As Integer = 10
         Dim i As Integer
 
-        txtHC.Visible = False
-        txtUserCode.Visible = False
-        txtBasicCode.Visible = False
-        txtKenCode.Visible = (CyvirelKind = 2)
+        mShow(txtHC) = False
+        mShow(txtUserCode) = False
+        mShow(txtBasicCode) = False
+        mShow(txtKenCode) = (CyvirelKind = 2)
         ' 変更コードはスタッフのみ (一覧の編集と同じ)
-        txtChangeCode.Visible = gbStaffMode And CyvirelKind <= 1
+        mShow(txtChangeCode) = gbStaffMode And CyvirelKind <= 1
         sTitle = Split(TikuName, ";")
         Select Case CyvirelKind
             Case 2
@@ -102,7 +104,7 @@ Friend Class dlgEditCyvirel
                 nCount = 3
         End Select
         For i = 0 To txtPrice.Length - 1
-            txtPrice(i).Visible = (i < nCount)
+            mShow(txtPrice(i)) = (i < nCount)
             If CyvirelKind >= 2 And i < UBound(sTitle) Then
                 CType(txtPrice(i).Tag, Label).Text = sTitle(i)
             Else
@@ -146,9 +148,9 @@ Friend Class dlgEditCyvirel
         If sErr = "" Then sErr = GS_NameErr(txtStand.Text, True, 128)
         If sErr = "" Then sErr = GS_NameErr(txtUnit.Text, True, 12)
         If sErr = "" Then sErr = GS_NameErr(txtMemo.Text, True, 255)
-        If sErr = "" And txtKenCode.Visible Then sErr = GS_NameErr(txtKenCode.Text, True, 64)
+        If sErr = "" And mShow(txtKenCode) Then sErr = GS_NameErr(txtKenCode.Text, True, 64)
         For i = 0 To txtPrice.Length - 1
-            If sErr = "" And txtPrice(i).Visible Then
+            If sErr = "" And mShow(txtPrice(i)) Then
                 sErr = GS_PriceErr(Replace(txtPrice(i).Text, ",", ""))
                 If sErr <> "" Then txtPrice(i).Focus()
             End If
@@ -164,12 +166,12 @@ Friend Class dlgEditCyvirel
             Exit Sub
         End If
         mbCancel = False
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
         mbCancel = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Public ReadOnly Property Cancel() As Boolean

@@ -9,10 +9,10 @@ Friend Class dlgEditWood
 
     Protected Overrides Sub M_SetVisible()
         MyBase.M_SetVisible()
-        txtHC.Visible = True
-        txtUserCode.Visible = True
-        txtBasicCode.Visible = True
-        txtChangeCode.Visible = False
+        mShow(txtHC) = True
+        mShow(txtUserCode) = True
+        mShow(txtBasicCode) = True
+        mShow(txtChangeCode) = False
     End Sub
 
     Protected Overrides Function MS_InputErr() As String

@@ -9,10 +9,10 @@ Friend Class dlgEditWoodSub
 
     Protected Overrides Sub M_SetVisible()
         MyBase.M_SetVisible()
-        txtUserCode.Visible = False
-        txtBasicCode.Visible = False
+        mShow(txtUserCode) = False
+        mShow(txtBasicCode) = False
         For Each txt As TextBox In txtPrice
-            txt.Visible = False
+            mShow(txt) = False
         Next
     End Sub
 

@@ -90,28 +90,28 @@ Public Class PriceTests
         Assert.Equal("1", Now("SELECT [Index] FROM Cyvirel WHERE Code='1001000001'"))
     End Sub
 
-    <Fact> Public Sub PrintPreview_BuildsTableOfCheckedGroup()
+    <Fact> Public Sub PrintPreview_BuildsTableOfCheckedGroup_AndKen()
         Dim f = Start()
-        Kind(3)
-        Dim doc As C1.C1Preview.C1PrintDocument = Nothing
-        OnShown(Of formPrint)(Sub(p)
-                                  doc = p.GetType().GetField("doc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(p)
-                                  p.Close()
-                              End Sub)
-        OnShown(Of dlgPrintSet)(Sub(d)
-                                    Ctl(Of RadioButton)(d, "optOrientationYoko").Checked = True     ' 縦は 5 種類まで
-                                    ' Xvfb にはウィンドウマネージャが無く Activated が来ないので、来た時と同じに呼ぶ (目次を読む)
-                                    CallPrivate(d, "dlgPrintSet_Activated", d, EventArgs.Empty)
-                                    Ctl(Of Button)(d, "cmdPrint1").PerformClick()
-                                    If d.Visible Then d.Close()
-                                End Sub)
-        f.mnuFilePrint.PerformClick()
-        Dim rt As C1.C1Preview.RenderTable = doc.Body.Children(0)
-        Assert.Equal(gsPriceName(0), rt.Cells(0, 3).Text)
-        ' Mono では入れ子のモーダル (印刷 → プレビュー) を閉じた後、テストの順によっては主画面が無効のまま残る
-        ' (README の「残り」を参照)。後のテストのために戻す
-        f.Enabled = True : frmTop.Enabled = True
-        Assert.Contains("異形棒鋼", Enumerable.Range(0, rt.Rows.Count).Select(Function(r) rt.Cells(r, 0).Text))
+        For Each k As Integer In New Integer() {3, 8}
+            Kind(k)
+            Dim doc As C1.C1Preview.C1PrintDocument = Nothing
+            OnShown(Of formPrint)(Sub(p)
+                                      doc = p.GetType().GetField("doc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(p)
+                                      p.Close()
+                                  End Sub)
+            OnShown(Of dlgPrintSet)(Sub(d)
+                                        Ctl(Of RadioButton)(d, "optOrientationYoko").Checked = True     ' 縦は 5 種類まで
+                                        ' Xvfb にはウィンドウマネージャが無く Activated が来ないので、来た時と同じに呼ぶ (目次を読む)
+                                        CallPrivate(d, "dlgPrintSet_Activated", d, EventArgs.Empty)
+                                        Ctl(Of Button)(d, "cmdPrint1").PerformClick()
+                                        If d.Visible Then d.Close()
+                                    End Sub)
+            f.mnuFilePrint.PerformClick()
+            Dim rt As C1.C1Preview.RenderTable = doc.Body.Children(0)
+            Assert.Equal(If(k = 3, gsPriceName(0), "東京"), rt.Cells(0, 3).Text)
+            Assert.Contains(If(k = 3, "異形棒鋼", "生コンクリート"), Enumerable.Range(0, rt.Rows.Count).Select(Function(r) rt.Cells(r, 0).Text))
+            Assert.True(f.Enabled And frmTop.Enabled)           ' プレビューを閉じた後、主画面は使える
+        Next
     End Sub
 
     <Fact> Public Sub Uniform_Rate_OverCheckedKinds_LabourAndUserBoxes()
@@ -151,6 +151,46 @@ Public Class PriceTests
         Assert.Equal("0", Now("SELECT Price2 FROM Cyvirel WHERE Code='8100000002'"))       ' 元に無い行は 0
         Assert.Equal("15000", Now("SELECT Price1 FROM Cyvirel WHERE Code='8100000001'"))   ' 割り当てない列はそのまま
         Assert.Equal("単価3", gsPriceName(1))                   ' 単価2 の名前は元の列の名前に
+    End Sub
+
+    <Fact> Public Sub MoveToOtherIndex_UserRow_NewCode_CompositePricesFollow()
+        Dim f = Start()
+        Exec(AppDir & "File/Data/LpVal.mdb", "INSERT INTO Val160s VALUES ('1602100000100010','100000000312',1,1,'')")
+        Kind(3)
+        frmTop.vsgList.Row = 1                                  ' 基準単価は移動できない
+        StartTimer()
+        f.mnuEditMoveOtherIndex.PerformClick()
+        Assert.Contains(Messages, Function(m) m.StartsWith("移動できるのはユーザーが作成した単価"))
+        frmTop.vsgList.Row = 3
+        OnShown(Of dlgCyvirelIndex)(Sub(d)
+                                        Dim g = Ctl(Of C1FlexGrid)(d, "vsgGroup3")
+                                        g.Row = g.FindRow("形鋼", 1, 3, False, True, False)
+                                        Ctl(Of Button)(d, "cmdOK").PerformClick()
+                                    End Sub)
+        f.mnuEditMoveOtherIndex.PerformClick()
+        Assert.Equal("", Now("SELECT Code FROM Cyvirel WHERE Code='100000000312'"))
+        Dim sNew As String = Now("SELECT Code FROM Cyvirel WHERE cStand='D16 自社'")
+        Assert.StartsWith("1001000", sNew)
+        Assert.Equal(sNew, gclsDbVal.ExecuteScalarStr("SELECT Code FROM Val160s WHERE ValCode='1602100000100010'"))
+    End Sub
+
+    <Fact> Public Sub ListKeys_CopyPaste_Delete_WrittenToTable()
+        Start()
+        Kind(7)
+        With frmTop.vsgList
+            .Select(1, .Cols("Price1").Index)
+            Raise(frmTop.vsgList, "OnKeyDown", New KeyEventArgs(Keys.C Or Keys.Control))
+            .Select(2, .Cols("Price4").Index)
+            Raise(frmTop.vsgList, "OnKeyDown", New KeyEventArgs(Keys.V Or Keys.Control))
+            .FinishEditing()
+            Pump()
+            Assert.Equal("1000", Now("SELECT Price4 FROM Cyvirel WHERE Code='989000000022'"))
+            .Select(2, .Cols("cStand").Index)
+            Raise(frmTop.vsgList, "OnKeyDown", New KeyEventArgs(Keys.Delete))
+            .FinishEditing()
+            Pump()
+            Assert.Equal("", Now("SELECT IFNULL(cStand,'') FROM Cyvirel WHERE Code='989000000022'"))
+        End With
     End Sub
 
 End Class

@@ -78,4 +78,24 @@ Public Class RuleTests
         Assert.Equal("", Scalar(CyvirelMdb, "SELECT Code FROM Cyvirel WHERE Code='989000000012'"))
     End Sub
 
+    <Fact> Public Sub UniformRounding_ChosenDigitOfThePriceBand()
+        Dim f = Start()
+        Kind(2)
+        OnShown(Of dlgUniformly)(Sub(d)
+                                     Ctl(Of RadioButton)(d, "_opt_0").Checked = True
+                                     For i As Integer = 0 To 4
+                                         Ctl(Of CheckBox)(d, "_chkTarget_" & i).Checked = (i = 0)       ' 労務だけ
+                                     Next
+                                     Ctl(Of ComboBox)(d, "_cboSource_0").SelectedIndex = 0
+                                     Ctl(Of ComboBox)(d, "_cboTarget_0").SelectedIndex = 2
+                                     Ctl(Of ComboBox)(d, "cboRate").Text = "33"
+                                     Ctl(Of ComboBox)(d, "_cboKeta_2").SelectedIndex = 2            ' 1000 台: 10 の位を
+                                     Ctl(Of ComboBox)(d, "_cboRound_2").SelectedIndex = 1           ' 四捨五入
+                                     Ctl(Of Button)(d, "cmdOK").PerformClick()
+                                 End Sub)
+        f.mnuEditUniform.PerformClick()
+        Assert.Equal("5000", Now("SELECT Price3 FROM Cyvirel WHERE Code='8100000001'"))     ' 15000 × 33% = 4950
+        Assert.Equal("5900", Now("SELECT Price3 FROM Cyvirel WHERE Code='8100000002'"))     ' 18000 × 33% = 5940
+    End Sub
+
 End Class
