@@ -1760,6 +1760,9 @@ Namespace C1.Win.C1FlexGrid
                 Dim p As Point = e.Location
                 BeginInvoke(New MethodInvoker(Sub()
                                                   Dim cms As ContextMenuStrip = ContextMenuStrip
+                                                  ' MouseUp の処理が自分で出して DoEvents で待つメニュー (Mono) も同じように直す
+                                                  Dim bShown As Boolean = (cms Is Nothing)
+                                                  If bShown Then cms = OpenMenu()
                                                   If cms Is Nothing OrElse cms.IsDisposed Then Return
                                                   ' Mono は他のメニューから Add した項目を元のメニューにも残し、そちらが親のままで
                                                   ' 項目が描かれず押せない。元のメニューから外して付け直す (Windows では何もしない)
@@ -1770,7 +1773,7 @@ Namespace C1.Win.C1FlexGrid
                                                       If own IsNot Nothing AndAlso own.DropDownItems.Contains(it) Then own.DropDownItems.Remove(it) : moved = True
                                                   Next
                                                   If moved Then cms.Items.Clear() : cms.Items.AddRange(items)
-                                                  cms.Show(Me, p)
+                                                  If Not bShown Then cms.Show(Me, p) Else Focus() ' キーはグリッドからメニューへ回す (WndProc)
                                                   ' MouseUp の処理が終わるまでグリッドが握るマウスをメニューへ移す (項目のクリックと外のクリックで閉じる)
                                                   cms.Capture = True
                                               End Sub))
@@ -1783,9 +1786,31 @@ Namespace C1.Win.C1FlexGrid
             If m.Msg = &H7B Then Return
             ' MouseUp の処理が右ボタンのメニューを開いたまま DoEvents で待つ間 (Mono) は、メッセージループに代わり
             ' キー (WM_KEYDOWN, WM_CHAR) をメニューへ回す (Esc で閉じる、矢印・Enter で選ぶ)
-            Dim cms As ContextMenuStrip = ContextMenuStrip
+            Dim cms As ContextMenuStrip = If(m.Msg = &H100 OrElse m.Msg = &H102, If(OpenMenu(), ContextMenuStrip), Nothing)
             If (m.Msg = &H100 OrElse m.Msg = &H102) AndAlso cms IsNot Nothing AndAlso cms.Visible Then cms.PreProcessMessage(Message.Create(cms.Handle, m.Msg, m.WParam, m.LParam)) : Return
             MyBase.WndProc(m)
+        End Sub
+
+        ''' <summary>開いているメニュー (Mono がキーを回す先。Windows では Nothing)。</summary>
+        Private Shared Function OpenMenu() As ContextMenuStrip
+            Dim pi As Reflection.PropertyInfo = GetType(Application).GetProperty("KeyboardCapture", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+            Return If(pi Is Nothing, Nothing, TryCast(pi.GetValue(Nothing, Nothing), ContextMenuStrip))
+        End Function
+
+        ' ドラッグ中はマウスの移動が来ないので、MouseRow / MouseCol はドラッグの位置 (画面の座標) から
+        Protected Overrides Sub OnDragEnter(ByVal e As DragEventArgs)
+            mMouse = PointToClient(New Point(e.X, e.Y))
+            MyBase.OnDragEnter(e)
+        End Sub
+
+        Protected Overrides Sub OnDragOver(ByVal e As DragEventArgs)
+            mMouse = PointToClient(New Point(e.X, e.Y))
+            MyBase.OnDragOver(e)
+        End Sub
+
+        Protected Overrides Sub OnDragDrop(ByVal e As DragEventArgs)
+            mMouse = PointToClient(New Point(e.X, e.Y))
+            MyBase.OnDragDrop(e)
         End Sub
 
         Protected Overrides Sub OnDoubleClick(ByVal e As EventArgs)

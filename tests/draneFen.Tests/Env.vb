@@ -160,14 +160,14 @@ Friend Module Ui
     End Function
 
     ' マウスをグリッドの行 r、列 c の上に置く (MouseRow / MouseCol を使う操作の前に)
-    Friend Sub MouseAt(ByVal g As C1.Win.C1FlexGrid.C1FlexGrid, ByVal r As Integer, ByVal c As Integer)
+    Friend Function MouseAt(ByVal g As C1.Win.C1FlexGrid.C1FlexGrid, ByVal r As Integer, ByVal c As Integer) As Point
         For x As Integer = 0 To g.Width Step 4
             For y As Integer = 0 To g.Height Step 2
                 Raise(g, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, x, y, 0))
-                If g.MouseRow = r AndAlso g.MouseCol = c Then Exit Sub
+                If g.MouseRow = r AndAlso g.MouseCol = c Then Return New Point(x, y)
             Next
         Next
-    End Sub
+    End Function
 
     ' コントロールの On... を呼んで、利用者の操作と同じイベントを起こす (例: "OnDoubleClick")
     Friend Sub Raise(ByVal c As Control, ByVal sOn As String, ByVal e As EventArgs)

@@ -150,4 +150,41 @@ Public Class JobTests
         Assert.Equal("1", Scalar(AppDir & "File/LpSet.mdb", "SELECT COUNT(*) FROM SetPlace WHERE FormName='Dlg県単価Info'"))
     End Sub
 
+    ' ユーザー設定の小分類を 3 つにする (テストの接続で、開いている取引の中に)
+    Private Sub ThreeSmallIndexes()
+        gclsDbCyvirel.Execute("INSERT INTO Cyvirel_Ind VALUES (40002,'9890001000','9890002000','','','小2'), (40003,'9890002000','9890003000','','','小3')")
+        frmTop.RefreshAll()
+        Kind(7)
+    End Sub
+
+    <Fact> Public Sub UserIndex_DragDrop_MovesSmallIndexToTop()
+        Start()
+        ThreeSmallIndexes()
+        CallPrivate(frmTop, "ChangeCyvirelIndexOrder", 3S, 3, 3S, 1)   ' 3 行目を 1 行目へ落とす (DragDrop の手続き)
+        Assert.Equal("40001;40002;40003", Now("SELECT group_concat(ID,';') FROM (SELECT ID FROM Cyvirel_Ind WHERE ID>=40000 ORDER BY ID)"))
+        Assert.Equal("小3", Now("SELECT SmlIndex FROM Cyvirel_Ind WHERE ID=40001"))
+        Assert.Equal("ユーザー大;ユーザー中", Now("SELECT BigIndex || ';' || MdlIndex FROM Cyvirel_Ind WHERE ID=40001"))
+        Assert.Equal("小3", frmTop.vsgGroup3(1, 1))
+    End Sub
+
+    <Fact> Public Sub GroupKeys_PasteOnlyWhenEditable_EnterMovesKind()
+        Start()
+        ThreeSmallIndexes()
+        With frmTop.vsgGroup3
+            .Select(1, 1)
+            Raise(frmTop.vsgGroup3, "OnKeyDown", New KeyEventArgs(Keys.C Or Keys.Control))
+            .Select(2, 1)
+            Raise(frmTop.vsgGroup3, "OnKeyDown", New KeyEventArgs(Keys.V Or Keys.Control))
+            .FinishEditing()
+            Pump()
+        End With
+        Assert.Equal("ユーザー小", Now("SELECT SmlIndex FROM Cyvirel_Ind WHERE ID=40002"))
+        Kind(3)                                                     ' 資材の目次は編集できない
+        frmTop.vsgGroup2.Select(1, 1)
+        Raise(frmTop.vsgGroup2, "OnKeyDown", New KeyEventArgs(Keys.V Or Keys.Control))
+        Assert.Null(frmTop.vsgGroup2.Editor)
+        Raise(frmTop.vsgGroup0, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Assert.Equal(4, frmTop.vsgGroup0.Row)
+    End Sub
+
 End Class
