@@ -20,7 +20,7 @@ Public Class GridInputTests
         Dim db As New classHandleDatabase With {.ConnectionPath = AppDir & "File/Data/LpVal.mdb"}
         db.Execute("INSERT INTO Val160_Ind VALUES (20001, '1602200000000000', '1602300000000000', '大2', '　', '　')")
         db.Execute("INSERT INTO Val160_Ind VALUES (20101, '1602201000000000', '1602202000000000', '大2', '中B', '　')")
-        db.Execute("INSERT INTO Val160 (Code,vName,vStand,vUnit,JPer,Outline,Special,vQuite,Zappi) VALUES ('1602100000100010','打設','人力','m3',80,'','',1,'')")
+        db.Execute("INSERT INTO Val160 (Code,vName,vStand,vUnit,JPer,Outline,Special,vQuite,Zappi) VALUES ('1602000000100010','打設','人力','m3',80,'','',1,'')")
         db.ConnectionClose() : db.ConnectionDispose()
         Dim app As Assembly = Assembly.Load("prjValMaster")
         Dim forms As Object = app.GetType("prjValMaster.My.MyProject").GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)

@@ -19,10 +19,10 @@ Public Class PrintDocumentTests
         If IO.Directory.Exists(sDir & "File") Then IO.Directory.Delete(sDir & "File", True)
         My.Computer.FileSystem.CopyDirectory(sDir & "Template", sDir & "File")
         Dim db As New classHandleDatabase With {.ConnectionPath = sDir & "File/Data/LpVal.mdb"}
-        db.Execute("INSERT INTO Val160 (Code,vName,vStand,vStand2,vUnit,ValPrice1,JPer,UserCode,Outline) VALUES ('1602100000100020','型枠設置','合板','t12','m2',12345.6,80,'U-2','')")
-        db.Execute("INSERT INTO Val160 (Code,vName,vStand,vUnit,Outline) VALUES ('1602100000100010','コンクリート打設','人力','m3','')")
-        db.Execute("INSERT INTO Val160 (Code,vName,vStand,vUnit,Outline) VALUES ('1602100000100030','基本の代価','標準','式','基本形')")
-        db.Execute("INSERT INTO Val160 (Code,vName,vStand,vUnit,Outline) VALUES ('1602100000200010','次の分類','','式','')")
+        db.Execute("INSERT INTO Val160 (Code,vName,vStand,vStand2,vUnit,ValPrice1,JPer,UserCode,Outline) VALUES ('1602000000100020','型枠設置','合板','t12','m2',12345.6,80,'U-2','')")
+        db.Execute("INSERT INTO Val160 (Code,vName,vStand,vUnit,Outline) VALUES ('1602000000100010','コンクリート打設','人力','m3','')")
+        db.Execute("INSERT INTO Val160 (Code,vName,vStand,vUnit,Outline) VALUES ('1602000000100030','基本の代価','標準','式','基本形')")
+        db.Execute("INSERT INTO Val160 (Code,vName,vStand,vUnit,Outline) VALUES ('1602000000200010','次の分類','','式','')")
         db.ConnectionClose() : db.ConnectionDispose()
 
         Dim asm As Assembly = Assembly.Load("prjValMaster")

@@ -164,23 +164,23 @@ Public Class JobTests
         Assert.Equal("40001;40002;40003", Now("SELECT group_concat(ID,';') FROM (SELECT ID FROM Cyvirel_Ind WHERE ID>=40000 ORDER BY ID)"))
         Assert.Equal("小3", Now("SELECT SmlIndex FROM Cyvirel_Ind WHERE ID=40001"))
         Assert.Equal("ユーザー大;ユーザー中", Now("SELECT BigIndex || ';' || MdlIndex FROM Cyvirel_Ind WHERE ID=40001"))
-        Assert.Equal("小3", frmTop.vsgGroup3(1, 1))
+        Assert.Equal("小3", frmTop.vsgGroup3(1, 3))
     End Sub
 
     <Fact> Public Sub GroupKeys_PasteOnlyWhenEditable_EnterMovesKind()
         Start()
         ThreeSmallIndexes()
         With frmTop.vsgGroup3
-            .Select(1, 1)
+            .Select(1, 3)
             Raise(frmTop.vsgGroup3, "OnKeyDown", New KeyEventArgs(Keys.C Or Keys.Control))
-            .Select(2, 1)
+            .Select(2, 3)
             Raise(frmTop.vsgGroup3, "OnKeyDown", New KeyEventArgs(Keys.V Or Keys.Control))
             .FinishEditing()
             Pump()
         End With
         Assert.Equal("ユーザー小", Now("SELECT SmlIndex FROM Cyvirel_Ind WHERE ID=40002"))
         Kind(3)                                                     ' 資材の目次は編集できない
-        frmTop.vsgGroup2.Select(1, 1)
+        frmTop.vsgGroup2.Select(1, frmTop.vsgGroup2.Cols.Count - 1)
         Raise(frmTop.vsgGroup2, "OnKeyDown", New KeyEventArgs(Keys.V Or Keys.Control))
         Assert.Null(frmTop.vsgGroup2.Editor)
         Raise(frmTop.vsgGroup0, "OnKeyDown", New KeyEventArgs(Keys.Enter))

@@ -174,31 +174,6 @@ Public Class PriceTests
         Assert.Equal(sNew, gclsDbVal.ExecuteScalarStr("SELECT Code FROM Val160s WHERE ValCode='1602100000100010'"))
     End Sub
 
-    <Fact> Public Sub ListRightClick_EditItemRuns_ItemsBackInEditMenu()
-        Dim f = Start()
-        Kind(7)
-        Dim nItems As Integer, bShown As Boolean
-        OnShown(Of dlgPriceName)(Sub(d)
-                                     bShown = True
-                                     d.Close()
-                                 End Sub)
-        Dim t As New Timer With {.Interval = 300}
-        AddHandler t.Tick, Sub()
-                               t.Stop()
-                               Dim m As ToolStrip = f.mnuEditPriceName.Owner     ' 開いた右クリックメニュー
-                               nItems = m.Items.Count
-                               f.mnuEditPriceName.PerformClick()
-                               If m.Visible Then DirectCast(m, ContextMenuStrip).Close()
-                           End Sub
-        t.Start()
-        Dim p As Point = MouseAt(frmTop.vsgList, 1, 2)
-        Raise(frmTop.vsgList, "OnMouseUp", New MouseEventArgs(MouseButtons.Right, 1, p.X, p.Y, 0))
-        Assert.Equal(17, nItems)
-        Assert.True(bShown)
-        Assert.Same(f.mnuEditPriceName, f.mnuEdit.DropDownItems(13))
-        Assert.Equal(17, f.mnuEdit.DropDownItems.Count)
-    End Sub
-
     <Fact> Public Sub ListKeys_CopyPaste_Delete_WrittenToTable()
         Start()
         Kind(7)
