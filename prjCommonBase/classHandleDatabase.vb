@@ -403,6 +403,9 @@ Public Class classHandleDatabase
     '   機能：Access の SQL を SQLite が解釈できる形にする
     '   '...' の文字と [...] の名前の中は変えない
     '=========================================================================
+    ' BETWEEN の両端に書かれる数の式 (例: -10001, 10001 + 10000 - 1)
+    Private Const csNumExpr As String = "-?\s*\d+(?:\.\d+)?(?:\s*[-+]\s*\d+(?:\.\d+)?)*"
+
     Private Function ConvertSql(ByVal sSql As String) As String
 
         Dim m As Match
@@ -447,6 +450,8 @@ Public Class classHandleDatabase
                     sCode = sSql.Substring(nPos, nEnd - nPos + 1)
                     sCode = Regex.Replace(sCode, "\bDELETE\s*\*\s*FROM\b", "DELETE FROM", RegexOptions.IgnoreCase)
                     sCode = Regex.Replace(sCode, "\bMOD\b", "%", RegexOptions.IgnoreCase)
+                    ' Jet の BETWEEN a AND b は a > b でも範囲になる → 小さい方から大きい方へ
+                    sCode = Regex.Replace(sCode, "\bBETWEEN\s+(" & csNumExpr & ")\s+AND\s+(" & csNumExpr & ")", "BETWEEN min($1, $2) AND max($1, $2)", RegexOptions.IgnoreCase)
                     sCode = sCode.Replace("&", "||")
                     sCode = Regex.Replace(sCode, "\b(ISNULL|LEFT|RIGHT|INSTR)\s*\(", "Jet$1(", RegexOptions.IgnoreCase)
                     sCode = Regex.Replace(sCode, "(?<![\w\[]|(CREATE|DROP)\s+(UNIQUE\s+)?)INDEX(?![\w\]])", "[Index]", RegexOptions.IgnoreCase)

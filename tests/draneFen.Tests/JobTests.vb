@@ -67,7 +67,8 @@ Public Class JobTests
             ._cmdIndexAdd_3.PerformClick()                      ' 小目次の追加
             Pump()
             Assert.Equal("2", Now("SELECT COUNT(*) FROM Cyvirel_Ind WHERE [ID] BETWEEN 40001 AND 40099"))
-            Assert.Equal("9890001000", Now("SELECT StrtCode FROM Cyvirel_Ind WHERE [ID]=40002"))
+            ' 新しい小目次は選んだ行の上に入る (ID は並べ直される)
+            Assert.Equal("9890001000", Now("SELECT StrtCode FROM Cyvirel_Ind WHERE [ID]=40001"))
             ' 編集: 32 バイトを超える名前は断られ、正しい名前は保存される
             Type(.vsgGroup3, 2, 3, New String("あ"c, 17))
             Assert.Contains("入力した文字が長すぎます。", Messages)

@@ -30,12 +30,15 @@ Public Class RuleTests
         frmTop._cmdIndexAdd_3.PerformClick()
         frmTop._cmdIndexAdd_3.PerformClick()
         Pump()
+        ' 新しいコード範囲は次の 1000 ずつ、行は選んだ行の上に入る
+        Assert.Equal("9890002000;9890003000", Now("SELECT StrtCode || ';' || EndCode FROM Cyvirel_Ind WHERE [ID]=40001"))
         Assert.Equal("9890001000;9890002000", Now("SELECT StrtCode || ';' || EndCode FROM Cyvirel_Ind WHERE [ID]=40002"))
-        Assert.Equal("9890002000;9890003000", Now("SELECT StrtCode || ';' || EndCode FROM Cyvirel_Ind WHERE [ID]=40003"))
-        ' 大目次の追加は次の 10000 の区切り
+        Assert.Equal("9890000000", Now("SELECT StrtCode FROM Cyvirel_Ind WHERE [ID]=40003"))
+        ' 大目次の追加も選んだ大目次の上に入り、元の大目次は次の 10000 の区切りへ移る
         frmTop._cmdIndexAdd_1.PerformClick()
         Pump()
-        Assert.Equal("9890003000", Now("SELECT StrtCode FROM Cyvirel_Ind WHERE [ID]=50001"))
+        Assert.Equal("9890003000", Now("SELECT StrtCode FROM Cyvirel_Ind WHERE [ID]=40001"))
+        Assert.Equal("9890002000", Now("SELECT StrtCode FROM Cyvirel_Ind WHERE [ID]=50001"))
     End Sub
 
     <Fact> Public Sub BinDelete_RenumbersIndexInBothDatabases()
