@@ -13,7 +13,7 @@ Public Class ControlArrayFormTests
     Private Shared mbStarted As Boolean
     Private mForm As Form
 
-    ' 起動 (一度だけ): ユーザー単価の大目次 10001 が一つある
+    ' 起動 (一度だけ): ユーザー単価の大目次 10001 が一つある (中・小目次はプログラムが作るときと同じ "-")
     Private Shared Sub Start()
         If mbStarted Then Exit Sub
         mbStarted = True
@@ -21,7 +21,7 @@ Public Class ControlArrayFormTests
         If IO.Directory.Exists(sDir & "File") Then IO.Directory.Delete(sDir & "File", True)
         My.Computer.FileSystem.CopyDirectory(sDir & "Template", sDir & "File")
         Dim db As New classHandleDatabase With {.ConnectionPath = sDir & "File/Data/LpCyvirel.mdb"}
-        db.Execute("INSERT INTO Cyvirel_Ind ([ID],StrtCode,EndCode,BigIndex,MdlIndex,SmlIndex) VALUES (10001,'9890000000','9890001000','外構','','')")
+        db.Execute("INSERT INTO Cyvirel_Ind ([ID],StrtCode,EndCode,BigIndex,MdlIndex,SmlIndex) VALUES (10001,'9890000000','9890001000','外構','-','-')")
         db.ConnectionClose() : db.ConnectionDispose()
         Dim forms As Object = mAsm.GetType("draneFen.My.MyProject").GetProperty("Forms", ALL).GetValue(Nothing)
         forms.frmMain.Show()
