@@ -5,7 +5,7 @@ CREATE TABLE Environ (ID INT, SetName TEXT COLLATE NOCASE);
 CREATE TABLE Version (Ver TEXT COLLATE NOCASE);
 CREATE TABLE OpenChk (MdbName TEXT COLLATE NOCASE, Version TEXT COLLATE NOCASE);
 CREATE TABLE PlantTable (Code TEXT COLLATE NOCASE, Kind TEXT COLLATE NOCASE, Col INT, HC INT);
--- 60: 親プログラムの種類 (0 = 見積ランド geMit, 1 = ランド geDob)、61: 年度 (先頭4桁)
+-- 60: 親プログラムの種類 (0 = geMit, 1 = geDob)、61: 年度 (先頭4桁)
 INSERT INTO Environ VALUES (60, '0');
 INSERT INTO Environ VALUES (61, '2012');
 INSERT INTO Version VALUES ('1,0,0');

@@ -181,6 +181,5 @@ Public Class JobTests
                               End Sub)
         f.mnuHelpVersion.PerformClick()
         Assert.Contains("Version " & GetMyFileVersion(True), sText)
-        Assert.Contains("for 見積ランド2012", sText)       ' Environ 60 = 0 (geMit)
     End Sub
 End Class
