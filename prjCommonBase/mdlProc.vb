@@ -165,12 +165,14 @@ GSPRICE_END:
         Return Decimal.Truncate(cValue * f) / f
     End Function
 
-    ' Shift-JIS のバイト数 (004 mdlProc と同じ。005 も呼ぶ)
+    ' Shift-JIS のバイト数 (004 と 005 が呼ぶ)
     Public Function GetLenB(ByVal sText As String) As Short
         On Error Resume Next
+
         If sText IsNot Nothing Then
             Return System.Text.Encoding.GetEncoding("Shift-JIS").GetByteCount(sText)
         End If
+
         Return 0
     End Function
 

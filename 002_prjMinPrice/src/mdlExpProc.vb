@@ -17,8 +17,7 @@ Friend Module mdlExpProc
 
 	'切捨て (nDigit 桁。負は 10^n の位)
 	Public Function RoundDown(ByVal cValue As Decimal, ByVal nDigit As Integer) As Decimal
-		Dim f As Decimal = CDec(10 ^ nDigit)
-		Return Decimal.Truncate(cValue * f) / f
+		Return GW_RoundDown(cValue, nDigit)
 	End Function
 
 	'切上げ (nDigit 桁。負は 10^n の位)
@@ -48,13 +47,10 @@ Friend Module mdlExpProc
 
 	'左から nByte バイト (全角は2バイト) まで。全角文字を途中で切らない
 	Public Function CarefulLeftB(ByVal sText As String, ByVal nByte As Integer) As String
-		Dim n As Integer = 0
-		Dim i As Integer
-		For i = 0 To Len(sText) - 1
-			Dim ch As Char = sText.Chars(i)
-			n += If(AscW(ch) < &H80 OrElse (AscW(ch) >= &HFF61 And AscW(ch) <= &HFF9F), 1, 2)
-			If n > nByte Then Exit For
-		Next
+		Dim i As Integer = 0
+		Do While i < Len(sText) AndAlso GetLenB(Left(sText, i + 1)) <= nByte
+			i += 1
+		Loop
 		Return Left(sText, i)
 	End Function
 

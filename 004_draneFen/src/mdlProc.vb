@@ -622,16 +622,6 @@ ErrorHandle:
         End Select
     End Function
 
-    Public Function GetLenB(ByVal sText As String) As Short
-        On Error Resume Next
-
-        If sText IsNot Nothing Then
-            Return System.Text.Encoding.GetEncoding("Shift-JIS").GetByteCount(sText)
-        End If
-
-        Return 0
-    End Function
-
     Public Function GetLeftB(ByVal sText As String, ByVal lLength As Integer) As String
         Dim lIndex As Integer, lIndexLen As Integer
         On Error Resume Next
