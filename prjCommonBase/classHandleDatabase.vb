@@ -141,11 +141,11 @@ Public Class classHandleDatabase
     '=========================================================================
     '   機能：SELECT の結果を返す(列は SELECT の順、書き換えてよい表)
     '=========================================================================
-    Public Function DataTable(ByVal sSql As String) As System.Data.DataTable
+    Public Function DataTable(ByVal sSql As String, ParamArray vParams() As Object) As System.Data.DataTable
 
         Dim dt As New System.Data.DataTable
 
-        Using cmd As SqliteCommand = MakeCommand(sSql)
+        Using cmd As SqliteCommand = MakeCommand(sSql, vParams)
             Using da As New SqliteDataAdapter(cmd)
                 da.Fill(dt)
             End Using
@@ -154,8 +154,8 @@ Public Class classHandleDatabase
 
     End Function
 
-    Public Sub Execute(ByVal sSql As String)
-        Using cmd As SqliteCommand = MakeCommand(sSql)
+    Public Sub Execute(ByVal sSql As String, ParamArray vParams() As Object)
+        Using cmd As SqliteCommand = MakeCommand(sSql, vParams)
             cmd.ExecuteNonQuery()
         End Using
     End Sub
@@ -392,11 +392,17 @@ Public Class classHandleDatabase
 #Region "Access の SQL を SQLite に"
 
     ' 接続(無ければ開く)とトランザクションを付けたコマンド
-    Private Function MakeCommand(ByVal sSql As String) As SqliteCommand
+    ' vParams: SQL の ? に順に渡す値 (新しく書く SQL は値をこれで渡す)
+    Private Function MakeCommand(ByVal sSql As String, Optional ByVal vParams() As Object = Nothing) As SqliteCommand
         ConnectionOpen()
         MakeCommand = mcn.CreateCommand()
         MakeCommand.Transaction = mtr
         If sSql <> "" Then MakeCommand.CommandText = ConvertSql(sSql)
+        If vParams IsNot Nothing Then
+            For Each v As Object In vParams
+                MakeCommand.Parameters.Add(New SqliteParameter With {.Value = v})
+            Next
+        End If
     End Function
 
     '=========================================================================
@@ -568,10 +574,10 @@ Public Class classHandleDatabase
 
     ' 条件が真(0 でない数)か
     Private Shared Function IsTrue(ByVal v As Object) As Boolean
-        IsTrue = Not IsDBNull(v) AndAlso Not v Is Nothing AndAlso IsNumeric(v) AndAlso CDbl(v) <> 0
+        IsTrue = IsNumeric(v) AndAlso CDbl(v) <> 0
     End Function
 
-    ' Null なら Null、そうでなければ文字
+    ' Null か
     Private Shared Function IsNullArg(ByVal v As Object) As Boolean
         IsNullArg = v Is Nothing OrElse IsDBNull(v)
     End Function
@@ -631,18 +637,13 @@ Public Class classHandleDatabase
         End Function
     End Class
 
-    ' InStr([開始,] 文字, 探す文字) 大文字と小文字を区別しない(Jet と同じ)
-    <SqliteFunction(Name:="JetInStr", Arguments:=-1, FuncType:=FunctionType.Scalar)>
+    ' InStr(文字, 探す文字) 大文字と小文字を区別しない(Jet と同じ)
+    <SqliteFunction(Name:="JetInStr", Arguments:=2, FuncType:=FunctionType.Scalar)>
     Private Class fncInStr
         Inherits SqliteFunction
         Public Overrides Function Invoke(ByVal args() As Object) As Object
-            Dim nStart As Integer = 1
-            If args.Length > 2 Then
-                nStart = CInt(args(0))
-                args = New Object() {args(1), args(2)}
-            End If
             If IsNullArg(args(0)) OrElse IsNullArg(args(1)) Then Return DBNull.Value
-            Return CLng(InStr(nStart, CStr(args(0)), CStr(args(1)), CompareMethod.Text))
+            Return CLng(InStr(CStr(args(0)), CStr(args(1)), CompareMethod.Text))
         End Function
     End Class
 

@@ -71,7 +71,7 @@ Friend Class DlgExpCalcTouki
 		On Error Resume Next
 		Dim nMdl As Integer
 		'地域 (Mdl 23) と補正 (Mdl 26) の一覧
-		Using dt As DataTable = gclsDbExp.DataTable("SELECT * FROM Expenses WHERE [Big] = " & CInt(eBig) & " And ([Mdl] = 23 Or [Mdl] = 26) And [Sml] > 0 ORDER BY [ID];")
+		Using dt As DataTable = gclsDbExp.DataTable("SELECT * FROM Expenses WHERE [Big] = ? And ([Mdl] = 23 Or [Mdl] = 26) And [Sml] > 0 ORDER BY [ID];", CInt(eBig))
 			If dt IsNot Nothing Then
 				For Each r As DataRow In dt.Rows
 					nMdl = ThatsNullNum(r("Mdl"), 0)

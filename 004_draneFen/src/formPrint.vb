@@ -79,6 +79,7 @@ Friend Class formPrint
         Dim nPrice() As Integer
         Dim nRow, r, i, n As Integer
         Dim sSql As String
+        Dim vParams() As Object
 
         doc = New C1PrintDocument
         With doc.PageLayout.PageSettings
@@ -126,23 +127,28 @@ Friend Class formPrint
                 If .GetCellCheck(nRow, 3) = C1.Win.C1FlexGrid.CheckEnum.Checked And Not (nRow < .Rows.Count - 1 AndAlso .Rows(nRow + 1).Node.Level > .Rows(nRow).Node.Level) Then
                     Select Case geKind
                         Case genmKind.geKindKen
-                            sSql = "SELECT * FROM Cyvirel_Base WHERE [県ID]=" & ToLong(.Item(nRow, 0)) & " AND [種別ID]=" & ToLong(.Item(nRow, 1)) & " ORDER BY [Index],Code;"
+                            sSql = "SELECT * FROM Cyvirel_Base WHERE [県ID]=? AND [種別ID]=? ORDER BY [Index],Code;"
+                            vParams = {ToLong(.Item(nRow, 0)), ToLong(.Item(nRow, 1))}
                             '県単価の単価の名称は目次から
-                            Using dtInd As DataTable = gclsDbCyvirel.DataTable("SELECT * FROM Cyvirel_Base_Ind WHERE [県ID]=" & ToLong(.Item(nRow, 0)) & " AND [種別ID]=" & ToLong(.Item(nRow, 1)) & ";")
+                            Using dtInd As DataTable = gclsDbCyvirel.DataTable("SELECT * FROM Cyvirel_Base_Ind WHERE [県ID]=? AND [種別ID]=?;", vParams)
                                 For i = 0 To UBound(nPrice)
                                     rt.Cells(0, 3 + i).Text = ToStr(dtInd.Rows(0).Item("Price" & nPrice(i)))
                                 Next
                             End Using
                         Case genmKind.geKindWod
-                            sSql = "SELECT * FROM Woody WHERE LEFT(Code,4)='" & ToStr(.Item(nRow, 0)) & "' ORDER BY cName,HC,Code;"
+                            sSql = "SELECT * FROM Woody WHERE LEFT(Code,4)=? ORDER BY cName,HC,Code;"
+                            vParams = {ToStr(.Item(nRow, 0))}
                         Case genmKind.geKindWds
-                            sSql = "SELECT * FROM WoodySub WHERE LEFT(Code,7)='" & ToStr(.Item(nRow, 0)) & "' AND RIGHT(Code,4)<>'0000' ORDER BY HC;"
+                            sSql = "SELECT * FROM WoodySub WHERE LEFT(Code,7)=? AND RIGHT(Code,4)<>'0000' ORDER BY HC;"
+                            vParams = {ToStr(.Item(nRow, 0))}
                         Case genmKind.geKindPac
                             sSql = "SELECT PStandCode AS Code,pName AS cName,pStand AS cStand,pUnit AS cUnit,Price AS Price1,PriceKen AS Price2,PriceKei AS Price3 FROM Cyvirel_PackageStand WHERE PStandCode>='10000' ORDER BY PStandCode;"
+                            vParams = {}
                         Case Else
-                            sSql = "SELECT * FROM Cyvirel WHERE Code>='" & ToStr(.Item(nRow, 1)) & "' AND Code<'" & ToStr(.Item(nRow, 2)) & "' ORDER BY [Index],Code;"
+                            sSql = "SELECT * FROM Cyvirel WHERE Code>=? AND Code<? ORDER BY [Index],Code;"
+                            vParams = {ToStr(.Item(nRow, 1)), ToStr(.Item(nRow, 2))}
                     End Select
-                    Using dt As DataTable = gclsDbCyvirel.DataTable(sSql)
+                    Using dt As DataTable = gclsDbCyvirel.DataTable(sSql, vParams)
                         If dt IsNot Nothing AndAlso dt.Rows.Count > 0 Then
                             '目次の見出し
                             r = rt.Rows.Count

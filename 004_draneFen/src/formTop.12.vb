@@ -303,12 +303,14 @@ Partial Friend Class formTop
                     End Select
                 End If
                 If sField <> "" Then
+                    '値は数か、文字 (空は Null)
+                    Dim vValue As Object = sValue
                     If sField = "HC" Or Microsoft.VisualBasic.Left(sCol, 6) Like "Price#" Then
-                        sValue = Str(ToCur(sValue))
-                    Else
-                        sValue = GS_Chon(sValue)
+                        vValue = ToCur(sValue)
+                    ElseIf sValue = "" Then
+                        vValue = DBNull.Value
                     End If
-                    gclsDbCyvirel.Execute("UPDATE " & sTable & " SET [" & sField & "]=" & sValue & " WHERE " & IIf(geKind = genmKind.geKindPac, "PStandCode", "Code") & "=" & GS_Chon(sCode) & ";")
+                    gclsDbCyvirel.Execute("UPDATE " & sTable & " SET [" & sField & "]=? WHERE " & IIf(geKind = genmKind.geKindPac, "PStandCode", "Code") & "=?;", vValue, sCode)
                     If sCol = "Code" Then
                         'コード変換
                         Call G_ValCode(sCode, .Item(e.Row, "Code"))

@@ -278,7 +278,7 @@ Partial Friend Class formTop
 
         For Each sTableName In gclsDbVal.GetDbTableNames()
             If sTableName Like "Val###s" Then
-                gclsDbVal.Execute("UPDATE " & sTableName & " SET [Code]='" & Replace(sNewCode, "'", "''") & "' WHERE [Code]='" & Replace(sOldCode, "'", "''") & "';")
+                gclsDbVal.Execute("UPDATE " & sTableName & " SET [Code]=? WHERE [Code]=?;", sNewCode, sOldCode)
             End If
         Next
 
