@@ -22,11 +22,7 @@ Module mdlSpeProc
 
     Public Function ThatsNullInt(ByVal vValue As Object, Optional ByVal nInit As Integer = 0) As Integer
         On Error GoTo ERR_HANDLE
-        If IsNumeric(vValue) Then
-            ThatsNullInt = CInt(vValue)
-        Else
-            ThatsNullInt = nInit
-        End If
+        ThatsNullInt = CInt(ThatsNullNum(vValue, nInit))
         Exit Function
 ERR_HANDLE:
         ThatsNullInt = nInit
@@ -34,16 +30,7 @@ ERR_HANDLE:
     End Function
 
     Public Function ThatsNullCur(ByVal vValue As Object, Optional ByVal cInit As Decimal = 0) As Decimal
-        On Error GoTo ERR_HANDLE
-        If IsNumeric(vValue) Then
-            ThatsNullCur = CDec(vValue)
-        Else
-            ThatsNullCur = cInit
-        End If
-        Exit Function
-ERR_HANDLE:
-        ThatsNullCur = cInit
-        Err.Clear()
+        ThatsNullCur = ThatsNullNum(vValue, cInit)
     End Function
 
     ''' <summary>
