@@ -7,21 +7,14 @@ Option Explicit On
 Public Class classComboBoxItem
 
     Private msText As String        ' 表示する文字列
-    Private mnItemData As Integer   ' 項目に付けた数値
 
     Public Sub New(ByVal sText As String, ByVal nItemData As Integer)
         msText = sText
-        mnItemData = nItemData
+        ItemData = nItemData
     End Sub
 
-    Public Property ItemData() As Integer
-        Get
-            Return mnItemData
-        End Get
-        Set(ByVal value As Integer)
-            mnItemData = value
-        End Set
-    End Property
+    ' 項目に付けた数値
+    Public ReadOnly Property ItemData() As Integer
 
     ' コンボボックスには文字列を表示する
     Public Overrides Function ToString() As String

@@ -142,10 +142,6 @@ Namespace C1.C1Preview
             End With
         End Function
 
-        Friend Shared Function DefaultFont() As Font
-            Return Control.DefaultFont
-        End Function
-
         ''' <summary>文字の大きさ (mm)。ポイントのフォントのまま画素で測って mm に直す</summary>
         Private Shared Function MeasureMm(ByVal g As Graphics, ByVal s As String, ByVal font As Font, ByVal dWidthMm As Double) As SizeF
             Dim sz As SizeF = g.MeasureString(s, font, CInt(Math.Max(dWidthMm, 1) * g.DpiX / 25.4))
@@ -161,7 +157,7 @@ Namespace C1.C1Preview
         Private Function BandHeight(ByVal band As RenderObject, ByVal g As Graphics, ByVal dWidth As Double) As Double
             If band Is Nothing Then Return 0
             If band.Height IsNot Nothing Then Return band.Height.Mm
-            Dim font As Font = If(Style.FindFont(band.Style), DefaultFont())
+            Dim font As Font = If(Style.FindFont(band.Style), Control.DefaultFont)
             Return MeasureMm(g, TextOf(band, 1), font, dWidth).Height
         End Function
 
@@ -242,7 +238,7 @@ Namespace C1.C1Preview
         Friend Function CellFont(ByVal rt As RenderTable, ByVal r As Integer, ByVal c As Integer) As Font
             Dim cell As TableCell = rt.FindCell(r, c)
             Dim grp As TableVectorGroup = rt.GroupOf(r)
-            Return If(Style.FindFont(If(cell Is Nothing, Nothing, cell.Style), rt.Cols(c).Style, If(grp Is Nothing, Nothing, grp.Style), rt.CellStyle, rt.Style), DefaultFont())
+            Return If(Style.FindFont(If(cell Is Nothing, Nothing, cell.Style), rt.Cols(c).Style, If(grp Is Nothing, Nothing, grp.Style), rt.CellStyle, rt.Style), Control.DefaultFont)
         End Function
 
         ''' <summary>行の高さ: 指定がなければ 1 行分のセルの文字の高さ</summary>
@@ -328,7 +324,7 @@ Namespace C1.C1Preview
 
         Private Shared Sub DrawBand(ByVal g As Graphics, ByVal band As RenderObject, ByVal rc As RectangleF, ByVal iPageNo As Integer)
             If band Is Nothing Then Return
-            DrawText(g, TextOf(band, iPageNo), If(Style.FindFont(band.Style), DefaultFont()), rc, Style.FindAlignHorz(band.Style), False)
+            DrawText(g, TextOf(band, iPageNo), If(Style.FindFont(band.Style), Control.DefaultFont), rc, Style.FindAlignHorz(band.Style), False)
         End Sub
 
         ''' <summary>ページ iPage (0 から) を描く</summary>

@@ -31,8 +31,8 @@ Namespace C1.C1Preview
         Private ReadOnly mCells As New Dictionary(Of Long, TableCell)
         Friend ReadOnly Groups As New List(Of TableVectorGroup)
 
-        Public ReadOnly Property Rows() As New TableRowCollection
-        Public ReadOnly Property Cols() As New TableColCollection
+        Public ReadOnly Property Rows() As New TableVectorCollection(Of TableRow)
+        Public ReadOnly Property Cols() As New TableVectorCollection(Of TableCol)
         Public ReadOnly Property CellStyle() As New Style
         Public Property SplitVertBehavior() As SplitBehaviorEnum
         Public Property RepeatGridLinesHorz() As Boolean
@@ -114,8 +114,9 @@ Namespace C1.C1Preview
         End Sub
     End Class
 
-    Public Class TableRowCollection
-        Private ReadOnly mItems As New List(Of TableRow)
+    ''' <summary>表の行・列の集まり。Count を増やすと足し、減らすと削る</summary>
+    Public Class TableVectorCollection(Of T As New)
+        Private ReadOnly mItems As New List(Of T)
 
         Public Property Count() As Integer
             Get
@@ -123,40 +124,16 @@ Namespace C1.C1Preview
             End Get
             Set(ByVal value As Integer)
                 While mItems.Count < value
-                    mItems.Add(New TableRow)
+                    mItems.Add(New T)
                 End While
                 If mItems.Count > value Then mItems.RemoveRange(value, mItems.Count - value)
             End Set
         End Property
 
         ''' <summary>数を超える番号は表に加えない (読むだけ)</summary>
-        Default Public ReadOnly Property Item(ByVal index As Integer) As TableRow
+        Default Public ReadOnly Property Item(ByVal index As Integer) As T
             Get
-                If index >= mItems.Count Then Return New TableRow
-                Return mItems(index)
-            End Get
-        End Property
-    End Class
-
-    Public Class TableColCollection
-        Private ReadOnly mItems As New List(Of TableCol)
-
-        Public Property Count() As Integer
-            Get
-                Return mItems.Count
-            End Get
-            Set(ByVal value As Integer)
-                While mItems.Count < value
-                    mItems.Add(New TableCol)
-                End While
-                If mItems.Count > value Then mItems.RemoveRange(value, mItems.Count - value)
-            End Set
-        End Property
-
-        ''' <summary>数を超える番号は表に加えない (読むだけ)</summary>
-        Default Public ReadOnly Property Item(ByVal index As Integer) As TableCol
-            Get
-                If index >= mItems.Count Then Return New TableCol
+                If index >= mItems.Count Then Return New T
                 Return mItems(index)
             End Get
         End Property

@@ -18,7 +18,6 @@ Namespace C1.C1Preview
     End Enum
 
     Public Class Style
-        Private mFont As Font
         Private mBackColor As Color?
         Private mAlignHorz As AlignHorzEnum?
         Private mAlignVert As AlignVertEnum?
@@ -27,13 +26,6 @@ Namespace C1.C1Preview
         Public ReadOnly Property Padding() As New PaddingDef
 
         Public Property Font() As Font
-            Get
-                Return mFont
-            End Get
-            Set(ByVal value As Font)
-                mFont = value
-            End Set
-        End Property
 
         Public Property BackColor() As Color
             Get
@@ -64,7 +56,7 @@ Namespace C1.C1Preview
 
         ' 内側から順に見て、最初に設定のある値を返す
         Friend Shared Function FindFont(ByVal ParamArray styles() As Style) As Font
-            Return styles.Where(Function(s) s IsNot Nothing AndAlso s.mFont IsNot Nothing).Select(Function(s) s.mFont).FirstOrDefault()
+            Return styles.Where(Function(s) s IsNot Nothing AndAlso s.Font IsNot Nothing).Select(Function(s) s.Font).FirstOrDefault()
         End Function
 
         Friend Shared Function FindBackColor(ByVal ParamArray styles() As Style) As Color
