@@ -46,23 +46,16 @@ Namespace C1.Win.C1FlexGrid
         Private mCommitting As Boolean
 
         ' 設定
-        Private mAllowEditing As Boolean = True
         Private mAllowMerging As AllowMergingEnum = AllowMergingEnum.None
         Private mAllowMergingFixed As AllowMergingEnum = AllowMergingEnum.None
-        Private mAllowResizing As AllowResizingEnum = AllowResizingEnum.Columns
-        Private mAllowSorting As AllowSortingEnum = AllowSortingEnum.SingleColumn
-        Private mAllowDragging As AllowDraggingEnum = AllowDraggingEnum.None
         Private mBorderStyle As Util.BaseControls.BorderStyleEnum = Util.BaseControls.BorderStyleEnum.Fixed3D
         Private mComboList As String = ""
         Private mExtendLastCol As Boolean
         Private mFocusRect As FocusRectEnum = FocusRectEnum.Light
         Private mHighLight As HighLightEnum = HighLightEnum.Always
-        Private mKeyActionEnter As KeyActionEnum = KeyActionEnum.MoveDown
         Private mScrollBars As ScrollBars = ScrollBars.Both
         Private mSelectionMode As SelectionModeEnum = SelectionModeEnum.Default
-        Private mShowButtons As ShowButtonsEnum = ShowButtonsEnum.WhenEditing
         Private mDropMode As DropModeEnum = DropModeEnum.None
-        Private mAutoResize As Boolean
         Private mColumnInfo As String = ""
         Private mStyleInfo As String = ""
         Private mSortCol As Integer = -1
@@ -75,8 +68,8 @@ Namespace C1.Win.C1FlexGrid
         Public Event BeforeRowColChange As RangeEventHandler
         Public Event AfterRowColChange As RangeEventHandler
         Public Event RowColChange As EventHandler
-        Public Event BeforeSort As SortColEventHandler
-        Public Event AfterSort As SortColEventHandler
+        Public Event BeforeSort(ByVal sender As Object, ByVal e As SortColEventArgs)
+        Public Event AfterSort(ByVal sender As Object, ByVal e As SortColEventArgs)
         Public Event CellButtonClick As RowColEventHandler
         Public Event ComboCloseUp As RowColEventHandler
 
@@ -132,14 +125,7 @@ Namespace C1.Win.C1FlexGrid
             End Get
         End Property
 
-        Public Property AllowEditing() As Boolean
-            Get
-                Return mAllowEditing
-            End Get
-            Set(ByVal value As Boolean)
-                mAllowEditing = value
-            End Set
-        End Property
+        Public Property AllowEditing As Boolean = True
 
         Public Property AllowMerging() As AllowMergingEnum
             Get
@@ -162,32 +148,11 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Public Property AllowResizing() As AllowResizingEnum
-            Get
-                Return mAllowResizing
-            End Get
-            Set(ByVal value As AllowResizingEnum)
-                mAllowResizing = value
-            End Set
-        End Property
+        Public Property AllowResizing As AllowResizingEnum = AllowResizingEnum.Columns
 
-        Public Property AllowSorting() As AllowSortingEnum
-            Get
-                Return mAllowSorting
-            End Get
-            Set(ByVal value As AllowSortingEnum)
-                mAllowSorting = value
-            End Set
-        End Property
+        Public Property AllowSorting As AllowSortingEnum = AllowSortingEnum.SingleColumn
 
-        Public Property AllowDragging() As AllowDraggingEnum
-            Get
-                Return mAllowDragging
-            End Get
-            Set(ByVal value As AllowDraggingEnum)
-                mAllowDragging = value
-            End Set
-        End Property
+        Public Property AllowDragging As AllowDraggingEnum = AllowDraggingEnum.None
 
         Public Property DropMode() As DropModeEnum
             Get
@@ -199,14 +164,7 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Public Property AutoResize() As Boolean
-            Get
-                Return mAutoResize
-            End Get
-            Set(ByVal value As Boolean)
-                mAutoResize = value
-            End Set
-        End Property
+        Public Property AutoResize As Boolean
 
         Public Shadows Property BorderStyle() As Util.BaseControls.BorderStyleEnum
             Get
@@ -258,14 +216,7 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Public Property KeyActionEnter() As KeyActionEnum
-            Get
-                Return mKeyActionEnter
-            End Get
-            Set(ByVal value As KeyActionEnum)
-                mKeyActionEnter = value
-            End Set
-        End Property
+        Public Property KeyActionEnter As KeyActionEnum = KeyActionEnum.MoveDown
 
         Public Property ScrollBars() As ScrollBars
             Get
@@ -287,14 +238,7 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Public Property ShowButtons() As ShowButtonsEnum
-            Get
-                Return mShowButtons
-            End Get
-            Set(ByVal value As ShowButtonsEnum)
-                mShowButtons = value
-            End Set
-        End Property
+        Public Property ShowButtons As ShowButtonsEnum = ShowButtonsEnum.WhenEditing
 
         ''' <summary>デザイナーの列の設定。先頭の「列数,固定列数」だけを使う。</summary>
         Public Property ColumnInfo() As String
@@ -355,9 +299,7 @@ Namespace C1.Win.C1FlexGrid
         End Property
 
         Public Function GetData(ByVal row As Integer, ByVal col As Integer) As Object
-            Dim cd As CellData = CellOf(row, col, False)
-            If cd Is Nothing Then Return Nothing
-            Return cd.Value
+            Return CellOf(row, col, False)?.Value
         End Function
 
         Public Function GetData(ByVal row As Integer, ByVal colName As String) As Object
@@ -402,8 +344,8 @@ Namespace C1.Win.C1FlexGrid
             If v Is Nothing OrElse TypeOf v Is DBNull Then Return ""
             Dim fmt As String = mCols(col).Format
             If fmt = "" Then
-                Dim cd As CellData = CellOf(row, col, False)
-                If cd IsNot Nothing AndAlso cd.Style IsNot Nothing Then fmt = cd.Style.Format
+                Dim cs As CellStyle = GetCellStyle(row, col)
+                If cs IsNot Nothing Then fmt = cs.Format
             End If
             If fmt <> "" AndAlso (IsNumeric(v) AndAlso Not TypeOf v Is String OrElse TypeOf v Is Date) Then
                 Return Microsoft.VisualBasic.Format(v, fmt)
@@ -427,10 +369,6 @@ Namespace C1.Win.C1FlexGrid
             Return r
         End Function
 
-        Public Sub RemoveItem()
-            If mRows.Count > mRows.Fixed Then mRows.Remove(mRows.Count - 1)
-        End Sub
-
         Public Sub RemoveItem(ByVal index As Integer)
             mRows.Remove(index)
         End Sub
@@ -451,22 +389,15 @@ Namespace C1.Win.C1FlexGrid
         End Property
 
         ''' <summary>選ばれている範囲の文字列 (列はタブ、行は CR 区切り)。</summary>
-        Public Property Clip() As String
+        Public ReadOnly Property Clip() As String
             Get
                 If mRow < 0 OrElse mCol < 0 Then Return ""
                 Return Selection.Clip
             End Get
-            Set(ByVal value As String)
-                If mRow < 0 OrElse mCol < 0 Then Return
-                Dim rg As CellRange = Selection
-                rg.Clip = value
-            End Set
         End Property
 
         Public Function GetUserData(ByVal row As Integer, ByVal col As Integer) As Object
-            Dim cd As CellData = CellOf(row, col, False)
-            If cd Is Nothing Then Return Nothing
-            Return cd.UserData
+            Return CellOf(row, col, False)?.UserData
         End Function
 
         Public Sub SetUserData(ByVal row As Integer, ByVal col As Integer, ByVal data As Object)
@@ -474,9 +405,7 @@ Namespace C1.Win.C1FlexGrid
         End Sub
 
         Public Function GetCellStyle(ByVal row As Integer, ByVal col As Integer) As CellStyle
-            Dim cd As CellData = CellOf(row, col, False)
-            If cd Is Nothing Then Return Nothing
-            Return cd.Style
+            Return CellOf(row, col, False)?.Style
         End Function
 
         Friend Sub SetCellStyle(ByVal row As Integer, ByVal col As Integer, ByVal style As CellStyle)
@@ -485,9 +414,7 @@ Namespace C1.Win.C1FlexGrid
         End Sub
 
         Public Function GetCellCheck(ByVal row As Integer, ByVal col As Integer) As CheckEnum
-            Dim cd As CellData = CellOf(row, col, False)
-            If cd Is Nothing Then Return CheckEnum.None
-            Return cd.Check
+            Return If(CellOf(row, col, False)?.Check, CheckEnum.None)
         End Function
 
         Friend Sub SetCellCheck(ByVal row As Integer, ByVal col As Integer, ByVal check As CheckEnum)
@@ -496,9 +423,7 @@ Namespace C1.Win.C1FlexGrid
         End Sub
 
         Private Function GetCellImage(ByVal row As Integer, ByVal col As Integer) As Image
-            Dim cd As CellData = CellOf(row, col, False)
-            If cd Is Nothing Then Return Nothing
-            Return cd.Image
+            Return CellOf(row, col, False)?.Image
         End Function
 
         Public Sub SetCellImage(ByVal row As Integer, ByVal col As Integer, ByVal img As Image)
@@ -591,7 +516,7 @@ Namespace C1.Win.C1FlexGrid
             If e.Cancel Then Return False
             mRow = row : mCol = col : mRowSel = rowSel : mColSel = colSel
             If mSelectionMode = SelectionModeEnum.ListBox AndAlso row >= mRows.Fixed Then
-                For Each r As Global.C1.Win.C1FlexGrid.Row In mRows
+                For Each r As Global.C1.Win.C1FlexGrid.Row In mRows.mList
                     r.mSelected = False
                 Next
                 mRows(row).mSelected = True
@@ -639,27 +564,18 @@ Namespace C1.Win.C1FlexGrid
 
 #Region "並べ替えと検索"
 
+        ''' <summary>固定行の下の行を、col の値で並べる (同じ値の行は元の順)。</summary>
         Public Sub Sort(ByVal order As SortFlags, ByVal col As Integer)
-            Sort(order, col, col)
-        End Sub
-
-        ''' <summary>固定行の下の行を、col1 から col2 の値で並べる (同じ値の行は元の順)。</summary>
-        Public Sub Sort(ByVal order As SortFlags, ByVal col1 As Integer, ByVal col2 As Integer)
             If order = SortFlags.None OrElse mRows.Count <= mRows.Fixed Then Return
             FinishEditing(True)
             Dim desc As Boolean = (order And SortFlags.Descending) <> 0
             Dim ignoreCase As Boolean = (order And SortFlags.IgnoreCase) <> 0
-            Dim cols As New List(Of Global.C1.Win.C1FlexGrid.Column)
-            For c As Integer = Math.Min(col1, col2) To Math.Max(col1, col2)
-                cols.Add(mCols(c))
-            Next
+            Dim sc As Global.C1.Win.C1FlexGrid.Column = mCols(col)
             Dim data As List(Of Global.C1.Win.C1FlexGrid.Row) = mRows.mList.GetRange(mRows.Fixed, mRows.Count - mRows.Fixed)
             Dim keyed = data.Select(Function(r, i) New KeyValuePair(Of Integer, Global.C1.Win.C1FlexGrid.Row)(i, r)).ToList()
             keyed.Sort(Function(a, b)
-                           For Each c As Global.C1.Win.C1FlexGrid.Column In cols
-                               Dim x As Integer = CompareValues(a.Value.GetCell(c, False), b.Value.GetCell(c, False), ignoreCase)
-                               If x <> 0 Then Return If(desc, -x, x)
-                           Next
+                           Dim x As Integer = CompareValues(a.Value.GetCell(sc, False), b.Value.GetCell(sc, False), ignoreCase)
+                           If x <> 0 Then Return If(desc, -x, x)
                            Return a.Key.CompareTo(b.Key)
                        End Function)
             For i As Integer = 0 To keyed.Count - 1
@@ -669,8 +585,8 @@ Namespace C1.Win.C1FlexGrid
         End Sub
 
         Private Shared Function CompareValues(ByVal a As CellData, ByVal b As CellData, ByVal ignoreCase As Boolean) As Integer
-            Dim va As Object = If(a Is Nothing, Nothing, a.Value)
-            Dim vb As Object = If(b Is Nothing, Nothing, b.Value)
+            Dim va As Object = a?.Value
+            Dim vb As Object = b?.Value
             If va Is Nothing OrElse TypeOf va Is DBNull OrElse CStr(va) = "" Then va = Nothing
             If vb Is Nothing OrElse TypeOf vb Is DBNull OrElse CStr(vb) = "" Then vb = Nothing
             If va Is Nothing AndAlso vb Is Nothing Then Return 0
@@ -1345,13 +1261,10 @@ Namespace C1.Win.C1FlexGrid
 #Region "編集"
 
         ''' <summary>編集中のエディター (TextBox か ComboBox)。編集していなければ Nothing。</summary>
-        Public Property Editor() As Control
+        Public ReadOnly Property Editor() As Control
             Get
                 Return mEditor
             End Get
-            Set(ByVal value As Control)
-                mEditor = value
-            End Set
         End Property
 
         Private Function CellComboList(ByVal row As Integer, ByVal col As Integer) As String
@@ -1362,7 +1275,7 @@ Namespace C1.Win.C1FlexGrid
         End Function
 
         Private Function CanEdit(ByVal row As Integer, ByVal col As Integer) As Boolean
-            Return mAllowEditing AndAlso row >= mRows.Fixed AndAlso col >= mCols.Fixed AndAlso row < mRows.Count AndAlso col < mCols.Count
+            Return AllowEditing AndAlso row >= mRows.Fixed AndAlso col >= mCols.Fixed AndAlso row < mRows.Count AndAlso col < mCols.Count
         End Function
 
         Public Function StartEditing() As Boolean
@@ -1441,7 +1354,7 @@ Namespace C1.Win.C1FlexGrid
             ed.Font = cs.Font
             ed.BackColor = If(mStyles.Editor.HasBackColor, mStyles.Editor.BackColor, cs.BackColor)
             ed.ForeColor = mStyles.Editor.ForeColor
-            If hasButton AndAlso mShowButtons <> ShowButtonsEnum.Never Then
+            If hasButton AndAlso ShowButtons <> ShowButtonsEnum.Never Then
                 If mCellButton Is Nothing Then
                     mCellButton = New Button
                     mCellButton.Text = "..."
@@ -1486,7 +1399,7 @@ Namespace C1.Win.C1FlexGrid
             End If
             mCommitting = True
             Try
-                Dim ve As New ValidateEditEventArgs(r, c, GetCellCheck(r, c))
+                Dim ve As New ValidateEditEventArgs(r, c)
                 RaiseEvent ValidateEdit(Me, ve)
                 If mEditor Is Nothing Then Return True
                 Dim value As Object = Nothing
@@ -1527,7 +1440,7 @@ Namespace C1.Win.C1FlexGrid
                     e.SuppressKeyPress = True
                     If CommitEdit(False, True) Then
                         Focus()
-                        If mKeyActionEnter = KeyActionEnum.MoveDown Then MoveBy(1, 0, False)
+                        If KeyActionEnter = KeyActionEnum.MoveDown Then MoveBy(1, 0, False)
                     End If
                 Case Keys.Escape
                     e.Handled = True
@@ -1625,7 +1538,7 @@ Namespace C1.Win.C1FlexGrid
                     If CanEdit(mRow, mCol) Then BeginEdit(mRow, mCol, Nothing)
                     e.Handled = True
                 Case Keys.Enter
-                    If mKeyActionEnter = KeyActionEnum.MoveDown Then MoveBy(1, 0, False)
+                    If KeyActionEnter = KeyActionEnum.MoveDown Then MoveBy(1, 0, False)
                     e.Handled = True
             End Select
         End Sub
@@ -1660,7 +1573,7 @@ Namespace C1.Win.C1FlexGrid
 
         ''' <summary>見出しの行で列の右端に近ければ、幅を変える列。</summary>
         Private Function ResizeColAt(ByVal p As Point) As Integer
-            If mAllowResizing <> AllowResizingEnum.Columns AndAlso mAllowResizing <> AllowResizingEnum.Both Then Return -1
+            If AllowResizing <> AllowResizingEnum.Columns AndAlso AllowResizing <> AllowResizingEnum.Both Then Return -1
             Dim r As Integer = HitTestRow(p.Y)
             If r < 0 OrElse r >= mRows.Fixed Then Return -1
             For Each ci As Integer() In DisplayedCols()
@@ -1679,7 +1592,7 @@ Namespace C1.Win.C1FlexGrid
                 Dim r As Integer = MouseRow, c As Integer = MouseCol
                 If mResizeCol < 0 AndAlso r >= 0 AndAlso c >= 0 Then
                     If r < mRows.Fixed Then
-                        If c >= mCols.Fixed AndAlso mAllowSorting <> AllowSortingEnum.None AndAlso e.Clicks = 1 Then SortByHeader(c)
+                        If c >= mCols.Fixed AndAlso AllowSorting <> AllowSortingEnum.None AndAlso e.Clicks = 1 Then SortByHeader(c)
                     ElseIf c >= mCols.Fixed OrElse c = mTree.Column Then
                         If Not ToggleNodeAt(r, c, e.X) Then
                             If mSelectionMode = SelectionModeEnum.ListBox Then
@@ -1713,7 +1626,7 @@ Namespace C1.Win.C1FlexGrid
 
         Private Sub MoveCursorKeepSelection(ByVal r As Integer, ByVal c As Integer)
             Dim keep As New List(Of Boolean)
-            For Each rr As Global.C1.Win.C1FlexGrid.Row In mRows
+            For Each rr As Global.C1.Win.C1FlexGrid.Row In mRows.mList
                 keep.Add(rr.mSelected)
             Next
             MoveCursor(r, c, r, c, True)

@@ -69,7 +69,7 @@ Namespace C1.Win.C1FlexGrid
         End Property
 
         ''' <summary>範囲の表示文字列。列はタブ、行は CR で区切る。</summary>
-        Public Property Clip() As String
+        Public ReadOnly Property Clip() As String
             Get
                 Dim sb As New System.Text.StringBuilder
                 For r As Integer = TopRow To BottomRow
@@ -81,17 +81,6 @@ Namespace C1.Win.C1FlexGrid
                 Next
                 Return sb.ToString()
             End Get
-            Set(ByVal value As String)
-                Dim lines() As String = Split(If(value, "").Replace(vbCrLf, vbCr).Replace(vbLf, vbCr), vbCr)
-                For i As Integer = 0 To lines.Length - 1
-                    If TopRow + i >= mGrid.Rows.Count Then Exit For
-                    Dim parts() As String = Split(lines(i), vbTab)
-                    For j As Integer = 0 To parts.Length - 1
-                        If LeftCol + j >= mGrid.Cols.Count Then Exit For
-                        mGrid.SetData(TopRow + i, LeftCol + j, parts(j))
-                    Next
-                Next
-            End Set
         End Property
 
         ''' <summary>左上のセルのスタイル (無ければ Nothing)。設定すると範囲の全セルに付く。</summary>
@@ -143,19 +132,10 @@ Namespace C1.Win.C1FlexGrid
                 Next
             End Set
         End Property
-
-
-        Friend Sub Normalize()
-            Dim t As Integer
-            If r1 > r2 Then t = r1 : r1 = r2 : r2 = t
-            If c1 > c2 Then t = c1 : c1 = c2 : c2 = t
-        End Sub
     End Class
 
     ''' <summary>AllowMerging = Custom のときに結合するセル範囲の一覧。</summary>
     Public Class CellRangeCollection
-        Implements IEnumerable
-
         Private mGrid As C1FlexGrid
         Friend mList As New List(Of CellRange)
 
@@ -163,35 +143,15 @@ Namespace C1.Win.C1FlexGrid
             mGrid = grid
         End Sub
 
-        Public Function Add(ByVal range As CellRange) As Integer
-            Dim rg As New CellRange(mGrid, range.r1, range.c1, range.r2, range.c2)
-            rg.Normalize()
-            mList.Add(rg)
+        Public Sub Add(ByVal range As CellRange)
+            mList.Add(New CellRange(mGrid, range.TopRow, range.LeftCol, range.BottomRow, range.RightCol))
             mGrid.Invalidate()
-            Return mList.Count - 1
-        End Function
+        End Sub
 
         Public Sub Clear()
             mList.Clear()
             mGrid.Invalidate()
         End Sub
-
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return mList.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal index As Integer) As CellRange
-            Get
-                Return mList(index)
-            End Get
-        End Property
-
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mList.GetEnumerator()
-        End Function
     End Class
 
 End Namespace

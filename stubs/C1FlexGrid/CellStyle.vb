@@ -158,12 +158,6 @@ Namespace C1.Win.C1FlexGrid
             End Get
         End Property
 
-        Friend ReadOnly Property HasTextAlign() As Boolean
-            Get
-                Return mAlign.HasValue
-            End Get
-        End Property
-
         Friend Sub Changed()
             If mGrid IsNot Nothing Then mGrid.Invalidate()
         End Sub
@@ -246,8 +240,6 @@ Namespace C1.Win.C1FlexGrid
 
     ''' <summary>名前付きスタイルの集まり。Normal, Fixed, Highlight などは最初からある。</summary>
     Public Class CellStyleCollection
-        Implements IEnumerable
-
         Private mGrid As C1FlexGrid
         Private mList As New List(Of CellStyle)
 
@@ -302,10 +294,6 @@ Namespace C1.Win.C1FlexGrid
             mList.RemoveAt(index)
         End Sub
 
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mList.GetEnumerator()
-        End Function
 
         Public ReadOnly Property Normal() As CellStyle
             Get

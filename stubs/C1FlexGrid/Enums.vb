@@ -57,14 +57,10 @@ Namespace C1.Win.C1FlexGrid
     Public Enum AllowSortingEnum
         None
         SingleColumn
-        MultiColumn
     End Enum
 
     Public Enum AllowDraggingEnum
         None
-        Columns
-        Rows
-        Both
     End Enum
 
     Public Enum AllowResizingEnum
@@ -88,10 +84,6 @@ Namespace C1.Win.C1FlexGrid
     Public Enum FocusRectEnum
         None
         Light
-        Heavy
-        Solid
-        Raised
-        Inset
     End Enum
 
     Public Enum HighLightEnum
@@ -103,8 +95,6 @@ Namespace C1.Win.C1FlexGrid
     Public Enum KeyActionEnum
         None
         MoveDown
-        MoveAcross
-        MoveAcrossOut
     End Enum
 
     Public Enum ShowButtonsEnum
@@ -117,13 +107,6 @@ Namespace C1.Win.C1FlexGrid
     Public Enum DropModeEnum
         None
         Manual
-    End Enum
-
-    Public Enum AutoSizeEnum
-        None
-        Rows
-        Columns
-        Both
     End Enum
 
     ''' <summary>セル罫線の種類 (Util.BaseControls.BorderStyleEnum はコントロールの枠)。</summary>
@@ -154,9 +137,7 @@ Namespace C1.Win.C1FlexGrid
         None = 0
         Ascending = 1
         Descending = 2
-        AsDisplayed = 4
         IgnoreCase = 16
-        UseColSort = 32
     End Enum
 
     <Flags()> Public Enum StyleElementFlags

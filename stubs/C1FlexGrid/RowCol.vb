@@ -19,8 +19,6 @@ Namespace C1.Win.C1FlexGrid
         Private mAlign As TextAlignEnum?
         Private mAlignFixed As TextAlignEnum?
         Private mImageAlign As ImageAlignEnum?
-        Private mUserData As Object
-        Private mDataType As Type
         Private mFormat As String = ""
         Private mAllowMerging As Boolean
         Private mComboList As String = ""
@@ -93,23 +91,9 @@ Namespace C1.Win.C1FlexGrid
 
 
 
-        Public Property UserData() As Object
-            Get
-                Return mUserData
-            End Get
-            Set(ByVal value As Object)
-                mUserData = value
-            End Set
-        End Property
+        Public Property UserData As Object
 
-        Public Property DataType() As Type
-            Get
-                Return mDataType
-            End Get
-            Set(ByVal value As Type)
-                mDataType = value
-            End Set
-        End Property
+        Public Property DataType As Type
 
         Public Property Format() As String
             Get
@@ -177,14 +161,11 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Public Property HeightDisplay() As Integer
+        Public ReadOnly Property HeightDisplay() As Integer
             Get
                 If mHeight < 0 Then Return mGrid.Rows.DefaultSize
                 Return mHeight
             End Get
-            Set(ByVal value As Integer)
-                Height = value
-            End Set
         End Property
 
         Public Property IsNode() As Boolean
@@ -218,17 +199,11 @@ Namespace C1.Win.C1FlexGrid
         End Property
 
         ''' <summary>ListBox 選択モードで選ばれているか。</summary>
-        Public Property Selected() As Boolean
+        Public ReadOnly Property Selected() As Boolean
             Get
                 Return mSelected
             End Get
-            Set(ByVal value As Boolean)
-                mSelected = value
-                mGrid.Invalidate()
-            End Set
         End Property
-
-
     End Class
 
     ''' <summary>ツリーの節。行の見出しの段と、子の行を畳んでいるか。</summary>
@@ -262,7 +237,6 @@ Namespace C1.Win.C1FlexGrid
                 mRow.mGrid.LayoutChanged()
             End Set
         End Property
-
     End Class
 
     ''' <summary>グリッドの 1 列。</summary>
@@ -296,14 +270,11 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Public Property WidthDisplay() As Integer
+        Public ReadOnly Property WidthDisplay() As Integer
             Get
                 If mWidth < 0 Then Return mGrid.Cols.DefaultSize
                 Return mWidth
             End Get
-            Set(ByVal value As Integer)
-                Width = value
-            End Set
         End Property
 
 
@@ -315,14 +286,12 @@ Namespace C1.Win.C1FlexGrid
 
     ''' <summary>行・列の集まりに共通の処理。</summary>
     Public MustInherit Class RowColCollection(Of T As RowCol)
-        Implements IEnumerable
 
         Friend mGrid As C1FlexGrid
         Friend mList As New List(Of T)
         Private mFixed As Integer
         Private mFrozen As Integer
         Private mDefaultSize As Integer
-        Private mMinSize As Integer
 
         Friend Sub New(ByVal grid As C1FlexGrid, ByVal defaultSize As Integer)
             mGrid = grid
@@ -389,14 +358,7 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Public Property MinSize() As Integer
-            Get
-                Return mMinSize
-            End Get
-            Set(ByVal value As Integer)
-                mMinSize = value
-            End Set
-        End Property
+        Public Property MinSize As Integer
 
         Default Public ReadOnly Property Item(ByVal index As Integer) As T
             Get
@@ -427,10 +389,6 @@ Namespace C1.Win.C1FlexGrid
             mList.Insert(Math.Min(index, mList.Count), it)
             Renumber()
         End Sub
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mList.GetEnumerator()
-        End Function
     End Class
 
     Public Class RowCollection
@@ -471,7 +429,6 @@ Namespace C1.Win.C1FlexGrid
             Next
             Return -1
         End Function
-
     End Class
 
 End Namespace
