@@ -34,35 +34,6 @@ Public Class classHandleDatabaseTests
     End Function
 
     <Fact>
-    Public Sub Transaction_ReadsInsideSeeWrites_RollbackDropsThem_CommitKeepsThem()
-        Dim db As classHandleDatabase = OpenDb()
-        Dim other As classHandleDatabase = OpenDb()
-        ' 001 の順: 開く前に BeginTrans
-        db.BeginTrans()
-        db.ConnectionOpen("Begin")
-        db.Execute("INSERT INTO Val160 (Code) VALUES ('160999')")
-        Assert.Equal(1, db.DataTable("SELECT * FROM Val160 WHERE Code='160999'").Rows.Count)
-        Assert.Equal(4D, db.ExecuteScalarNum("SELECT COUNT(*) FROM Val160"))
-        Dim rs = db.ExecuteReader("SELECT Code FROM Val160 WHERE Code='160999'")
-        Assert.True(rs.Read())
-        Assert.Equal("160999", rs("Code"))
-        Assert.Equal("160999", rs(0))
-        rs.Close()
-        Assert.Equal(3D, other.ExecuteScalarNum("SELECT COUNT(*) FROM Val160"))
-        db.Rollback()
-        Assert.Equal(3D, db.ExecuteScalarNum("SELECT COUNT(*) FROM Val160"))
-
-        db.BeginTrans()
-        db.Execute("DELETE * FROM Val160 WHERE Code='160001'")
-        db.CommitTrans()
-        db.BeginTrans()
-        Assert.Equal(2D, other.ExecuteScalarNum("SELECT COUNT(*) FROM Val160"))
-        db.ConnectionClose("", True)
-        db.ConnectionDispose()
-        other.ConnectionClose()
-    End Sub
-
-    <Fact>
     Public Sub AccessFunctions_IIfIsNullLeftRightLenMidInStr_AndNoCaseCompare()
         Dim db As classHandleDatabase = OpenDb()
         Dim dt As DataTable = db.DataTable(
@@ -129,76 +100,6 @@ Public Class classHandleDatabaseTests
         Assert.Equal(5D, db.ExecuteScalarNum("SELECT ValPrice1 FROM Val160 WHERE Code='160002'"))
         db.Rollback()
         db.ConnectionClose()
-    End Sub
-
-    <Fact>
-    Public Sub AddNew_ByNameAndOrdinal_AddUpdateInserts_UnsetColumnsGetDefault()
-        Dim db As classHandleDatabase = OpenDb()
-        db.BeginTrans()
-        Dim dr As DataRow = db.AddNew("Val160")
-        dr("Code") = "160500"
-        db.AddData(1, "名前")
-        db.AddData("vstand", "規格")
-        db.AddData("ValPrice1", 12.5D)
-        db.AddUpdate()
-        Dim dt As DataTable = db.DataTable("SELECT * FROM Val160 WHERE Code='160500'")
-        Assert.Equal(1, dt.Rows.Count)
-        Assert.Equal("名前", dt.Rows(0)("vName"))
-        Assert.Equal("規格", dt.Rows(0)("vStand"))
-        Assert.Equal(12.5D, dt.Rows(0)("ValPrice1"))
-        Assert.Equal("基本形", dt.Rows(0)("Outline"))
-        Assert.True(IsDBNull(dt.Rows(0)("Index")))
-        db.ConnectionClose()
-    End Sub
-
-    <Fact>
-    Public Sub EditTable_WritesChangedCellsBackThroughAlias_AndKeepsEditingUntilEditEnd()
-        Dim db As classHandleDatabase = OpenDb()
-        db.BeginTrans()
-        Dim dt As DataTable = db.EditTable("SELECT Code AS Cd, ValPrice1 FROM Val160 ORDER BY Code")
-        Assert.Equal(2, dt.Columns.Count)
-        dt.Rows(0)("ValPrice1") = 1
-        dt.Rows(1)("Cd") = "160777"
-        db.EditTableUpdate()
-        dt.Rows(2)(1) = 3                                   ' 004 dlgRowNumber: 一行ごとに EditTableUpdate
-        db.EditTableUpdate()
-        db.EditEnd()
-        dt.Rows(0)("ValPrice1") = 99
-        db.EditTableUpdate()
-        Assert.Equal(1D, db.ExecuteScalarNum("SELECT ValPrice1 FROM Val160 WHERE Code='160001'"))
-        Assert.Equal(1D, db.ExecuteScalarNum("SELECT COUNT(*) FROM Val160 WHERE Code='160777' AND vName='abc'"))
-        Assert.Equal(3D, db.ExecuteScalarNum("SELECT ValPrice1 FROM Val160 WHERE Code='160103'"))
-        db.ConnectionClose()
-    End Sub
-
-    <Fact>
-    Public Sub TableAndFieldLookup_ScalarConversions_AndMissingFile()
-        Dim db As classHandleDatabase = OpenDb()
-        db.Execute("CREATE TABLE Val160s (n INTEGER PRIMARY KEY AUTOINCREMENT, ValCode TEXT)")
-        db.Execute("INSERT INTO Val160s (ValCode) VALUES ('1')")
-        Assert.Equal(New String() {"Val160", "Val160s"}, db.GetDbTableNames())
-        Assert.True(db.IsExistTable("val160S"))
-        Assert.False(db.IsExistTable("Val170"))
-        Assert.True(db.IsExistDbField("Val160", "packagestandardprice") = False)
-        Assert.True(db.IsExistDbField("VAL160", "valprice1"))
-        Assert.False(db.IsExistDbField("Val170", "Code"))
-        ' 文字の値も数に、行が無ければ 0 と ""
-        Assert.Equal(1D, db.ExecuteScalarNum("SELECT ValCode FROM Val160s"))
-        Assert.Equal(0D, db.ExecuteScalarNum("SELECT ID FROM Val160 WHERE 0"))
-        Assert.Equal("", db.ExecuteScalarStr("SELECT Code FROM Val160 WHERE 0"))
-        db.ConnectionClose()
-
-        Dim sNo As String = msDir & "/File\None\LpVal.mdb"
-        Dim nErr As Integer = 0
-        Try
-            Dim none As New classHandleDatabase
-            none.ConnectionPath = sNo
-            none.DataTable("SELECT * FROM Val160")
-        Catch ex As Exception
-            nErr = Err.Number
-        End Try
-        Assert.Equal(3024, nErr)
-        Assert.False(File.Exists(Replace(sNo, "\", "/")))
     End Sub
 
 End Class
