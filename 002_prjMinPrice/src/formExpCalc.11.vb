@@ -102,8 +102,6 @@ Partial Friend Class formExpCalc
 
 				End If
 			End If
-			' The Finally disposes the table even when reading a row raises an error, before the
-			' error handler takes over.
 			If rs IsNot Nothing Then
 				rs.Dispose()
 			End If

@@ -15,10 +15,6 @@ Partial Friend Class formExpCalc
     Private Sub DispInit_契約保障()
         On Error GoTo err
         With grid契約保障
-            ' Visible here is the form's own property; while the form is hidden the grid keeps its
-            ' old content.
-            If (Visible = False) Then Exit Sub
-
             ' Clearing first keeps a reload from adding rows to the previous list.
             .Rows.Count = 0
 

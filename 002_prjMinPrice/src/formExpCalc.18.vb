@@ -1,6 +1,7 @@
 Option Strict Off
 Option Explicit On
 Imports System.Windows.Forms
+Imports C1.Win.C1Report
 Imports prjCommonBase.clsOrderBy
 
 Partial Friend Class formExpCalc

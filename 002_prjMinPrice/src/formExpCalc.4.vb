@@ -456,7 +456,7 @@ Partial Friend Class formExpCalc
                         End If
                     End If
 
-                    ' The table is disposed whether the row loop completes or throws.
+                    ' The table is disposed once the row loop completes.
                     If rsFd IsNot Nothing Then rsFd.Dispose()
 
             End If

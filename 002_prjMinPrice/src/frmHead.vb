@@ -22,6 +22,8 @@ Friend Class frmHead
 
 	'前回の計算の値引き・金額訂正の前の工事価格
 	Private mc工事価格(3) As Decimal
+	'金額訂正を入れた時に表示していた工事価格 (金額訂正はこの額に対して効く)
+	Private mc訂正の工事価格(3) As Decimal
 
 	Public Sub New()
 		MyBase.New()
@@ -82,6 +84,9 @@ Friend Class frmHead
 
 	Private Sub cboExp_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboExp.SelectedIndexChanged
 		geExp = cboExp.Items(cboExp.SelectedIndex).ItemData
+		'公共建築・民間の計算は clsExp国交省等 に無い (経費条件だけ)
+		cmd計算.Enabled = geExp <> geExpDisp.eKoukyo And geExp <> geExpDisp.eMinkan
+		cmd経費率.Enabled = cmd計算.Enabled
 	End Sub
 
 	'経費条件を開く
@@ -136,7 +141,7 @@ Friend Class frmHead
 		clsExp.Set_grid経費()
 		dlgExpCalc.Dispose()
 		dlgExpCalc = Nothing
-		'値引き・金額訂正の前の工事価格を覚える (次の金額訂正はこの額に対して効く)
+		'値引き・金額訂正の前の工事価格を覚える (金額訂正を入れた時にこの額を覚える)
 		For n = 0 To 3
 			mc工事価格(n) = clsExp.工事価格(n)
 			If gclsDataExp.FindFirst(geExp, 71, -999999, n, 0) Then mc工事価格(n) += gclsDataExp.Total
@@ -169,7 +174,7 @@ Friend Class frmHead
 				gclsDataExp.Add(geExp, 73, 0, j)
 				gclsDataExp.Total = c
 				gclsDataExp.Result = ThatsNullNum(grid調整.Item(3, j + 1), 1)
-				gclsDataExp.LclStr1 = mc工事価格(j)
+				gclsDataExp.LclStr1 = mc訂正の工事価格(j)
 			End If
 		Next
 	End Sub
@@ -210,14 +215,18 @@ Friend Class frmHead
 		If Err.Number Then Err.Clear()
 	End Sub
 
+	Private Sub grid調整_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles grid調整.AfterEdit
+		If e.Row = 2 Then mc訂正の工事価格(e.Col - 1) = mc工事価格(e.Col - 1)
+	End Sub
+
 	Private Sub Grid_ValidateEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.ValidateEditEventArgs) Handles _GridHead_1.ValidateEdit, grid調整.ValidateEdit
 		e.Cancel = gValidateEditQuant(Replace(sender.Editor.Text, ",", ""))
 	End Sub
 
-	'入力できるのは明細行 (経費コード 0 と 1101～3998) の数量・単価・金額だけ
+	'入力できるのは明細行 (経費コード 0 と 1101～3998) の数量・単価と、直接工事の明細 (経費コード 0) の金額だけ
 	Private Sub _GridHead_1_BeforeEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles _GridHead_1.BeforeEdit
 		Dim nCode As Decimal = ThatsNullNum(_GridHead_0.Item((e.Row + 1) \ 2, 2), 0)
-		e.Cancel = (e.Row Mod 2 = 0) OrElse Not (nCode = 0 Or (nCode >= 1101 And nCode <= 3998))
+		e.Cancel = (e.Row Mod 2 = 0) OrElse Not (nCode = 0 Or (nCode >= 1101 And nCode <= 3998 And e.Col Mod 3 <> genumColHead1Index.eTotal1))
 	End Sub
 
 End Class

@@ -63,7 +63,6 @@ Friend Module mdlMe
 	Public Const meMdl比率_3 As Short = 54
 	Public Const meMdl比率_4 As Short = 55
 	Public Const meMdl比率_5 As Short = 56
-	Public Const meMdl比率_6 As Short = 57
 	Public Const meMdl比率_7 As Short = 58
 	Public Const meMdl直接工事費 As Short = 150
 	Public Const meMdl現場管理費 As Short = 151

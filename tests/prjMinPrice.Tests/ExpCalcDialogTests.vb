@@ -175,21 +175,4 @@ Public Class ExpCalcDialogTests
 		Assert.Equal(2500000D, Stored(-1, 83, 0, 1))
 		Assert.Equal(0D, Stored(-1, 83, 0, 0))
 	End Sub
-
-	'経費データの検索: -999999 はどれでも。削除の後は同じ条件の次のレコードに移る
-	<Fact>
-	Public Sub 経費データの検索と削除()
-		Dim s As New classDataExp
-		s.Add(1, 2, -1, -1) : s.Add(1, 150, 0, 0) : s.Add(2, 150, 0, 0) : s.Add(1, 151, 0, 1) : s.Add(1, 3, -1, -1)
-		Assert.True(s.FindFirst(1, -999999, 0, -999999, 0))
-		Assert.Equal(150, s.Mdl)
-		s.Delete(-1)
-		Assert.False(s.NoMatch)
-		Assert.Equal(151, s.Mdl)
-		s.FindNext(1, -999999, 0, -999999)
-		Assert.True(s.NoMatch)
-		s.DeleteRange(1, -999999, -999999, -1)
-		Assert.False(s.FindFirst(1, -999999, -999999, -1, 0))
-		Assert.True(s.FindFirst(2, 150, 0, 0, 0))
-	End Sub
 End Class

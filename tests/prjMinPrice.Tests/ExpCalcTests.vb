@@ -105,15 +105,16 @@ Public Class ExpCalcTests
 		Assert.Equal("4.35％", 率(f, 1001, 2))
 	End Sub
 
-	'一般管理費等は工事価格が端数処理 (千円) の位になるように差を吸収する
+	'一般管理費等は契約保証の率を足し、工事価格が端数処理 (千円) の位になるように差を吸収する
 	<Fact>
 	Public Sub 一般管理費等が端数を吸収する()
 		Dim f As frmHead = Start(geExpDisp.eKokudo)
-		経費条件(f, 0)
+		経費条件(f, 0, Sub(d) Click(d, "grid契約保障_Click", d.grid契約保障, 1))
 		直接工事費(f, 0, 100000000D)
 		f.cmd計算.PerformClick()
-		'134,276,000 × 13.66％ = 18,342,101 を 18,342,000 にして工事価格を千円の位にする
-		Assert.Equal(18342000D, 金額(f, 3001))
+		Assert.Equal("13.70％", 率(f, 3001))         '13.66 ＋ 金銭的保証 0.04
+		'134,276,000 × 13.70％ = 18,395,812 を 18,395,000 にして工事価格を千円の位にする
+		Assert.Equal(18395000D, 金額(f, 3001))
 		Assert.Equal(金額(f, 3000) + 金額(f, 3001), 金額(f, 4000))
 		Assert.Equal(0D, 金額(f, 4000) Mod 1000D)
 	End Sub
@@ -170,7 +171,7 @@ Public Class ExpCalcTests
 		Assert.Equal(507000D, 金額(f, 2010))
 	End Sub
 
-	'値引きは工事価格から引き、金額訂正は同じ工事価格の間だけ効く (一般管理費で調整)
+	'値引きは工事価格から引き、金額訂正は入れた時の工事価格の間だけ効く (一般管理費で調整)
 	<Fact>
 	Public Sub 値引きと金額訂正()
 		Dim f As frmHead = Start(geExpDisp.eKokudo)
@@ -180,14 +181,16 @@ Public Class ExpCalcTests
 		f.cmd計算.PerformClick()
 		Assert.Equal(152000000D, 金額(f, 4000))
 		Assert.Equal("▲", 率(f, 3004))
-		f.grid調整.Item(2, 1) = "-1000000"
+		f.grid調整.Select(2, 1) : f.grid調整.StartEditing() : f.grid調整.Editor.Text = "-1000000"
+		f.grid調整.FinishEditing()
 		f.grid調整.Item(3, 1) = "2"
 		f.cmd計算.PerformClick()
 		Assert.Equal(151000000D, 金額(f, 4000))
 		Assert.Equal(17342000D, 金額(f, 3001))
 		Assert.Equal("一般管理費で調整 -1,000,000", 率(f, 4000))
-		'直接工事費が変われば訂正は外れる
+		'直接工事費が変われば訂正は外れ、押し直しても外れたまま
 		直接工事費(f, 0, 90000000D)
+		f.cmd計算.PerformClick()
 		f.cmd計算.PerformClick()
 		Assert.Equal("", 率(f, 4000))
 		Assert.Null(Stored(1, 73, -999999, 0))
