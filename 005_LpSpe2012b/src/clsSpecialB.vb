@@ -156,10 +156,6 @@ ErrHandle:
         G_SpeError()
     End Function
 
-    Public Sub DelSpe()
-        G_DelSpe()
-    End Sub
-
     Public Sub G_ProgressProc(ByVal sSpeCode As String, ByVal sMsg As String)
         RaiseEvent Progress(sSpeCode, sMsg)
     End Sub

@@ -86,7 +86,7 @@ Friend Class formIntoCyvirel
 	''' </summary>
 	Private Sub M_FindHistoryWrite(ByRef sFind As String, ByRef nStart As Short, ByRef nEnd As Short)
 		
-		'On Error Resume Next
+		On Error Resume Next
 		
 		Dim nAll As Integer
 		Dim sSQL As String
@@ -94,7 +94,6 @@ Friend Class formIntoCyvirel
 		
 		sSQL = "SELECT ID FROM _Public WHERE (" & "[ID] BETWEEN " & CStr(nStart) & " AND " & CStr(nEnd) & ") AND " & "      [LclStr1] = '" & Replace(sFind, "'", "''") & "';"
 		dtSet = gclsDbWork.DataTable(sSQL)
-		Try
 			If (Not dtSet Is Nothing) Then
 				If dtSet.Rows.Count > 0 Then
 					If Not IsDBNull(dtSet.Rows(0).Item("Id")) Then
@@ -102,9 +101,7 @@ Friend Class formIntoCyvirel
 					End If
 				End If
 			End If
-		Finally
 			If Not dtSet Is Nothing Then dtSet.Dispose()
-		End Try
 		sSQL = "DELETE * FROM _Public WHERE [ID] = " & CStr(nEnd) & ";"
 		gclsDbWork.Execute(sSQL)
 		
@@ -112,7 +109,6 @@ Friend Class formIntoCyvirel
 		' an ID during the shift. The 1000 cap is above the 49 rows either range can hold.
 		sSQL = "SELECT * FROM _Public WHERE [ID] >= " & CStr(nStart) & " AND [ID] < " & CStr(nEnd) & " ORDER BY [ID] DESC;"
 		dtSet = gclsDbWork.DataTable(sSQL)
-		Try
 			If (Not dtSet Is Nothing) Then
 				If dtSet.Rows.Count > 0 Then
 					nAll = 0
@@ -124,9 +120,7 @@ Friend Class formIntoCyvirel
 					Next 
 				End If
 			End If
-		Finally
 			If Not dtSet Is Nothing Then dtSet.Dispose()
-		End Try
 		
 		sSQL = "INSERT INTO _Public(ID, Result, LclStr1) VALUES (" & CStr(nStart) & " , 0, '" & Replace(sFind, "'", "''") & "');"
 		gclsDbWork.Execute(sSQL)
@@ -241,7 +235,7 @@ Friend Class formIntoCyvirel
 		Dim nDisp As Integer
 		Dim lPage As Integer
 		
-		'On Error GoTo Err_Renamed
+		On Error GoTo Err_Renamed
 		
 		If eventSender.Equals(cmdFind1) Then
 			Beep()
@@ -280,9 +274,9 @@ Friend Class formIntoCyvirel
 			cmdCancel.Enabled = False
 			cmdFind0.Visible = False
 			cmdFind1.Visible = True
-			'On Error Resume Next
+			On Error Resume Next
 			cmdFind1.Focus()
-			'On Error GoTo Err_Renamed
+			On Error GoTo Err_Renamed
 			gridFind.Rows.Count = gridFind.Rows.Fixed
 			
 			' 検索履歴を保存(***フィールド([_Public])テーブル使用***)
@@ -341,7 +335,6 @@ Friend Class formIntoCyvirel
 			End If
 			sSql = sSql & "ORDER BY Cyvirel.[Code];"
 			dt2 = gclsDbCyvirel.DataTable(sSql)
-			Try
 				nAllCount = dt2.Rows.Count
 				'单价目次表
 				If dt2 Is Nothing OrElse dt2.Rows.Count = 0 Then
@@ -352,7 +345,6 @@ Friend Class formIntoCyvirel
 					lblHelp.Refresh()
 					sSql = "SELECT ID,StrtCode,EndCode,BigIndex,MdlIndex,SmlIndex FROM Cyvirel_Ind ORDER BY StrtCode;"
 					dt3 = gclsDbCyvirel.DataTable(sSql)
-					Try
 						If Not dt3 Is Nothing Then
 							If dt3.Rows.Count > 0 Then
 								'***********************************************
@@ -382,15 +374,12 @@ Friend Class formIntoCyvirel
 								End While
 							End If
 						End If
-					Finally
 						If Not dt3 Is Nothing Then dt3.Dispose()
-					End Try
 					System.Windows.Forms.Application.DoEvents()
 					' Cancel
 					If mnFindStop Then GoTo Err_Renamed
 					sSql = "SELECT ID,BigIndex,MdlIndex,SmlIndex FROM Cyvirel_Ind ORDER BY ID;"
 					dt = gclsDbCyvirel.DataTable(sSql)
-					Try
 						If Not dt Is Nothing Then
 							If dt.Rows.Count > 0 Then
 								System.Windows.Forms.Application.DoEvents()
@@ -573,13 +562,9 @@ Friend Class formIntoCyvirel
 								lblHelp.Refresh()
 							End If
 						End If
-					Finally
 						If Not dt Is Nothing Then dt.Dispose()
-					End Try
 				End If
-			Finally
 				If Not dt2 Is Nothing Then dt2.Dispose()
-			End Try
 			System.Windows.Forms.Application.DoEvents()
 			' Cancel
 			If mnFindStop Then GoTo Err_Renamed
@@ -679,9 +664,10 @@ Err_Renamed:
 	End Sub
 	
 	''' <summary>
-	''' Only a UserClosing close clears the result here.
+	''' A UserClosing close (the close box) clears the result; a close by DialogResult OK keeps it.
 	''' </summary>
 	Private Sub formIntoCyvirel_FormClosing(ByVal eventSender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+		' Mono は DialogResult で閉じたダイアログにも UserClosing を渡すので、OK で閉じたときは結果を残す
 		If e.CloseReason = CloseReason.UserClosing And Me.DialogResult <> Windows.Forms.DialogResult.OK Then
 			msCyvirelDetail = ""
 			mnFindStop = 2
@@ -918,7 +904,7 @@ Err_Renamed:
 		Dim lRows As Short
 		Dim lColsMax As Short
 		sSql = ""
-		'On Error GoTo ErrDispCyvirel
+		On Error GoTo ErrDispCyvirel
 		Select Case Index
 			Case 1
 				'CRIの種類を出す
@@ -944,7 +930,6 @@ Err_Renamed:
 			.BeginUpdate()
 			.Rows.Count = .Rows.Fixed
 			dtSet = gclsDbCyvirel.DataTable(sSql)
-			Try
 				If Not dtSet Is Nothing Then
 					If dtSet.Rows.Count > 0 Then
 						'需要追加的行数
@@ -968,9 +953,7 @@ Err_Renamed:
 						Next nRow
 					End If
 				End If
-			Finally
 				If Not dtSet Is Nothing Then dtSet.Dispose()
-			End Try
 			' Setting row 0 first makes the move to the first data row a real change. That raises
 			' AfterRowColChange and cascades the load into the next level and finally the price
 			' list.
@@ -1138,7 +1121,7 @@ ErrLoadMade:
 		Dim dtCallBack() As System.Data.DataRow
 		Dim nVisible As Integer
 		
-		'On Error Resume Next
+		On Error Resume Next
 		
 		With gridCyvirelList
 			.BeginUpdate()
@@ -1149,7 +1132,6 @@ ErrLoadMade:
 			sMdlStart = GS_SqlFindPrice((1))
 			sMdlEnd = GS_SqlFindPrice((2))
 			dtUsedCyvirel = gclsDbWork.DataTable("SELECT * FROM Cyvirel_Base_Ind;")
-			Try
 				sSql = "SELECT Cyvirel.[Index], Cyvirel.Code, Cyvirel.cName, Cyvirel.cStand, Cyvirel.cUnit,"
 				sSql = sSql & "       0 AS Used, " & sMdlStart & ", 0 AS 県ID, 0 AS 種別ID "
 				sSql = sSql & "FROM   Cyvirel "
@@ -1168,7 +1150,6 @@ ErrLoadMade:
 				End If
 				sSql = sSql & "ORDER BY [Index],[Code]"
 				dt2 = gclsDbCyvirel.DataTable(sSql)
-				Try
 					If dt2 Is Nothing = False Then
 						If dt2.Rows.Count > 0 Then
 							
@@ -1222,12 +1203,8 @@ ErrLoadMade:
 							Next lID
 						End If
 					End If
-				Finally
 					If Not dt2 Is Nothing Then dt2.Dispose()
-				End Try
-			Finally
 				If Not dtUsedCyvirel Is Nothing Then dtUsedCyvirel.Dispose()
-			End Try
 			If .Rows.Count > .Rows.Fixed Then
 				.Row = .Rows.Fixed
 			End If
@@ -1743,7 +1720,7 @@ ErrJumpCyvirel:
 		Dim dtSet As System.Data.DataTable
 		Dim nIndex As Integer
 		
-		'On Error GoTo ErrIgnore
+		On Error GoTo ErrIgnore
 		
 		cboFind0.Items.Clear()
 		cboFind1.Items.Clear()
@@ -1752,7 +1729,6 @@ ErrJumpCyvirel:
 		' newest term first.
 		sSQL = "SELECT * FROM _Public WHERE [ID] BETWEEN 851 AND 949 ORDER BY [ID];"
 		dtSet = gclsDbWork.DataTable(sSQL)
-		Try
 			If (Not dtSet Is Nothing) Then
 				If dtSet.Rows.Count > 0 Then
 					For nIndex = 0 To dtSet.Rows.Count - 1
@@ -1766,9 +1742,7 @@ ErrJumpCyvirel:
 					Next nIndex
 				End If
 			End If
-		Finally
 			If Not dtSet Is Nothing Then dtSet.Dispose()
-		End Try
 		
 ErrIgnore: 
 		Err.Clear()

@@ -168,7 +168,6 @@ Public Class JobTests
         Spe.AutoCalcCondition = "運搬割増"
         Const NEWCODE As String = "95010000015000000000000000000000006"
         Assert.Equal(NEWCODE, Spe.ShowSpe("90410", "950100000150", "", "", Nothing, False, True))
-        Spe.DelSpe()
         OnShown(Of formSpe)(Sub(f) f.AcceptButton.PerformClick())
         Assert.Equal(NEWCODE, Spe.ShowSpe("90410", "950100000150", "", "", Nothing, True, True))
         Assert.Equal("7", Scalar(ValMdb, "SELECT COUNT(*) FROM Val950s WHERE ValCode='" & NEWCODE & "'"))

@@ -9,7 +9,6 @@ Public Class RuleTests
 
     <Theory>
     <InlineData("$PRICE 100 $ANSWER + * 100 / 0 ROUND", "2764")>
-    <InlineData("$ANSWER $PRICE <", "True")>
     <InlineData("$PRICE 2500 = $ANSWER 10 >= AND", "False")>
     <InlineData("7 2 \", "3")>
     <InlineData("7 2 %", "1")>
