@@ -148,9 +148,9 @@ Namespace C1.C1Preview
             Return New SizeF(CSng(sz.Width * 25.4 / g.DpiX), CSng(sz.Height * 25.4 / g.DpiY))
         End Function
 
-        ''' <summary>描画用のフォント: 描画の座標 (mm) に合わせた大きさにする</summary>
+        ''' <summary>描画用のフォント: 文字を描く座標 (0.01 mm) に合わせた大きさにする</summary>
         Private Shared Function WorldFont(ByVal font As Font) As Font
-            Return New Font(font.FontFamily, CSng(font.SizeInPoints * 25.4 / 72), font.Style, GraphicsUnit.World)
+            Return New Font(font.FontFamily, CSng(font.SizeInPoints * 2540 / 72), font.Style, GraphicsUnit.World)
         End Function
 
         ''' <summary>ヘッダ・フッタの高さ (mm)</summary>
@@ -316,9 +316,13 @@ Namespace C1.C1Preview
             Using sf As New StringFormat
                 sf.Alignment = If(horz = AlignHorzEnum.Center, StringAlignment.Center, If(horz = AlignHorzEnum.Right, StringAlignment.Far, StringAlignment.Near))
                 sf.LineAlignment = If(bVertCenter, StringAlignment.Center, StringAlignment.Near)
+                ' 文字は 0.01 mm の座標で描く (Mono の印刷面は文字の送りを座標の単位に丸める)
+                Dim state As Drawing2D.GraphicsState = g.Save()
+                g.ScaleTransform(0.01F, 0.01F)
                 Using f As Font = WorldFont(font)
-                    g.DrawString(s, f, Brushes.Black, rc, sf)
+                    g.DrawString(s, f, Brushes.Black, New RectangleF(rc.X * 100, rc.Y * 100, rc.Width * 100, rc.Height * 100), sf)
                 End Using
+                g.Restore(state)
             End Using
         End Sub
 
@@ -409,10 +413,10 @@ Namespace C1.C1Preview
                 If pageSettings IsNot Nothing Then pd.DefaultPageSettings = pageSettings
                 pd.DefaultPageSettings.Landscape = PageLayout.PageSettings.Landscape
                 AddHandler pd.PrintPage, Sub(sender As Object, e As PrintPageEventArgs)
-                                             ' 座標を mm にし、原点を印刷可能範囲の角から用紙の角へ移す (HardMargin は 1/100 インチ)
-                                             e.Graphics.PageUnit = GraphicsUnit.Pixel
-                                             e.Graphics.TranslateTransform(-e.PageSettings.HardMarginX * e.Graphics.DpiX / 100, -e.PageSettings.HardMarginY * e.Graphics.DpiY / 100)
-                                             e.Graphics.ScaleTransform(e.Graphics.DpiX / 25.4F, e.Graphics.DpiY / 25.4F)
+                                             ' 座標をポイントから mm にし、原点を印刷可能範囲の角から用紙の角へ移す (HardMargin は 1/100 インチ。Mono の印刷面は文字に Pixel の換算を掛けない)
+                                             e.Graphics.PageUnit = GraphicsUnit.Point
+                                             e.Graphics.TranslateTransform(-e.PageSettings.HardMarginX * 0.72F, -e.PageSettings.HardMarginY * 0.72F)
+                                             e.Graphics.ScaleTransform(72 / 25.4F, 72 / 25.4F)
                                              DrawPage(e.Graphics, iPage)
                                              iPage += 1
                                              e.HasMorePages = iPage <= iLast
