@@ -248,6 +248,7 @@ Friend Class dlgCalcPrice
             Next
         End With
 
+        gbNeedSave = True
         frmMain.RefreshValList()
         MsgBox("複合単価の計算が終了しました", MsgBoxStyle.OkOnly, "確認メッセージ")
 
@@ -418,6 +419,7 @@ Friend Class dlgCalcPrice
                     Exit For
                 End If
             Next
+            If lValRow > dtVal.Rows.Count - 1 Then lValRow = lValRow - CInt(dtVal.Rows.Count ^ 0.5)
             For lValRow = lValRow To dtVal.Rows.Count - 1
                 If dtVal.Rows(lValRow).Item("Code") = sTargetCode Then
                     Exit For
@@ -434,6 +436,7 @@ Friend Class dlgCalcPrice
                         Exit For
                     End If
                 Next
+                If lValRow > dtVal.Rows.Count - 1 Then lValRow = lValRow - CInt(dtVal.Rows.Count ^ 0.5)
                 For lValRow = lValRow To dtVal.Rows.Count - 1
                     If dtVal.Rows(lValRow).Item("Code") = sParentCode Then
                         Exit For
@@ -501,6 +504,7 @@ Friend Class dlgCalcPrice
                             Exit For
                         End If
                     Next
+                    If lRowCnt > dtVals.Rows.Count - 1 Then lRowCnt = lRowCnt - CInt(dtVals.Rows.Count ^ 0.5)
                     For lRowCnt = lRowCnt To dtVals.Rows.Count - 1
                         If dtVals.Rows(lRowCnt).Item("ValCode") = sValCode Then
                             Exit For
@@ -718,6 +722,7 @@ Friend Class dlgCalcPrice
             End If
         End With
 
+        gbNeedSave = True
         frmMain.RefreshValList()
         MsgBox("複合単価の削除が終了しました", MsgBoxStyle.OkOnly, "確認メッセージ")
 

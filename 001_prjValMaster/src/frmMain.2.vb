@@ -319,6 +319,7 @@ ErrSkip:
 
 			mnOldTable = 0
 			Call ValCodeChange(msClip, sCode)
+			gbNeedSave = True
 			Call RefreshValList()
 
 			msClip = ""

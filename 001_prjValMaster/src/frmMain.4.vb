@@ -202,9 +202,9 @@ Partial Friend Class frmMain
             ' Rows are copied into the new tables before being deleted from the old ones, only
             ' when both codes start with three different digits.
             gclsDbVal.Execute("INSERT INTO Val" & VB.Left(sNewCode, 3) & " SELECT * FROM Val" & VB.Left(sOldCode, 3) & " WHERE [Code]='" & SqlQuote(sOldCode) & "';")
-            gclsDbVal.Execute("INSERT INTO Val" & VB.Left(sNewCode, 3) & "s SELECT * FROM Val" & VB.Left(sOldCode, 3) & "s WHERE [Code]='" & SqlQuote(sOldCode) & "';")
+            gclsDbVal.Execute("INSERT INTO Val" & VB.Left(sNewCode, 3) & "s SELECT * FROM Val" & VB.Left(sOldCode, 3) & "s WHERE [ValCode]='" & SqlQuote(sOldCode) & "';")
             gclsDbVal.Execute("DELETE * FROM Val" & VB.Left(sOldCode, 3) & " WHERE [Code]='" & SqlQuote(sOldCode) & "';")
-            gclsDbVal.Execute("DELETE * FROM Val" & VB.Left(sOldCode, 3) & "s WHERE [Code]='" & SqlQuote(sOldCode) & "';")
+            gclsDbVal.Execute("DELETE * FROM Val" & VB.Left(sOldCode, 3) & "s WHERE [ValCode]='" & SqlQuote(sOldCode) & "';")
         End If
 		
 		'ValコードがValコード&ValコードSへ発展しているのでテーブル名と一緒に検索すること

@@ -107,7 +107,7 @@ Partial Friend Class frmMain
                             Next I
                         End If
                     End If
-                    ' The table is disposed even if filling the grid throws.
+                    ' On Error Resume Next carries on past an error in filling the grid, so the table is still disposed.
                     If Not TblVal Is Nothing Then
                         ' テーブルをクローズする
                         TblVal.Dispose()

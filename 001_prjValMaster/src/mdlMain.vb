@@ -49,9 +49,12 @@ Module mdlMain
 
         gsAppPath = My.Application.Info.DirectoryPath
         If VB.Right(gsAppPath, 1) <> "\" Then gsAppPath = gsAppPath & "\"
-        ' ChDrive is skipped for paths without a drive letter (UNC, or a system without drives).
-        ' The drive and folder change must come before the LpStaff check, which uses a relative name.
-        If Mid(gsAppPath, 2, 1) = ":" Then Call ChDrive(VB.Left(gsAppPath, 2))
+        ' ChDrive is skipped for UNC paths, which have no drive letter. The drive and folder
+        ' change must come before the LpStaff check, which uses a relative name.
+        If VB.Left(gsAppPath, 2) <> "\\" Then
+            ' ドライブ名のないパス (ドライブのない OS) では ChDrive しない
+            If Mid(gsAppPath, 2, 1) = ":" Then Call ChDrive(VB.Left(gsAppPath, 2))
+        End If
         Call ChDir(gsAppPath)
 
         ' Staff mode is on when a file named LpStaff sits in the program folder.
@@ -60,6 +63,7 @@ Module mdlMain
         If File.Exists(gsAppPath & "File\LpSet.mdb") = False Then
             MsgBox("File\LpSet.mdb(設定)ファイルが見つかりません。" & vbCrLf & vbCrLf &
                     "代価管理2012のパス" & vbCrLf & gsAppPath, MsgBoxStyle.Critical, gsTitle)
+            End
             Exit Sub
         End If
 
@@ -137,8 +141,10 @@ Module mdlMain
 
         ' マウス矢印に戻す
         Cursor.Current = Cursors.Default
+        Exit Sub
 
 PrgEnd:
+        End
     End Sub
 
     ''' <summary>

@@ -33,8 +33,8 @@ Friend Module Env
         "INSERT INTO Cyvirel (Code,Price1) VALUES ('2000000002',500)",
         "INSERT INTO Woody (Code,Price1) VALUES ('3000000001',801)"}
 
-    ' テスト用データを作り直して起動する (bStaff: LpStaff を置く、sSecondDir: 2 つ目のデータフォルダ)
-    Friend Function Start(Optional ByVal bStaff As Boolean = False, Optional ByVal sSecondDir As String = "") As frmMain
+    ' テスト用データを作り直して起動する (bStaff: LpStaff を置く、sSecondDir: 2 つ目のデータフォルダ、sMoreRows: LpVal に足す行)
+    Friend Function Start(Optional ByVal bStaff As Boolean = False, Optional ByVal sSecondDir As String = "", Optional ByVal sMoreRows() As String = Nothing) As frmMain
         CloseMain()
         Messages.Clear()
         If mTimer Is Nothing Then mTimer = New Timer With {.Interval = 100}
@@ -43,6 +43,7 @@ Friend Module Env
         My.Computer.FileSystem.CopyDirectory(AppDir & "Template", AppDir & "File")
         If bStaff Then IO.File.WriteAllText(AppDir & "LpStaff", "") Else IO.File.Delete(AppDir & "LpStaff")
         Exec(ValMdb, msRows)
+        If sMoreRows IsNot Nothing Then Exec(ValMdb, sMoreRows)
         Exec(AppDir & "File/Data/LpCyvirel.mdb", msPrices)
         If sSecondDir <> "" Then My.Computer.FileSystem.CopyDirectory(AppDir & "File/Data", AppDir & "File/" & sSecondDir)
         Dim f As frmMain = Global.prjValMaster.My.MyProject.Forms.frmMain
@@ -111,6 +112,12 @@ Friend Module Env
             grid.Editor.Text = sText
             grid.FinishEditing()
         End If
+        Pump()
+    End Sub
+
+    ' コントロールの保護されたキーの処理を呼ぶ (利用者のキー入力と同じ道)
+    Friend Sub Key(ByVal ctl As Control, ByVal k As Keys)
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {New KeyEventArgs(k)})
         Pump()
     End Sub
 

@@ -33,6 +33,48 @@ Public Class JobTests
         End With
     End Sub
 
+    <Fact> Public Sub DownKeyOnBigIndex_LoadsMiddleIndexOfNewRow()
+        Dim f = Start(sMoreRows:={"INSERT INTO Val160_Ind VALUES (20001, '1602200000000000', '1602300000000000', '大2', '　', '　')",
+                                  "INSERT INTO Val160_Ind VALUES (20101, '1602201000000000', '1602202000000000', '大2', '中B', '　')"})
+        Dim g = f.gridBigValIndex
+        Assert.Equal(1, g.Row)
+        g.Focus()
+        Key(g, Keys.Down)
+        Assert.Equal(2, g.Row)
+        Assert.Equal("中B", f.gridMdlValIndex(2, 1))
+    End Sub
+
+    <Fact> Public Sub LeftKeyIntoLockedColumn_BeforeRowColChangeCancels()
+        Dim f = Start()
+        Dim g = f.gridValList
+        g.Focus()
+        g.Select(2, 5)
+        Key(g, Keys.Left)                               ' 列 4 以下は通常モードでは入れない
+        Assert.Equal(5, g.Col)
+    End Sub
+
+    ' スタッフモードで単価の欄を右クリックすると、編集メニューの項目を移したメニューが開き (項目が見えて押せる)、
+    ' Esc で閉じると MouseUp の処理が戻って項目が編集メニューへ同じ順に返る
+    <Fact> Public Sub RightClickPriceCell_MenuShowsEditItems_EscGivesThemBack()
+        Dim f = Start(bStaff:=True)
+        Dim g = f.gridValList
+        Dim shown As Boolean = False, closed As Boolean = False
+        AddHandler g.ContextMenuStripChanged,
+            Sub() AddHandler g.ContextMenuStrip.Opened,
+                      Sub(cms As ContextMenuStrip, e As EventArgs)
+                          shown = f.mnuEditFind.Visible AndAlso f.mnuEditFind.Owner Is cms
+                          GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g, {Message.Create(g.Handle, &H100, New IntPtr(Keys.Escape), IntPtr.Zero)})
+                          closed = Not cms.Visible
+                          cms.Close()                       ' Esc が効かなくてもテストが止まらないように
+                      End Sub
+        Dim rc As Rectangle = GetType(C1FlexGrid).GetMethod("CellRect", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g, {2, 3})
+        GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g, {New MouseEventArgs(MouseButtons.Right, 1, rc.X + 3, rc.Y + 3, 0)})
+        Assert.True(shown)
+        Assert.True(closed)
+        Assert.Equal(3, g.Col)
+        Assert.Same(f.mnuEditFind, f.mnuEdit.DropDownItems(2))
+    End Sub
+
     <Fact> Public Sub EditList_WritesColumn_RejectsPriceOverLimit()
         Dim f = Start()
         Type(f.gridValList, 2, 5, "12345")
@@ -51,6 +93,9 @@ Public Class JobTests
         Type(f.gridValList, 2, 1, "1502000000100010")
         Assert.Equal("コンクリート打設", ValNow("SELECT vName FROM Val150 WHERE Code='1502000000100010'"))
         Assert.Equal("0", ValNow("SELECT COUNT(*) FROM Val160 WHERE Code='1602000000100010'"))
+        ' 内訳 (ValCode) も新しい表へ移り、他の代価の内訳の中のコードは元の表で変わる
+        Assert.Equal("2", ValNow("SELECT COUNT(*) FROM Val150s WHERE ValCode='1502000000100010'"))
+        Assert.Equal("1502000000100010", ValNow("SELECT Code FROM Val160s WHERE ValCode='1602000000100020' AND ID=1"))
     End Sub
 
     <Fact> Public Sub EditIndex160_TypingIntoBlankLastRow_AddsIndexRow()
@@ -113,7 +158,9 @@ Public Class JobTests
     End Sub
 
     <Fact> Public Sub CalcPrice_ComputesCompositePrices_ThenDeletes()
-        Dim f = Start()
+        ' 表の最後の行 (段飛びの探索の最後の段より後ろ) と、内訳の表の最後の行
+        Dim f = Start(sMoreRows:={"INSERT INTO Val160 (Code,vName,vUnit,vQuite) VALUES ('1602000000100060','縁石','m',1)",
+                                  "INSERT INTO Val160s VALUES ('1602000000100060','2000000002',1,2,'')"})
         OnShown(Of dlgCalcPrice)(Sub(d)
                                     d.cmdCalc.PerformClick()
                                     d.Close()
@@ -128,6 +175,8 @@ Public Class JobTests
         Assert.Equal("4005", ValNow("SELECT ValPrice1 FROM Val160 WHERE Code='1602000000100030'"))
         ' パッケージ (Special) は計算しない
         Assert.Equal("", ValNow("SELECT ValPrice1 FROM Val160 WHERE Code='1602000000100050'"))
+        ' 表の最後の行も計算する: 材料 500×2
+        Assert.Equal("1000", ValNow("SELECT ValPrice1 FROM Val160 WHERE Code='1602000000100060'"))
         Assert.Equal("11,800", f.gridValList(2, 5))
         OnShown(Of dlgCalcPrice)(Sub(d)
                                     d.cmdDel.PerformClick()
@@ -138,15 +187,12 @@ Public Class JobTests
     End Sub
 
     <Fact> Public Sub Print_PreviewShowsTickedRows()
-        Dim f = Start()
-        Dim sCells As String = ""
+        ' 最後に足した行がコードの順で最初に出る
+        Dim f = Start(sMoreRows:={"INSERT INTO Val160 (Code,vName,vStand,vStand2,vUnit,ValPrice1,UserCode,Outline) VALUES ('1602000000100005','側溝','U形','t12','m',12345.6,'U-2','')"})
+        Dim t As C1.C1Preview.RenderTable = Nothing, sFooter As String = ""
         OnShown(Of frmPrint)(Sub(p)
-                                Dim t = p.doc.Body.Children.OfType(Of C1.C1Preview.RenderTable)().First()
-                                For r As Integer = 0 To t.Rows.Count - 1
-                                    For c As Integer = 0 To t.Cols.Count - 1
-                                        sCells &= t.Cells(r, c).Text & "|"
-                                    Next
-                                Next
+                                t = p.doc.Body.Children.OfType(Of C1.C1Preview.RenderTable)().First()
+                                sFooter = CType(p.doc.PageLayout.PageFooter, C1.C1Preview.RenderText).Text
                                 p.tlbClose.PerformClick()
                             End Sub)
         OnShown(Of dlgPrintSet)(Sub(d)
@@ -154,19 +200,22 @@ Public Class JobTests
                                    d._cmdPrint_1.PerformClick()
                                End Sub)
         f.mnuFilePrint.PerformClick()
-        Assert.Contains("コンクリート打設|人力", sCells)
-        Assert.DoesNotContain("基本の代価", sCells)       ' 通常モードでは基本形を印刷しない
+        Assert.StartsWith("ユーザー代価", t.Cells(2, 0).Text)                 ' 小分類の見出し
+        Assert.Equal({"    側溝", "U形" & vbCrLf & "t12", "m", "12,346", "", "", "U-2"}, Enumerable.Range(0, 7).Select(Function(c) t.Cells(3, c).Text))
+        Assert.Equal("    コンクリート打設", t.Cells(4, 0).Text)
+        Assert.Equal("    植栽", t.Cells(6, 0).Text)
+        Assert.Equal("　", t.Cells(7, 1).Text)           ' 通常モードでは基本形と ⇒ を印刷しない: 残りは最後のページを埋める空行
+        Assert.Equal("[PageNo]", sFooter)
     End Sub
 
     <Fact> Public Sub ClipBoard_CopyAndPasteCellWithKeys()
         Dim f = Start()
         Dim g = f.gridValList
-        Dim keyDown = GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Type(g, 2, 8, "U-01")
         g.Select(2, 8)
-        keyDown.Invoke(g, {New KeyEventArgs(Keys.C Or Keys.Control)})
+        Key(g, Keys.C Or Keys.Control)
         g.Select(3, 8)
-        keyDown.Invoke(g, {New KeyEventArgs(Keys.V Or Keys.Control)})
+        Key(g, Keys.V Or Keys.Control)
         g.FinishEditing()
         Pump()
         Assert.Equal("U-01", ValNow("SELECT UserCode FROM Val160 WHERE Code='1602000000100020'"))
