@@ -1187,7 +1187,7 @@ Namespace C1.Win.C1FlexGrid
                         If mRows(r).NodeCollapsed Then g.DrawLine(pen, box.Left + 4, box.Top + 2, box.Left + 4, box.Bottom - 2)
                     End Using
                 End If
-                indent += mTree.Indent
+                If NodeSpace(r) Then indent += mTree.Indent
                 inner = New Rectangle(inner.X + indent, inner.Y, Math.Max(0, inner.Width - indent), inner.Height)
             End If
             ' チェックボックス
@@ -1639,7 +1639,12 @@ Namespace C1.Win.C1FlexGrid
         Private Function TreeIndentAt(ByVal r As Integer, ByVal c As Integer) As Integer
             If c <> mTree.Column OrElse mTree.Style = TreeStyleFlags.None Then Return 0
             EnsureShown()
-            Return (mIndent(r) + 1) * mTree.Indent
+            Return (mIndent(r) + If(NodeSpace(r), 1, 0)) * mTree.Indent
+        End Function
+
+        ''' <summary>+/- の印の幅をあける行: 節とその下の行 (節の無い表の行はあけない)</summary>
+        Private Function NodeSpace(ByVal r As Integer) As Boolean
+            Return mRows(r).IsNode OrElse mIndent(r) > 0
         End Function
 
         ''' <summary>ツリーの +/- の印を押したら節を開閉する。</summary>
