@@ -32,8 +32,9 @@ CREATE TABLE IF NOT EXISTS Cyvirel_PackageStand (PStandCode TEXT COLLATE NOCASE 
 CREATE TABLE IF NOT EXISTS Woody_Index ([ID] INT PRIMARY KEY, BigIndex TEXT COLLATE NOCASE);
 CREATE TABLE IF NOT EXISTS WoodySub (Code TEXT COLLATE NOCASE PRIMARY KEY, HC DOUBLE, cName TEXT COLLATE NOCASE,
   cStand TEXT COLLATE NOCASE, cUnit TEXT COLLATE NOCASE, PriceDay TEXT COLLATE NOCASE);
-CREATE TABLE IF NOT EXISTS 地区名 ([ID] INT PRIMARY KEY, 地区名 TEXT COLLATE NOCASE);
-INSERT INTO 地区名 VALUES (1,'単価1'),(2,'単価2'),(3,'単価3'),(4,'単価4'),(5,'単価5'),(6,'単価6'),(7,'単価7'),(8,'単価8'),(9,'単価9'),(10,'単価10');
+-- 地区名 は 3 列 (外部単価 dlgImport は 3 列以上の 地区名 だけから名前を読む)。
+CREATE TABLE IF NOT EXISTS 地区名 ([ID] INT PRIMARY KEY, 地区名 TEXT COLLATE NOCASE, 備考 TEXT COLLATE NOCASE);
+INSERT INTO 地区名 ([ID], 地区名) VALUES (1,'単価1'),(2,'単価2'),(3,'単価3'),(4,'単価4'),(5,'単価5'),(6,'単価6'),(7,'単価7'),(8,'単価8'),(9,'単価9'),(10,'単価10');
 -- 005_LpSpe2012b
 -- 施工パッケージ型の規格コードに当てる単価コード (formPackageSpe が LandCode を読む)。
 ALTER TABLE Cyvirel_PackageStand ADD COLUMN LandCode TEXT COLLATE NOCASE;

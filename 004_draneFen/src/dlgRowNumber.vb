@@ -46,6 +46,7 @@ Friend Class dlgRowNumber
         Else
             M_Null()
         End If
+        gbNeedSave = True
         Me.Close()
         frmTop.G_ListRefresh("", False)
         Me.Cursor = System.Windows.Forms.Cursors.Default

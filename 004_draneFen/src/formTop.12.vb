@@ -58,7 +58,7 @@ Partial Friend Class formTop
                     .AllowEditing = True
                     ' Entering the blank entry row moves the cursor to cName, so input starts with
                     ' the name.
-                    If e.NewRange.r1 = .Rows.Count - 1 Then
+                    If e.NewRange.r1 = .Rows.Count - 1 And e.OldRange.r1 <> e.NewRange.r1 Then
                         .Col = .Cols("cName").Index
                     End If
                 End If

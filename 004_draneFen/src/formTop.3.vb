@@ -36,7 +36,7 @@ Partial Friend Class formTop
             If .Row < .Rows.Fixed Then Exit Sub
 
             '目次から選択された単価データの最後尾を求める
-            nRet = MsgBox("目次「" & .Item(.Row, 1) & "」も削除してよろしいですか？", MsgBoxStyle.YesNo, "確認メッセージ")
+            nRet = MsgBox("目次「" & .Item(.Row, IIf(Index = 3, 3, 1)) & "」も削除してよろしいですか？", MsgBoxStyle.YesNo, "確認メッセージ")
             If nRet = MsgBoxResult.No Then Exit Sub
             I1 = .Row
             ' Column 0 holds the heading's ID, and every ID range below is derived from it.

@@ -585,6 +585,8 @@ NextForm:
         ' A transaction is opened on the new database, because save, close and open all assume one
         ' is active.
         gclsDbCyvirel.BeginTrans()
+        gbNeedSave = False
+        InitPriceName()
         '//********************************************************
         '	外部公表工種存在性判定
         '//********************************************************

@@ -519,7 +519,7 @@ ErrorHandler:
         Err.Clear()
     End Function
 
-    Private Sub InitPriceName()
+    Public Sub InitPriceName()
         On Error Resume Next
 
         On Error GoTo ErrorHandler

@@ -1457,8 +1457,9 @@ Namespace C1.Win.C1FlexGrid
             End Select
         End Sub
 
+        ' セルのボタンを押した時は閉じない (LostFocus はボタンがフォーカスを取る前、Click の前に来る)
         Private Sub Editor_LostFocus(ByVal sender As Object, ByVal e As EventArgs) Handles mTextEditor.LostFocus, mComboEditor.LostFocus
-            If mEditor Is sender AndAlso Not mCommitting AndAlso Not (mCellButton IsNot Nothing AndAlso mCellButton.Focused) Then
+            If mEditor Is sender AndAlso Not mCommitting AndAlso Not (mCellButton IsNot Nothing AndAlso mCellButton.Visible AndAlso mCellButton.Bounds.Contains(PointToClient(MousePosition))) Then
                 If mComboEditor Is sender AndAlso mComboEditor.DroppedDown Then Return
                 CommitEdit(False, False)
             End If
@@ -1470,6 +1471,7 @@ Namespace C1.Win.C1FlexGrid
 
         Private Sub mCellButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mCellButton.Click
             If mEditRow >= 0 Then RaiseEvent CellButtonClick(Me, New RowColEventArgs(mEditRow, mEditCol))
+            If mEditor IsNot Nothing Then mEditor.Focus()
         End Sub
 
 #End Region

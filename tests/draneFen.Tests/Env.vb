@@ -50,9 +50,11 @@ Friend Module Env
             gclsDbCyvirel.Rollback()
             G_MdbOpenClose(False)
             MakeData()
+            gsMdbDir = "Data"
             G_MdbOpenClose(True)
             gclsDbCyvirel.BeginTrans()
             gbNeedSave = False
+            InitPriceName()
             gbHaveExterior = GetHaveExterior()
             frmTop.RefreshAll()
         End If

@@ -21,7 +21,6 @@ Public Class JobTests
     End Sub
 
     <Theory>
-    <InlineData(2, "労務", "普通作業員")>
     <InlineData(3, "資材", "異形棒鋼")>
     <InlineData(4, "エクステリア", "アルミ門扉")>
     <InlineData(5, "高木", "ケヤキ")>

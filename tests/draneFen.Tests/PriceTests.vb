@@ -73,6 +73,10 @@ Public Class PriceTests
             Assert.Equal("300", Now("SELECT Price3 FROM Cyvirel WHERE Code='989000000012'"))
             Type(frmTop.vsgList, .Rows.Count - 1, .Cols("cName").Index, "入力行の単価")
             Assert.Equal(12, Now("SELECT Code FROM Cyvirel WHERE cName='入力行の単価'").Length)
+            ' 入力行に入ると名称へ、入力行の中では選んだ列に入力する
+            .Row = .Rows.Count - 1
+            Type(frmTop.vsgList, .Rows.Count - 1, .Cols("Price1").Index, "55")
+            Assert.Equal("55", Now("SELECT Price1 FROM Cyvirel WHERE cName=''"))
             Assert.True(gbNeedSave)
         End With
     End Sub
@@ -88,6 +92,7 @@ Public Class PriceTests
         Assert.Equal("1", Now("SELECT [Index] FROM Cyvirel WHERE Code='1000000001'"))
         Assert.Equal("3", Now("SELECT [Index] FROM Cyvirel WHERE Code='100000000312'"))
         Assert.Equal("1", Now("SELECT [Index] FROM Cyvirel WHERE Code='1001000001'"))
+        Assert.True(gbNeedSave)
     End Sub
 
     <Fact> Public Sub PrintPreview_BuildsTableOfCheckedGroup_AndKen()
@@ -117,18 +122,23 @@ Public Class PriceTests
     <Fact> Public Sub Uniform_Rate_OverCheckedKinds_LabourAndUserBoxes()
         Dim f = Start()
         Kind(2)
+        Dim bOkWithNone As Boolean = True
         OnShown(Of dlgUniformly)(Sub(d)
                                      Ctl(Of TabControl)(d, "tabUniformly").SelectedIndex = 0
                                      Ctl(Of RadioButton)(d, "_opt_0").Checked = True             ' チェックした種類
                                      For i As Integer = 0 To 4
-                                         Ctl(Of CheckBox)(d, "_chkTarget_" & i).Checked = (i = 0 Or i = 2)   ' 労務とユーザー
+                                         Ctl(Of CheckBox)(d, "_chkTarget_" & i).CheckState = CheckState.Unchecked
                                      Next
+                                     bOkWithNone = Ctl(Of Button)(d, "cmdOK").Enabled            ' 種類が一つも無いと押せない
+                                     Ctl(Of CheckBox)(d, "_chkTarget_0").CheckState = CheckState.Checked     ' 労務とユーザー
+                                     Ctl(Of CheckBox)(d, "_chkTarget_2").CheckState = CheckState.Checked
                                      Ctl(Of ComboBox)(d, "_cboSource_0").SelectedIndex = 0       ' 単価1 の
                                      Ctl(Of ComboBox)(d, "_cboTarget_0").SelectedIndex = 2       ' → 単価3
                                      Ctl(Of ComboBox)(d, "cboRate").Text = "50"
                                      Ctl(Of Button)(d, "cmdOK").PerformClick()
                                  End Sub)
         f.mnuEditUniform.PerformClick()
+        Assert.False(bOkWithNone)
         Assert.Equal("7500", Now("SELECT Price3 FROM Cyvirel WHERE Code='8100000001'"))
         Assert.Equal("500", Now("SELECT Price3 FROM Cyvirel WHERE Code='989000000012'"))
         Assert.Equal("0", Now("SELECT Price3 FROM Cyvirel WHERE Code='1000000001'"))     ' 資材・機械はチェックしていない
@@ -140,17 +150,20 @@ Public Class PriceTests
         Dim sSrc As String = AppDir & "File/平成23年度/LpCyvirel.mdb"
         IO.Directory.CreateDirectory(AppDir & "File/平成23年度")
         IO.File.Copy(AppDir & "Template/Data/LpCyvirel.mdb", sSrc)
-        Exec(sSrc, "INSERT INTO Cyvirel (Code,Price1,Price3) VALUES ('8100000001',20000,30000)")
+        Exec(sSrc, "INSERT INTO Cyvirel (Code,Price1,Price3) VALUES ('8100000001',20000,30000)", "UPDATE 地区名 SET 地区名='元の単価3' WHERE ID=3")
         Answers.Enqueue(MsgBoxResult.Yes)
+        Dim bOkWithNone As Boolean = True
         OnShown(Of dlgImport)(Sub(d)
+                                  bOkWithNone = Ctl(Of Button)(d, "cmdOK").Enabled   ' 取り込む列を選ぶまで OK は押せない
                                   Ctl(Of ComboBox)(d, "_cbo_1").SelectedIndex = 3     ' こちらの単価2 ← 元の単価3
                                   Ctl(Of Button)(d, "cmdOK").PerformClick()
                               End Sub)
         f.mnuEditImport.PerformClick()
+        Assert.False(bOkWithNone)
         Assert.Equal("30000", Now("SELECT Price2 FROM Cyvirel WHERE Code='8100000001'"))
         Assert.Equal("0", Now("SELECT Price2 FROM Cyvirel WHERE Code='8100000002'"))       ' 元に無い行は 0
         Assert.Equal("15000", Now("SELECT Price1 FROM Cyvirel WHERE Code='8100000001'"))   ' 割り当てない列はそのまま
-        Assert.Equal("単価3", gsPriceName(1))                   ' 単価2 の名前は元の列の名前に
+        Assert.Equal("元の単価3", gsPriceName(1))               ' 単価2 の名前は元の列の名前に
     End Sub
 
     <Fact> Public Sub MoveToOtherIndex_UserRow_NewCode_CompositePricesFollow()

@@ -58,7 +58,7 @@ Public Class RuleTests
         Assert.Equal("1", Now("SELECT [Index] FROM Cyvirel WHERE Code='989000000022'"))   ' 2 → 1
     End Sub
 
-    <Fact> Public Sub Open_SameFolder_KeepsSession_Exit_AsksToSave()
+    <Fact> Public Sub Open_SameFolder_KeepsSession_OtherFolder_ReadsItsNames()
         Dim f = Start()
         Kind(7)
         frmTop.G_LineDel(1, True)
@@ -79,6 +79,18 @@ Public Class RuleTests
         ' 保存すると、別の接続からも消えたのが見える
         f.mnuFileSave.PerformClick()
         Assert.Equal("", Scalar(CyvirelMdb, "SELECT Code FROM Cyvirel WHERE Code='989000000012'"))
+        ' 別のフォルダを開く (保存しない変更は いいえ で捨てる): そのフォルダの単価名を読み、保存するものは無い
+        My.Computer.FileSystem.CopyDirectory(AppDir & "Template/Data", AppDir & "File/Data2")
+        Exec(AppDir & "File/Data2/LpCyvirel.mdb", "UPDATE 地区名 SET 地区名='D2NAME' WHERE ID=1")
+        gsPriceName(0) = "KYOTO" : gbNeedSave = True
+        Answers.Enqueue(MsgBoxResult.No)
+        OnShown(Of dlgFileOpen)(Sub(d)
+                                    d.lstDir.SelectedItem = "Data2"
+                                    d.cmdOK.PerformClick()
+                                End Sub)
+        f.mnuFileOpen.PerformClick()
+        Assert.Equal("D2NAME", gsPriceName(0))
+        Assert.False(gbNeedSave)
     End Sub
 
     <Fact> Public Sub UniformRounding_ChosenDigitOfThePriceBand()
