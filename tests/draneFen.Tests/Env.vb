@@ -6,14 +6,9 @@ Imports System.Reflection
 ''' frmTop は mdlMain の中で一度だけ作られるので、次からは 開く と同じ手順でデータベースを開き直す)、
 ''' モーダルの画面とメッセージボックスの操作 (モーダルのループの中で動くタイマーから)。
 ''' </summary>
-Friend Module Env
-    Friend ReadOnly AppDir As String = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c) & "/"
+Partial Friend Module Env
     Friend ReadOnly CyvirelMdb As String = AppDir & "File/Data/LpCyvirel.mdb"
     Friend ReadOnly BoxMdb As String = AppDir & "File/Data/LpBox.mdb"
-    Friend Messages As New List(Of String)              ' 出たメッセージボックスの本文
-    Friend Answers As New Queue(Of MsgBoxResult)        ' メッセージボックスへの答え (無ければ最初のボタン)
-    Private ReadOnly mActions As New List(Of KeyValuePair(Of Type, Action(Of Form)))
-    Private WithEvents mTimer As Timer
     Private mfrmMain As frmMain
     ' 各種類に数行ずつ: 資材・機械、労務、エクステリア、ユーザー設定 (目次と単価)、樹木、規格樹木、県単価、施工パッケージ
     Private ReadOnly msRows() As String = {
@@ -68,33 +63,10 @@ Friend Module Env
         Exec(CyvirelMdb, msRows)
     End Sub
 
-    Friend Sub Exec(ByVal sPath As String, ByVal ParamArray sSql() As String)
-        Dim db As New classHandleDatabase With {.ConnectionPath = sPath}
-        For Each s As String In sSql
-            db.Execute(s)
-        Next
-        db.ConnectionClose() : db.ConnectionDispose()
-    End Sub
-
-    ' 別の接続で読む (保存済みの値)
-    Friend Function Scalar(ByVal sPath As String, ByVal sSql As String) As String
-        Dim db As New classHandleDatabase With {.ConnectionPath = sPath}
-        Scalar = db.ExecuteScalarStr(sSql)
-        db.ConnectionClose() : db.ConnectionDispose()
-    End Function
-
     ' プログラムの接続で読む (保存前の値も見える)
     Friend Function Now(ByVal sSql As String) As String
         Return gclsDbCyvirel.ExecuteScalarStr(sSql)
     End Function
-
-    Friend Sub Pump(Optional ByVal nMs As Integer = 300)
-        Dim t As Date = DateTime.Now.AddMilliseconds(nMs)
-        Do While DateTime.Now < t
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Loop
-    End Sub
 
     ' 種類の木 (vsgGroup0) の行を選ぶ: 2 労務 3 資材・機械 4 エクステリア 5 樹木 6 規格樹木 7 ユーザー設定 8 県単価 9 施工パッケージ
     Friend Sub Kind(ByVal nRow As Integer)
@@ -102,46 +74,6 @@ Friend Module Env
         Pump(100)
     End Sub
 
-    ' 画面 T が開いたら action を一度だけ動かす (action の中でモーダルが開いてもタイマーは止まらない)
-    Friend Sub OnShown(Of T As Form)(ByVal action As Action(Of T))
-        mActions.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) action(DirectCast(f, T))))
-        StartTimer()
-    End Sub
-
-    Friend Sub StartTimer()
-        If mTimer Is Nothing Then mTimer = New Timer With {.Interval = 100}
-        mTimer.Start()
-    End Sub
-
-    ' 編集を入力して確定する (StartEdit, ValidateEdit, AfterEdit が起きる)
-    Friend Sub Type(ByVal grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal r As Integer, ByVal c As Integer, ByVal sText As String)
-        StartTimer()
-        grid.Select(r, c)
-        grid.StartEditing()
-        If grid.Editor IsNot Nothing Then
-            grid.Editor.Text = sText
-            grid.FinishEditing()
-        End If
-        Pump()
-    End Sub
-
-    Private Sub mTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mTimer.Tick
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-            If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
-                Messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
-                f.DialogResult = If(Answers.Count > 0, CType(Answers.Dequeue(), DialogResult), DialogResult.OK)
-                Exit Sub
-            End If
-            For i As Integer = 0 To mActions.Count - 1
-                If mActions(i).Key Is f.GetType() AndAlso f.Visible Then
-                    Dim a As Action(Of Form) = mActions(i).Value
-                    mActions.RemoveAt(i)
-                    f.BeginInvoke(a, f)
-                    Exit Sub
-                End If
-            Next
-        Next
-    End Sub
 End Module
 
 Friend Module Ui
@@ -155,11 +87,6 @@ Friend Module Ui
     Friend Sub CallPrivate(ByVal o As Object, ByVal sName As String, ByVal ParamArray args() As Object)
         o.GetType().GetMethod(sName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(o, args)
     End Sub
-
-    ' 画面の中の名前のコントロール (Private の部品もテストから使う)
-    Friend Function Ctl(Of T As Control)(ByVal f As Control, ByVal sName As String) As T
-        Return DirectCast(f.Controls.Find(sName, True)(0), T)
-    End Function
 
     ' マウスをグリッドの行 r、列 c の上に置く (MouseRow / MouseCol を使う操作の前に)
     Friend Function MouseAt(ByVal g As C1.Win.C1FlexGrid.C1FlexGrid, ByVal r As Integer, ByVal c As Integer) As Point

@@ -5,13 +5,8 @@ Imports System.Reflection
 ''' テストの補助: テスト用データ (テストの出力フォルダの File\ を毎回作り直す)、プログラムの起動と終了、
 ''' モーダルの画面とメッセージボックスの操作 (モーダルのループの中で動くタイマーから)。
 ''' </summary>
-Friend Module Env
-    Friend ReadOnly AppDir As String = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c) & "/"
+Partial Friend Module Env
     Friend ReadOnly ValMdb As String = AppDir & "File/Data/LpVal.mdb"
-    Friend Messages As New List(Of String)              ' 出たメッセージボックスの本文
-    Friend Answers As New Queue(Of MsgBoxResult)        ' メッセージボックスへの答え (無ければ最初のボタン)
-    Private ReadOnly mActions As New List(Of KeyValuePair(Of Type, Action(Of Form)))
-    Private WithEvents mTimer As Timer
 
     ' 代価 160 の小分類 (ID 1) に 5 行 (基本形と ⇒ は通常モードで隠れる、特殊代価、パッケージ) と内訳、単価
     Private ReadOnly msRows() As String = {
@@ -37,8 +32,7 @@ Friend Module Env
     Friend Function Start(Optional ByVal bStaff As Boolean = False, Optional ByVal sSecondDir As String = "", Optional ByVal sMoreRows() As String = Nothing) As frmMain
         CloseMain()
         Messages.Clear()
-        If mTimer Is Nothing Then mTimer = New Timer With {.Interval = 100}
-        mTimer.Start()
+        StartTimer()
         If IO.Directory.Exists(AppDir & "File") Then IO.Directory.Delete(AppDir & "File", True)
         My.Computer.FileSystem.CopyDirectory(AppDir & "Template", AppDir & "File")
         If bStaff Then IO.File.WriteAllText(AppDir & "LpStaff", "") Else IO.File.Delete(AppDir & "LpStaff")
@@ -63,38 +57,10 @@ Friend Module Env
         Pump()
     End Sub
 
-    Friend Sub Exec(ByVal sPath As String, ByVal ParamArray sSql() As String)
-        Dim db As New classHandleDatabase With {.ConnectionPath = sPath}
-        For Each s As String In sSql
-            db.Execute(s)
-        Next
-        db.ConnectionClose() : db.ConnectionDispose()
-    End Sub
-
-    ' 別の接続で読む (保存済みの値)
-    Friend Function Scalar(ByVal sPath As String, ByVal sSql As String) As String
-        Dim db As New classHandleDatabase With {.ConnectionPath = sPath}
-        Scalar = db.ExecuteScalarStr(sSql)
-        db.ConnectionClose() : db.ConnectionDispose()
-    End Function
-
     ' プログラムの接続で読む (保存前の値も見える)
     Friend Function ValNow(ByVal sSql As String) As String
         Return gclsDbVal.ExecuteScalarStr(sSql)
     End Function
-
-    Friend Sub Pump(Optional ByVal nMs As Integer = 300)
-        Dim t As Date = Now.AddMilliseconds(nMs)
-        Do While Now < t
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Loop
-    End Sub
-
-    ' 画面 T が開いたら action を一度だけ動かす (action の中でモーダルが開いてもタイマーは止まらない)
-    Friend Sub OnShown(Of T As Form)(ByVal action As Action(Of T))
-        mActions.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) action(DirectCast(f, T))))
-    End Sub
 
     ' 次に開くフォルダ選択でフォルダを選ぶ
     Friend Sub PickFolder(ByVal sDir As String)
@@ -104,38 +70,10 @@ Friend Module Env
                                End Sub)
     End Sub
 
-    ' 編集を入力して確定する (StartEdit, ValidateEdit, AfterEdit が起きる)
-    Friend Sub Type(ByVal grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal r As Integer, ByVal c As Integer, ByVal sText As String)
-        grid.Select(r, c)
-        grid.StartEditing()
-        If grid.Editor IsNot Nothing Then
-            grid.Editor.Text = sText
-            grid.FinishEditing()
-        End If
-        Pump()
-    End Sub
-
     ' コントロールの保護されたキーの処理を呼ぶ (利用者のキー入力と同じ道)
     Friend Sub Key(ByVal ctl As Control, ByVal k As Keys)
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {New KeyEventArgs(k)})
         Pump()
     End Sub
 
-    Private Sub mTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mTimer.Tick
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-            If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
-                Messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
-                f.DialogResult = If(Answers.Count > 0, CType(Answers.Dequeue(), DialogResult), DialogResult.OK)
-                Exit Sub
-            End If
-            For i As Integer = 0 To mActions.Count - 1
-                If mActions(i).Key Is f.GetType() AndAlso f.Visible Then
-                    Dim a As Action(Of Form) = mActions(i).Value
-                    mActions.RemoveAt(i)
-                    f.BeginInvoke(a, f)
-                    Exit Sub
-                End If
-            Next
-        Next
-    End Sub
 End Module
