@@ -279,7 +279,7 @@ Friend Class dlgCalcPrice
 
         For i = 0 To sAllTableNameBak.Length - 1
             Select Case sAllTableNameBak(i).ToUpper
-                Case "VAL150", "VAL190", "VAL810" '取得対象外
+                Case "VAL150", "VAL190", "VAL810", "VAL800" '取得対象外
                 Case Else
                     ' # matches a single digit, so only VAL plus exactly three digits qualifies;
                     ' empty tables are left out.
@@ -666,7 +666,7 @@ Friend Class dlgCalcPrice
             End If
         End With
 
-        If lFlg = 0 Then
+        If lFlg = 0 AndAlso ThatsNullNum(dtVal.Rows(lValRow).Item("vQuite")) <> 0 Then
             ' The unit price is the direct plus overhead total, divided by the row's vQuite and
             ' floored after adding 0.0001. Example: (123,450 + 6,172) / 10 = 12,962.2 gives
             ' 12,962.
