@@ -178,7 +178,7 @@ Friend Class dlgFilter
                                 End If
 
                                 '現在スクロール表示されていない時は
-                                If c2 = 0 And Not (lRowFixed >= .BottomRow And lRowFixed <= .TopRow) Then
+                                If c2 = 0 And Not (lRowFixed >= .TopRow And lRowFixed <= .BottomRow) Then
                                     c2 = lRowFixed   'トップフィクスの数
                                 End If
 
@@ -375,9 +375,9 @@ Friend Class dlgFilter
         End If
 
         'and or どっちか片方の時：
-        If Len(sFind1) = 0 Then
+        If Len(RTrim(sFind1)) = 0 Then
             sWhere = "WHERE " & sNisugata & " AND " & sFind2
-        ElseIf Len(sFind2) = 0 Then
+        ElseIf Len(RTrim(sFind2)) = 0 Then
             sWhere = "WHERE " & sNisugata & " AND " & sFind1
         ElseIf cboJoken.Text = "AND" Then
             ' Reached only with two keywords, and cboJoken chooses AND or OR. Example: "ボルト" AND
