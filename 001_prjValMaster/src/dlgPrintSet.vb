@@ -189,8 +189,8 @@ Friend Class dlgPrintSet
 		If Not mbPreview Then
 			frmPrint.Hide()
 		Else
-			frmPrint.ShowDialog(frmMain)
 			frmPrint.SetBounds(0, 0, frmMain.ClientRectangle.Width - 4, frmMain.ClientRectangle.Height - frmMain.mnuMain.Height - 4)
+			frmPrint.ShowDialog(frmMain)
 		End If
 		
 		frmMain.Cursor = System.Windows.Forms.Cursors.Default
@@ -422,7 +422,7 @@ Friend Class dlgPrintSet
 			' Otherwise every box stays unticked and printing stays disabled.
 			If iHitIdx Then
 				.GetCellRange(iHitIdx, 3).Checkbox = 1
-				If iHitIdx >= .BottomRow And iHitIdx <= .TopRow Then
+				If iHitIdx >= .TopRow And iHitIdx <= .BottomRow Then
 				Else
 					.TopRow = iHitIdx
 				End If
