@@ -90,7 +90,7 @@ Public Class dlgPrinterSetting
 
         'プロパティ表示に失敗した場合に名前を元に戻す
         If Not flg Then
-            If goPreviewPane.PrinterSettings.PrinterName = ComboBox1.Text Then
+            If goPreviewPane.PrinterSettings.PrinterName = strbk Then
                 '処理なし
             Else
                 goPreviewPane.PrinterSettings.PrinterName = strbk
