@@ -19,10 +19,11 @@ Partial Friend Class frmMain
 			nResult = MsgBox("内容が変更されています。" & vbCrLf & vbCrLf & "変更を保存しますか？", CType(MsgBoxStyle.Exclamation + MsgBoxStyle.YesNoCancel, MsgBoxStyle), "確認メッセージ")
 		End If
 		Select Case nResult
-			' Yes saves before switching folders, and Cancel keeps the current folder. With No,
-			' the folder switch goes ahead without saving.
+			' Yes saves before switching folders, and a failed save or Cancel keeps the current
+			' folder. With No, the folder switch goes ahead without saving.
 			Case MsgBoxResult.Yes
 				Call mnuFileSave_Click(mnuFileSave, New System.EventArgs())
+				If gbNeedSave Then Exit Sub
 			Case MsgBoxResult.Cancel
 				Exit Sub
 		End Select
@@ -39,7 +40,7 @@ Partial Friend Class frmMain
 		Call GL_Mdb(2)
 		Call GL_Mdb(1)
 
-		Me.Text = "代価管理2012 - " & gsAppPath & "File\" & gsMdbDir
+		Me.Text = If(gbStaffMode, "代価管理2012 - スタッフモード", "代価管理2012") & " - " & gsAppPath & "File\" & gsMdbDir
 
 		Call RefreshValList()
 
@@ -73,7 +74,7 @@ ErrSkip:
 		Else
 			Me.Text = "代価管理2012"
 		End If
-		Me.Text = "代価管理2012 - " & gsAppPath & "File\" & gsMdbDir
+		Me.Text = Me.Text & " - " & gsAppPath & "File\" & gsMdbDir
 
 		' Every top-level slot starts at row 1, the first row below the header.
 		For i As Short = 0 To UBound(mtListInd)
@@ -150,11 +151,16 @@ ErrSkip:
 			nResult = MsgBox("内容が変更されています。" & vbCrLf & vbCrLf & "変更を保存しますか？", CType(MsgBoxStyle.Exclamation + MsgBoxStyle.YesNoCancel, MsgBoxStyle), "確認メッセージ")
 		End If
 		Select Case nResult
-			' Yes and No both end with GL_Mdb(2), but only Yes saves first. Cancel keeps the form
-			' open.
+			' Yes and No both end with GL_Mdb(2), but only Yes saves first, and a failed save keeps
+			' the form open. Cancel keeps the form open.
 			Case MsgBoxResult.Yes, MsgBoxResult.No
 				Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 				If nResult = MsgBoxResult.Yes Then Call SaveFile()
+				If nResult = MsgBoxResult.Yes And gbNeedSave Then
+					Me.Cursor = System.Windows.Forms.Cursors.Default
+					e.Cancel = True
+					Exit Sub
+				End If
 				Call GL_Mdb(2)
 				Me.Cursor = System.Windows.Forms.Cursors.Default
 			Case MsgBoxResult.Cancel
@@ -345,6 +351,7 @@ ErrSkip:
 
 		Call SaveFile()
 		Me.Cursor = System.Windows.Forms.Cursors.Default
+		If gbNeedSave Then Exit Sub
 		MsgBox("保存しました", MsgBoxStyle.OkOnly, "確認メッセージ")
 	End Sub
 
@@ -357,14 +364,15 @@ ErrSkip:
 		gclsDbVal.CommitTrans()
 		gclsDbVal.BeginTrans()
 
-		' This is reached only if commit and begin both succeed. After an error gbNeedSave stays
-		' True.
+		' This is reached only if commit and begin both succeed. After an error gbNeedSave is set
+		' to True.
 		gbNeedSave = False
 
 		Exit Sub
 
 ErrSkip:
 		MsgBox(Err.Description, MsgBoxStyle.Critical, "エラーメッセージ")
+		gbNeedSave = True
 	End Sub
 
 	Public Sub mnuEditFind_Click(ByVal eventSender As System.Object, ByVal e As System.EventArgs) Handles mnuEditFind.Click
@@ -464,7 +472,7 @@ ErrSkip:
 
 			'前回の位置に移動する
 			gridBigValIndex.Row = mtListInd(nTag \ 10).Big
-			If Not (gridBigValIndex.Row >= gridBigValIndex.BottomRow And gridBigValIndex.Row <= gridBigValIndex.TopRow) Then
+			If Not (gridBigValIndex.Row >= gridBigValIndex.TopRow And gridBigValIndex.Row <= gridBigValIndex.BottomRow) Then
 				gridBigValIndex.TopRow = gridBigValIndex.Row
 			End If
 		Else
