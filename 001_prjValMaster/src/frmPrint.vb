@@ -86,6 +86,7 @@ Friend Class frmPrint
         If Err.Number <> 0 Then
             If gbStaffMode = True Then MsgBox(Err.Description, MsgBoxStyle.Critical, "LoadVal")
             Err.Clear()
+            dt = New System.Data.DataTable
         End If
     End Sub
 
@@ -134,9 +135,9 @@ Friend Class frmPrint
         dTemp = doc.PageLayout.PageSettings.Width.ConvertUnit(UnitTypeEnum.Twip)
         dTemp = dTemp - doc.PageLayout.PageSettings.LeftMargin.ConvertUnit(UnitTypeEnum.Twip)
         dTemp = dTemp - doc.PageLayout.PageSettings.RightMargin.ConvertUnit(UnitTypeEnum.Twip)
-        ' Columns 0 and 1 split the printable width plus 900 twips. For A4 portrait, 11906 minus
-        ' 567 minus 567 leaves 10772; adding 900 gives 11672, so each column gets 5836.
-        dTemp = dTemp - (-900)
+        ' Columns 0 and 1 split the printable width less 900 twips. For A4 portrait, 11906 minus
+        ' 567 minus 567 leaves 10772; subtracting 900 gives 9872, so each column gets 4936.
+        dTemp = dTemp - 900
         dTemp = dTemp / 2
         rt.Cols(0).Width = dTemp
         rt.Cols(1).Width = dTemp
@@ -456,13 +457,17 @@ Friend Class frmPrint
     Private Function GetPaperSizeFromKind(ByVal paperKind As System.Drawing.Printing.PaperKind) As System.Drawing.Printing.PaperSize
         Dim paperSize As System.Drawing.Printing.PaperSize = Nothing
 
-        ' If no size matches, paperSize is left holding the last listed size. If the list is
+        ' If no size matches, the current default paper size is returned. If the list is
         ' empty, it stays Nothing.
         For Each paperSize In prev.PreviewPane.PrinterSettings.PaperSizes
             If paperSize.Kind = paperKind Then
                 Exit For
             End If
         Next
+
+        If paperSize IsNot Nothing AndAlso paperSize.Kind <> paperKind Then
+            paperSize = prev.PreviewPane.PrinterSettings.DefaultPageSettings.PaperSize
+        End If
 
         GetPaperSizeFromKind = paperSize
 
