@@ -376,15 +376,15 @@ CheckMdbVersion_Err:
         If UBound(sTmp) <> 1 Then Exit Function
         sSplit = Split(sTmp(0), ",")
         If (UBound(sSplit) <> 2) Then Exit Function
-        sMin = sSplit(0) & Format(CShort(sSplit(1)), "00") & Format(CShort(sSplit(2)), "00")
+        sMin = Format(CShort(sSplit(0)), "00000") & Format(CShort(sSplit(1)), "00") & Format(CShort(sSplit(2)), "00")
 
         sSplit = Split(sTmp(1), ",")
         If (UBound(sSplit) <> 2) Then Exit Function
-        sMax = sSplit(0) & Format(CShort(sSplit(1)), "00") & Format(CShort(sSplit(2)), "00")
+        sMax = Format(CShort(sSplit(0)), "00000") & Format(CShort(sSplit(1)), "00") & Format(CShort(sSplit(2)), "00")
 
         sSplit = Split(sVer, ",")
         If (UBound(sSplit) <> 2) Then Exit Function
-        sVersion = sSplit(0) & Format(CShort(sSplit(1)), "00") & Format(CShort(sSplit(2)), "00")
+        sVersion = Format(CShort(sSplit(0)), "00000") & Format(CShort(sSplit(1)), "00") & Format(CShort(sSplit(2)), "00")
 
         ' 比較
         MB_VersionInArea = (sMin <= sVersion) And (sMax >= sVersion)
