@@ -223,7 +223,7 @@ Partial Class DlgExpCalcKiki
         Me.lblSetubiMan3.Name = "lblSetubiMan3"
         Me.lblSetubiMan3.Size = New System.Drawing.Size(137, 12)
         Me.lblSetubiMan3.TabIndex = 3
-        Me.lblSetubiMan3.Text = "S.I.に要する技術者数："
+        Me.lblSetubiMan3.Text = "S.I.に要する技術員数："
         '
         'lblSetubiMan2
         '
