@@ -55,7 +55,7 @@ Partial Friend Class clsExp国交省等
 								 geExpDisp.eUser4, _
 								 geExpDisp.eUser5
 								'グラウンドアンカー
-								mnExpPer(nMit).現場管理費.工種区分 = 経費範囲.ImageUp.Field4
+								mnExpPer(nMit).ImageUp.基本率 = 経費範囲.ImageUp.Field4
 							Case Else
 								'鉄鋼橋上部工の事業損失防止施設に関しては事業損失防止施設を含まない
 								Select Case geExp
@@ -98,7 +98,7 @@ Partial Friend Class clsExp国交省等
 			Select Case mnExpDou(nMit).ImageUp
 				Case EnumExpDou.金額固定
 					m対象(nMit).ImageUp = m計算(nMit).ImageUp
-					If mnExp.ImageUp.基本率.Value = 1 And m対象(nMit).直接工事費 > 0 Then
+					If mnExp.ImageUp.基本率.Value = 1 And m対象(nMit).ImageUp > 0 Then
 						' The shown rate is derived from the fixed amount. 基本率 is then overwritten
 						' so both rates display the same figure.
 						mnExpPer(nMit).ImageUp.全体率 = RoundUp(m金額(nMit).ImageUp / m対象(nMit).ImageUp * 100, 2)
@@ -445,9 +445,9 @@ Partial Friend Class clsExp国交省等
 			' 機器管理費の金額
 			Select Case mnExpDou(nMit).機器管理費
 				Case EnumExpDou.金額固定
-					Select Case GW_RoundDown(m対象(nMit).純工事費, 0)
+					Select Case GW_RoundDown(m対象(nMit).機器単体費, 0)
 						Case Is > 0
-							mnExpPer(nMit).機器間接費.機器管理費基本 = RoundUp(m金額(nMit).機器間接費 / m対象(nMit).機器単体費 * 100, 2)
+							mnExpPer(nMit).機器間接費.機器管理費基本 = RoundUp(m金額(nMit).機器管理費 / m対象(nMit).機器単体費 * 100, 2)
 						Case Else
 							mnExpPer(nMit).機器間接費.機器管理費基本 = ThatsNullNum("0", 0)
 					End Select
