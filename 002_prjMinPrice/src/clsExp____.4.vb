@@ -31,7 +31,7 @@ Partial Friend Class clsExp国交省等
         With mnExpPer(nMit).一般管理費
             Select Case mnExpDou(nMit).一般管理費
                 Case EnumExpDou.金額固定
-                    Select Case m金額(nMit).工事原価
+                    Select Case m対象(nMit).工事原価
                         Case Is > 0
                             ' The rate is derived back from the fixed amount and rounded up to 2
                             ' places, so 1,234,567 over 10,000,000 gives 12.35. Setting advance
