@@ -87,7 +87,7 @@ Private mcolorObjectColorProperty(,) As Object
 								bSet = True
 							Case menumObjectType.meTypeLabel
 								
-								If ctr.Appearance = 1 Then
+								If CType(ctr, System.Windows.Forms.Label).FlatStyle = System.Windows.Forms.FlatStyle.Flat Or CType(ctr, System.Windows.Forms.Label).FlatStyle = System.Windows.Forms.FlatStyle.Standard Then
 									SetEnabledControl(ctr, bEnabled)
 									bSet = True
 								End If
@@ -129,7 +129,7 @@ Private mcolorObjectColorProperty(,) As Object
 					If ctr.Parent Is ctrParent Then
 						Select Case GetObjectType(ctr)
 							Case menumObjectType.meTypeFrame
-								SetEnabledChildFindControls(ctr, ctrParent, bEnabled)
+								SetEnabledChildFindControls(ctr, ctr, bEnabled)
 								ctr.Enabled = bEnabled
 								bSet = True
 							Case menumObjectType.meTypeCombo, menumObjectType.meTypeListBox, menumObjectType.meTypeNumericUpDown, menumObjectType.meTypeText, menumObjectType.meTypeOption
