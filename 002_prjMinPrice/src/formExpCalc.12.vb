@@ -85,7 +85,7 @@ Partial Friend Class formExpCalc
             End If
 
             '列の設定
-            If (.Rows.Count - 1 > .Rows.Fixed) Then
+            If (.Rows.Count - 1 >= .Rows.Fixed) Then
                 SetGridImageAlign(grid契約保障, .Rows.Fixed, .Cols("Value").Index, .Rows.Count - 1, .Cols("Value").Index, C1.Win.C1FlexGrid.ImageAlignEnum.CenterCenter)
             End If
 
@@ -270,7 +270,7 @@ err:
 
                     Case 99
                         SetGridBackColorOLE(gridRitu0, iRow, .Cols("Name1").Index, iRow, .Cols("Total1").Index, Color_Value.工種の背景色.Level4)
-                        SetGridBackColor(gridRitu0, iRow, .Cols("Total2").Index, iRow, .Cols("Total2").Index, .Styles.Fixed.BackColor)
+                        SetGridBackColor(gridRitu0, iRow, .Cols("Total1").Index, iRow, .Cols("Total1").Index, .Styles.Fixed.BackColor)
 
                 End Select
 
