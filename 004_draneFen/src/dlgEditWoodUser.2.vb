@@ -92,7 +92,11 @@ Partial Friend Class dlgEditWoodUser
 					For nIdx = 0 To 44
 						' Row nIdx + 10 holds usage name nIdx; e.g. row 10 is ID 100701 and row 54
 						' is ID 101109.
-						msBunrui(nIdx) = CStr(oRs.Rows(nIdx + 10).Item("SetName"))
+						If nIdx + 10 < oRs.Rows.Count Then
+							msBunrui(nIdx) = CStr(oRs.Rows(nIdx + 10).Item("SetName"))
+						Else
+							msBunrui(nIdx) = ""
+						End If
 					Next 
 				End If
 			End If
