@@ -655,11 +655,11 @@ ErrExit:
 		For iP = 0 To 1
 			With aCbo(iP)
 				' If the text is found, iQ stays within Items.Count and nothing is inserted. A new
-				' entry goes to the top, and the list is trimmed to 20 items.
-				For iQ = 0 To .Items.Count
+				' entry goes to the top, and the list is trimmed to 20 items. An empty box adds none.
+				For iQ = 0 To .Items.Count - 1
 					If VB6.GetItemString(aCbo(iP), iQ) = aCbo(iP).Text Then Exit For
 				Next
-				If iQ > .Items.Count Then
+				If iQ >= .Items.Count And Len(aCbo(iP).Text) > 0 Then
 					.Items.Insert(0, aCbo(iP).Text)
 					If .Items.Count > 20 Then .Items.RemoveAt(.Items.Count - 1)
 				End If
@@ -864,7 +864,7 @@ ErrExit:
         sSQL = sSQL & "FROM (Cyvirel_Base INNER JOIN Cyvirel_Base_Ind ON (Cyvirel_Base_Ind.種別ID = Cyvirel_Base.種別ID) AND (Cyvirel_Base.県ID = Cyvirel_Base_Ind.県ID)) INNER JOIN Cyvirel_Base_Ind AS Ken ON Cyvirel_Base_Ind.県ID = Ken.県ID "
         ' The Ken alias row with 種別ID 0 supplies IND1 for each 県ID. The appended clause must start
         ' with WHERE so it becomes an AND term here.
-        sSQL = sSQL & "Where KEN.種別ID = 0 " & Replace(sFindSQL, "WHERE", "AND")
+        sSQL = sSQL & "Where KEN.種別ID = 0 " & Replace(sFindSQL, "WHERE", "AND", 1, 1)
         sSQL = sSQL & "ORDER BY Cyvirel_Base.県ID,Cyvirel_Base.種別ID,Cyvirel_Base.[Index]"
 
         Using mrw As System.Data.DataTable = gclsDbCyvirel.DataTable(sSQL)
