@@ -421,6 +421,7 @@ Friend Class dlgGomi
                                 End If
                             End Using
                             If (Len(NewCode)) Then
+                                Err.Clear()
                                 gclsDbCyvirel.Execute("INSERT INTO Woody(Code,HC,cName,cStand,cUnit,Price1,Price2,Price3,Price4,Price5,Price6,Price7,Price8,Price9,Price10,Extra1,Extra2,PriceDay) VALUES(" _
                                             & GS_Chon(NewCode) & "," _
                                             & .Item(itmz, 2) & "," _
@@ -441,11 +442,13 @@ Friend Class dlgGomi
                                             & GS_Chon(.Item(itmz, 17)) & "," _
                                             & GS_Chon(.Item(itmz, 21)) _
                                             & ");")
+                                If Err.Number = 0 Then
+                                    gclsDbBox.Execute("DELETE FROM Woody WHERE [Code]=" & GS_Chon(.Item(itmz, 1)))
+                                    .RemoveItem(itmz)
+                                    itmz = itmz - 1
+                                    gbNeedSave = True
+                                End If
                             End If
-                            gclsDbBox.Execute("DELETE FROM Woody WHERE [Code]=" & GS_Chon(.Item(itmz, 1)))
-                            .RemoveItem(itmz)
-                            itmz = itmz - 1
-                            gbNeedSave = True
                         Case Else
                             '項目
                             qy = "SELECT Code FROM Cyvirel WHERE Code='" & Replace(sCodeSrc, "'", "''") & "';"
@@ -463,6 +466,7 @@ Friend Class dlgGomi
                             ' When no code is available, the row stays in the bin.
                             If (Len(NewCode)) Then
                                 sIndex = .Item(itmz, 18)
+                                Err.Clear()
                                 ' For gnOyaYear 2002, ChangeCode and PriceDay are not written.
                                 If gnOyaYear = 2002 Then
                                     gclsDbCyvirel.Execute("INSERT INTO Cyvirel(Code,cName,cStand,cUnit,Price1,Price2,Price3,Price4,Price5,Price6,Price7,Price8,Price9,Price10,[Index]) VALUES(" _
@@ -504,11 +508,13 @@ Friend Class dlgGomi
                                                 & ");")
                                 End If
                                 ' The box copy is removed only after the insert into the master
-                                ' has been issued.
-                                gclsDbBox.Execute("DELETE FROM Cyvirel WHERE [Code]=" & GS_Chon(.Item(itmz, 1)))
-                                .RemoveItem(itmz)
-                                itmz = itmz - 1
-                                gbNeedSave = True
+                                ' has succeeded.
+                                If Err.Number = 0 Then
+                                    gclsDbBox.Execute("DELETE FROM Cyvirel WHERE [Code]=" & GS_Chon(.Item(itmz, 1)))
+                                    .RemoveItem(itmz)
+                                    itmz = itmz - 1
+                                    gbNeedSave = True
+                                End If
                             End If
                     End Select
                 End If
