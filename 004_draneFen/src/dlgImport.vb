@@ -148,6 +148,7 @@ Friend Class dlgImport
 		Dim sPwd As String
 		
 		On Error GoTo Err_MB_Import
+		sPwd = GS_ShortPwd()
 		
 		If File.Exists(msOutCyvirelPath) = False Then
 			Exit Function
@@ -163,6 +164,7 @@ Friend Class dlgImport
                 oRs.ConnectionPath = msOutCyvirelPath
                 bEntry_Exist = oRs.IsExistTable("Entry")
                 bVi_Exist = oRs.IsExistTable("Val_Ind")
+                Call oRs.ConnectionClose("", True)
                 oRs = Nothing
 
                 Dim oUpd As String
@@ -219,7 +221,7 @@ Friend Class dlgImport
                         End If
                     Next
                     ' Rows with no matching Code in the source keep the 0 written above.
-                    gclsDbCyvirel.Execute("UPDATE " & SQL & " INNER JOIN [" & msOutCyvirelPath & ";PWD=" & GS_ShortPwd & "]." & SrcTable & " AS 元 ON " & SQL & ".[Code]=元." & KCODE & " SET " & oUpd)
+                    gclsDbCyvirel.Execute("UPDATE " & SQL & " INNER JOIN [" & msOutCyvirelPath & ";PWD=" & sPwd & "]." & SrcTable & " AS 元 ON " & SQL & ".[Code]=元." & KCODE & " SET " & oUpd)
 NEXT_I:
                 Next
 
@@ -284,6 +286,7 @@ Err_MB_Import:
 			Using oRs_Tiku As System.Data.DataTable = oRs.DataTable("SELECT * FROM 地区名 ORDER BY [ID]")
 				If (oRs_Tiku Is Nothing = False) AndAlso oRs_Tiku.Rows.Count > 0 AndAlso oRs_Tiku.Columns.Count >= 3 Then
                     For nRow = 0 To oRs_Tiku.Rows.Count - 1
+                        If i > 9 Then Exit For
                         saTiku(i) = ToStr(oRs_Tiku.Rows(nRow).Item("地区名"))
                         If Len(saTiku(i)) = 0 Then
                             saTiku(i) = "単価" & i + 1
@@ -338,7 +341,9 @@ Err_MB_Import:
 
 ' Any error leaves saTiku as filled so far, and the caller still shows it.
 ErrM_GetTanka:
+        If Not oRs_Set Is Nothing Then Call oRs_Set.ConnectionClose("", True)
         oRs_Set = Nothing
+        If Not oRs Is Nothing Then Call oRs.ConnectionClose("", True)
         oRs = Nothing
         If Err.Number Then
             Err.Clear()
