@@ -181,7 +181,7 @@ Friend Class dlgPrintSet
 				If .Item(nRow0, 0) = nCode Then
 					cr = .GetCellRange(nRow0, 3)
 					cr.Checkbox = C1.Win.C1FlexGrid.CheckEnum.Checked
-					If Not (nRow0 >= .BottomRow And nRow0 <= .TopRow) Then
+					If Not (nRow0 >= .TopRow And nRow0 <= .BottomRow) Then
 						.TopRow = nRow0
 					End If
 					Exit For
@@ -253,7 +253,7 @@ Friend Class dlgPrintSet
 				If .Item(nRow, 0) = nCode Then
 					cr = .GetCellRange(nRow, 3)
 					cr.Checkbox = C1.Win.C1FlexGrid.CheckEnum.Checked
-					If Not (nRow >= .BottomRow And nRow <= .TopRow) Then
+					If Not (nRow >= .TopRow And nRow <= .BottomRow) Then
 						.ShowCell(nRow, 3)
 						Exit For
 					End If
@@ -690,7 +690,7 @@ Friend Class dlgPrintSet
 				cr = .GetCellRange(nLevel, 3)
 				cr.Checkbox = C1.Win.C1FlexGrid.CheckEnum.Checked
 				'ｶﾚﾝﾄ行を表示
-				If Not (nLevel >= .BottomRow And nLevel <= .TopRow) Then
+				If Not (nLevel >= .TopRow And nLevel <= .BottomRow) Then
 					.ShowCell(nLevel, 3)
 				End If
 			End If
@@ -1096,13 +1096,15 @@ Friend Class dlgPrintSet
 						For r = 0 To rs.Rows.Count - 1
 							' A record with 種別ID 0 is the prefecture header at level 1. Other
 							' records get a level-2 group whenever BigName differs from the
-							' previous record's BigName, then their own level-3 row. Only
-							' consecutive records with the same BigName share a group.
+							' previous record's BigName or the previous record is a header,
+							' then their own level-3 row. Only consecutive records under one
+							' header with the same BigName share a group.
 							If ToLong(rs.Rows(r).Item("種別ID")) = 0 Then
 								nRow = .Rows.Count
 								'UPGRADE_WARNING: 配列の下限値がゼロ以外の値として返されました。 アップグレード レポートの「その他の問題」を参照してください。 'ms-help://MS.VSCC.2003uksvR1/dv_commoner/local/redirect.htm?keyword="3EE1A14F"'
 								.Rows.Count = nRow + 1
 								nCode0 = ToLong(rs.Rows(r).Item("県ID"))
+								sBig = ""
 								.Item(nRow, 0) = nCode0
 								.Item(nRow, 4) = ToStr(rs.Rows(r).Item("BigName"))
 								' レベル設定
@@ -1202,7 +1204,7 @@ Friend Class dlgPrintSet
 				cr = .GetCellRange(nExpand, 3)
 				cr.Checkbox = C1.Win.C1FlexGrid.CheckEnum.Checked
 				'ｶﾚﾝﾄ行を表示
-				If Not (nExpand >= .BottomRow And nExpand <= .TopRow) Then
+				If Not (nExpand >= .TopRow And nExpand <= .BottomRow) Then
 					.ShowCell(nExpand, 3)
 				End If
 			End If
