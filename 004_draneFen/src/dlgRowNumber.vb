@@ -61,7 +61,10 @@ Friend Class dlgRowNumber
 
         gclsDbCyvirel.Execute("UPDATE Cyvirel SET [Index]=NULL;")
 
-        If Err.Number Then Err.Clear()
+        If Err.Number Then
+            MsgBox(Err.Description, MsgBoxStyle.Critical, "M_Null")
+            Err.Clear()
+        End If
 
     End Sub
 
@@ -82,7 +85,7 @@ Friend Class dlgRowNumber
         On Error GoTo err_exit
         mbCancel = False
 
-        rd = gclsDbCyvirel.EditTable("SELECT * FROM Cyvirel")
+        rd = gclsDbCyvirel.EditTable("SELECT * FROM Cyvirel ORDER BY [Code]")
         ' Only ranges with ID above 10000 are used, in ID order.
         sSql = "SELECT [StrtCode],[EndCode] FROM Cyvirel_Ind WHERE [ID]>10000 ORDER BY [ID];"
         Using rd2 As System.Data.DataTable = gclsDbCyvirel.DataTable(sSql)
