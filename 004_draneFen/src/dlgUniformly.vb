@@ -511,7 +511,7 @@ Friend Class dlgUniformly
         Dim lKetaList(5) As Short
         Dim lRoundList(5) As Short
         '===============================================================
-        On Error Resume Next
+        On Error GoTo Err_Renamed
         '時間計測開始
         dStartTime = Now()
         '-------------------
@@ -728,6 +728,12 @@ Friend Class dlgUniformly
         End If
         '===============================================================
         If Err.Number Then Err.Clear()
+        Exit Sub
+Err_Renamed: 
+        Me.Cursor = System.Windows.Forms.Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Critical, "cmdOK_Click")
+        Err.Clear()
+        Call GetExplainWord()
     End Sub
 
 
