@@ -353,7 +353,7 @@ Partial Friend Class formTop
 		
 		pic.SetBounds(4, iTop + vsgGroup0.Height + 4, iWidth, iGridLastHeight)
 		
-		If vsgGroup0.Row > vsgGroup0.Rows.Fixed Then
+		If vsgGroup0.Row >= vsgGroup0.Rows.Fixed Then
 			'データ行を選択の場合
 			
 			Select Case ThatsNullNum(vsgGroup0.Rows(vsgGroup0.Row).UserData)
