@@ -42,7 +42,7 @@ Partial Friend Class formTop
                         If mlDragMousePosX Then
                             If Math.Abs(EventArgs.X - mlDragMousePosX) > 50 Or _
                                Math.Abs(EventArgs.Y - mlDragMousePosY) > 50 Then
-                                EventArgs.Effect = DragDropEffects.Copy   'アイコンの指定
+                                If mlDragSourceGrid - i = 1 Or i = mlDragSourceGrid Then EventArgs.Effect = DragDropEffects.Copy   'アイコンの指定
                                 mlDragMousePosX = 0
                                 mlDragMousePosY = 0
                                 Exit Sub
@@ -53,8 +53,9 @@ Partial Friend Class formTop
                                 If l <> .MouseRow Then
                                     mlDragRow = .MouseRow
                                     ' Grids are told apart by comparing hash codes, so l stays 0
-                                    ' unless the pointer is over the grid the drag started from.
-                                    If EventSender.GetHashCode <> vsg(mlDragSourceGrid).GetHashCode Then
+                                    ' unless the pointer is over the grid the drag started from
+                                    ' or the grid one level above it.
+                                    If EventSender.GetHashCode <> vsg(mlDragSourceGrid).GetHashCode And mlDragSourceGrid - i <> 1 Then
                                         l = 0
                                     Else
                                         l = mlDragRow
@@ -176,9 +177,9 @@ Partial Friend Class formTop
                             'ペースト
                             sTmp = My.Computer.Clipboard.GetText
                             ' With no tab in the clipboard text InStr returns 0, so the whole text
-                            ' is pasted; when a tab is present, that many characters are cut from
-                            ' the end.
-                            sTmp = Strings.Left(sTmp, Len(sTmp) - InStr(1, sTmp, vbTab))
+                            ' is pasted; when a tab is present, only the text before the first
+                            ' tab is pasted.
+                            If InStr(1, sTmp, vbTab) > 0 Then sTmp = Strings.Left(sTmp, InStr(1, sTmp, vbTab) - 1)
                             If sTmp <> "" Then
                                 .StartEditing()
                                 .Editor.Text = sTmp
