@@ -117,6 +117,7 @@ Partial Friend Class formTop
                         End If
 
                         gclsDbCyvirel.Execute("DELETE *FROM " & GS_TableName(geKind) & " WHERE Code='" & Replace(.Item(.Row, "Code") & "", "'", "''") & "';")
+                        If Err.Number = 0 Then
                         .RemoveItem(.Row)
                         M_GridRowNumber()
 
@@ -134,6 +135,7 @@ Partial Friend Class formTop
                             End If
                         End If
                         gbNeedSave = True
+                        End If
 
                         Me.Cursor = System.Windows.Forms.Cursors.Default
                     End If
