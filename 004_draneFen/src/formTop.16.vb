@@ -179,16 +179,18 @@ Partial Friend Class formTop
                 Select Case geKind
                     Case genmKind.geKindWod
                         vsgList.Editor.Text = StrConv(sValue, VbStrConv.Narrow)
+                        sValue = vsgList.Editor.Text
                         sErr = GS_HcwErr(GetPlantHCWord2Num(sValue))
                     Case genmKind.geKindWds
                         vsgList.Editor.Text = StrConv(sValue, VbStrConv.Narrow)
+                        sValue = vsgList.Editor.Text
                         sErr = GS_HcwErr(GetPlantHCWord2Num(sValue))
                         If sErr = "" Then
                             With vsgList
-                                ' Other rows are compared on column 2; the current row and the
-                                ' last row are skipped.
+                                ' Other rows are compared on their HC value; the current row and
+                                ' the last row are skipped.
                                 For i = .Rows.Fixed To .Rows.Count - 2
-                                    If i <> .Row And .Item(i, 2) = sValue Then
+                                    If i <> .Row And .Item(i, "HC") = GetPlantHCWord2Num(sValue) Then
                                         sErr = "すでに同じH.C.のデータが存在します。H.C.の値を確認してください。"
                                         Exit For
                                     End If
@@ -200,14 +202,16 @@ Partial Friend Class formTop
                 Select Case geKind
                     Case genmKind.geKindWod
                         vsgList.Editor.Text = StrConv(sValue, VbStrConv.Narrow)
+                        sValue = vsgList.Editor.Text
                         sErr = GS_HcwErr(sValue)
                     Case genmKind.geKindWds
                         vsgList.Editor.Text = StrConv(sValue, VbStrConv.Narrow)
+                        sValue = vsgList.Editor.Text
                         sErr = GS_HcwErr(sValue)
                         If sErr = "" Then
                             With vsgList
                                 For i = .Rows.Fixed To .Rows.Count - 2
-                                    If i <> .Row And .Item(i, 2) = sValue Then
+                                    If i <> .Row And .Item(i, "HC") = sValue Then
                                         sErr = "すでに同じH.C.のデータが存在します。H.C.の値を確認してください。"
                                         Exit For
                                     End If
@@ -294,7 +298,7 @@ Partial Friend Class formTop
                             sClipboard = My.Computer.Clipboard.GetText()
                             ' Text without a tab is pasted whole, and an empty clipboard pastes
                             ' nothing.
-                            sClipboard = Microsoft.VisualBasic.Left(sClipboard, Len(sClipboard) - InStr(1, sClipboard, vbTab))
+                            If InStr(1, sClipboard, vbTab) > 0 Then sClipboard = Microsoft.VisualBasic.Left(sClipboard, InStr(1, sClipboard, vbTab) - 1)
                             If sClipboard <> "" Then
                                 .StartEditing()
                                 .Editor.Text = sClipboard
