@@ -155,7 +155,7 @@ Partial Friend Class formTop
 					
 					'クリを漢字モードに変更
 					'---------------------------------------------------------------
-					If lKind = mdlMain.genmKind.geKindUsr Then
+					If geKind = mdlMain.genmKind.geKindUsr Then
 						vsg(iImeGridIndex).ImeMode = System.Windows.Forms.ImeMode.[On]
 						iImeGridIndex = 3
 					End If
