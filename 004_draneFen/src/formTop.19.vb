@@ -78,9 +78,10 @@ Partial Friend Class formTop
 							For lCyvirelIndID = 0 To tblCyvirelInd.Rows.Count - 1
 								
 								If tblCyvirelInd.Rows(lCyvirelIndID)(1) >= lMoveSourceIDRange0 And tblCyvirelInd.Rows(lCyvirelIndID)(1) <= lMoveSourceIDRange1 Then
-									' The key lands just before the target row, e.g. target at
-									' position 5 gives 4.0001, between 4 and 5.
+									' The keys land just before the target row in the rows' order,
+									' e.g. target at position 5 gives 4.0001, 4.0002, ...
 									tblCyvirelInd.Rows(lCyvirelIndID)(CyvirelOrderIndexBefore) = nMoveTargetIndex - 1 + 0.0001 * (NowID + 1)
+									NowID = NowID + 1
 									' The headings in columns 4 and 5 are taken from the moved
 									' rows and passed to the first later row without one, so the
 									' level they leave keeps its heading.
