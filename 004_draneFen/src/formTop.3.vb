@@ -212,6 +212,11 @@ Partial Friend Class formTop
                             nRet = MsgBox("中分類「" & vsgGroup2.Item(vsgGroup2.Row, 1) & "」の内容がなくなりました。" & vbCrLf & _
                                 "中分類「" & vsgGroup2.Item(vsgGroup2.Row, 1) & "」も削除してよろしいですか？", MsgBoxStyle.YesNo, "確認メッセージ")
                             Index = 3
+
+                            If nRet = MsgBoxResult.Yes Then
+                                StrtID = Int(idxRow * 0.0001) * 10000 + 1
+                                EndID = StrtID + 9998
+                            End If
                         End If
                         If Not dst Is Nothing Then dst.Dispose()
                 End If
