@@ -203,7 +203,7 @@ Partial Friend Class formTop
             nRow = .FindRow(sCode, 0, .Cols("Code").Index, True, True, False)
             If nRow >= 0 Then
                 .Row = nRow
-                If Not (nRow >= .BottomRow And nRow <= .TopRow) Then
+                If Not (nRow >= .TopRow And nRow <= .BottomRow) Then
                     .TopRow = nRow
                 End If
                 MB_FindList = True
