@@ -51,6 +51,11 @@ Friend Class frmMain
         Me.Cursor = Cursors.WaitCursor
         If (Response = MsgBoxResult.Yes) Then
             Call mnuFileSave_Click(mnuFileSave, New System.EventArgs())
+            If gbNeedSave Then
+                Me.Cursor = Cursors.Default
+                eventArgs.Cancel = True
+                Exit Sub
+            End If
         End If
         frmPrint.Close()
         frmPrint.Dispose()
@@ -335,6 +340,10 @@ NextForm:
     Public Sub mnuEditLineCut_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuEditLineCut.Click
   On Error Resume Next
         ' Copying must happen before the delete, because the copy reads the current row.
+        If geKind = genmKind.geKindKen Then Exit Sub
+        With frmTop.vsgList
+            If Not (.Row >= .Rows.Fixed And .Row <= .Rows.Count - 2 And .Row > 0) Then Exit Sub
+        End With
         mnuEditLineCopy_Click(mnuEditLineCopy, New System.EventArgs()) 'クリップボード
         ' The empty flag makes the paste convert codes from the cut row to the new row.
         msClip(0) = "" '再貼付け不可
@@ -546,6 +555,7 @@ NextForm:
         Select Case Response
             Case MsgBoxResult.Yes
                 Call mnuFileSave_Click(mnuFileSave, New System.EventArgs())
+                If gbNeedSave Then Exit Sub
             Case MsgBoxResult.Cancel
                 Exit Sub
         End Select
@@ -647,12 +657,16 @@ mnuFileOpen_Click_Err:
         ' Committing and then starting a new transaction keeps later edits inside an open
         ' transaction. Rollback on close or open then discards only what was changed after this
         ' save.
-        gclsDbCyvirel.CommitTrans()
-        gclsDbCyvirel.BeginTrans()
-        gbNeedSave = False
+        If Err.Number = 0 Then gclsDbCyvirel.CommitTrans()
+        If Err.Number = 0 Then gclsDbCyvirel.BeginTrans()
+        If Err.Number = 0 Then gbNeedSave = False
         Me.Cursor = Cursors.Default
-        If (Err.Number) Then MsgBox(Err.Description, MsgBoxStyle.Critical, "エラー")
-        MsgBox("単価の変更を保存しました。", MsgBoxStyle.OkOnly Or MsgBoxStyle.Information, "確認メッセージ")
+        If (Err.Number) Then
+            MsgBox(Err.Description, MsgBoxStyle.Critical, "エラー")
+            Err.Clear()
+        Else
+            MsgBox("単価の変更を保存しました。", MsgBoxStyle.OkOnly Or MsgBoxStyle.Information, "確認メッセージ")
+        End If
 
     End Sub
 
