@@ -47,12 +47,12 @@ Module mdlProc
 				End If
 			Next iRowItr
 
-			' Only the columns named in vOrder are swapped between the two rows; other columns of
-			' vArray stay where they are.
-			For iColItr = LBound(vOrder) To UBound(vOrder)
-				vWork = vArray(vOrder(iColItr), iRowStax)
-				vArray(vOrder(iColItr), iRowStax) = vArray(vOrder(iColItr), iRowTarget)
-				vArray(vOrder(iColItr), iRowTarget) = vWork
+			' Every column of vArray is swapped between the two rows, so each row moves as a
+			' whole.
+			For iColItr = LBound(vArray, 1) To iCellRowLast
+				vWork = vArray(iColItr, iRowStax)
+				vArray(iColItr, iRowStax) = vArray(iColItr, iRowTarget)
+				vArray(iColItr, iRowTarget) = vWork
 			Next iColItr
 
 		Next iRowStax
@@ -667,7 +667,7 @@ ERR_HANDLE:
             Case "Null", "Empty", "Nothing"
                 ThatsNullNum = 0
             Case "Field"
-                If Not IsNumeric(vValue) Then
+                If Not IsNumeric(vValue.Value) Then
                     ThatsNullNum = 0
                 Else
                     ThatsNullNum = CDec(vValue.Value)
