@@ -49,12 +49,12 @@ Friend Class formIntoCyvirel
 		
 		Dim n As Short
 		With cboTarget
-			For n = 0 To .Items.Count
+			For n = 0 To .Items.Count - 1
 				If VB6.GetItemString(cboTarget, n) = cboTarget.Text Then
 					Exit For
 				End If
 			Next n
-			If n > .Items.Count Then
+			If n > .Items.Count - 1 Then
 				.Items.Insert(0, cboTarget.Text)
 				If .Items.Count > 20 Then
 					.Items.RemoveAt(.Items.Count - 1)
@@ -420,7 +420,7 @@ Friend Class formIntoCyvirel
 										' Cancel
 										If mnFindStop Then GoTo Err_Renamed
 									End If
-									If Not Index > nDisp - 1 Then
+									If Index < dt2.Rows.Count - 1 Then
 										MokujiID = Index
 										For indexID = Index + 1 To dt2.Rows.Count - 1
 											If dt2.Rows(MokujiID).Item("MokujiID") > dt2.Rows(indexID).Item("MokujiID") Then
@@ -1088,7 +1088,7 @@ Err_Renamed:
 			.EndUpdate()
 			If sFindRow Then
 				.Row = sFindRow
-				If Not (sFindRow >= .BottomRow And sFindRow <= .TopRow) Then
+				If Not (sFindRow >= .TopRow And sFindRow <= .BottomRow) Then
 					'表示行
 					.TopRow = sFindRow
 				End If
@@ -1262,7 +1262,7 @@ ErrLoadMade:
 						' next level.
 						.Row = 0
 						.Row = nRow
-						If Not (nRow >= .BottomRow And nRow <= .TopRow) Then
+						If Not (nRow >= .TopRow And nRow <= .BottomRow) Then
 							'表示行
 							.TopRow = nRow
 						End If
@@ -1281,7 +1281,7 @@ ErrLoadMade:
 				For nRow = .Rows.Fixed To .Rows.Count - 1
 					If .Item(nRow, "CODE") = sCode Then
 						.Row = nRow
-						If Not (nRow >= .BottomRow And nRow <= .TopRow) Then
+						If Not (nRow >= .TopRow And nRow <= .BottomRow) Then
 							'表示行
 							.TopRow = nRow
 						End If
