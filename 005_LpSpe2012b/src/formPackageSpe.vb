@@ -928,8 +928,8 @@ Public Class formPackageSpe
                 sItem = ""
                 For nColumn = 0 To dtSpe.Rows.Count - 1
                     If ThatsNullNum(dtSpe.Rows(nColumn)("DataOrder"), 0) > 100 Then 'データ行
-                        ' nTarget ends above nIndex only when no non-empty parent value differed.
-                        For nTarget = 0 To nIndex
+                        ' nTarget ends above 8 only when no non-empty parent value differed.
+                        For nTarget = 0 To 8
                             If sParent(nTarget).Length > 0 Then
                                 If ThatsNull(dtSpe.Rows(nColumn)("J" & nTarget + 1)) <> _
                                   sParent(nTarget) Then
@@ -937,7 +937,7 @@ Public Class formPackageSpe
                                 End If
                             End If
                         Next nTarget
-                        If nTarget > nIndex Then 'データがあった
+                        If nTarget > 8 Then 'データがあった
                             If sItem <> _
                                 ThatsNull(dtSpe.Rows(nColumn)("J" & nRow + 1)) Then
                                 sItem = ThatsNull(dtSpe.Rows(nColumn)("J" & nRow + 1))
@@ -1009,6 +1009,7 @@ Public Class formPackageSpe
         SetPropLinkObject(Sender)
         nIndex = GetIndexFromObject(Sender)
         If nIndex = -1 Then Exit Sub
+        lTop = mudObjects(nIndex).objSelf.Top + mudObjects(nIndex).objSelf.Height
 
         For nTarget = nIndex + 1 To 8
             If Not mudObjects(nTarget).objSelf Is Nothing Then
@@ -1121,7 +1122,9 @@ Public Class formPackageSpe
                         End If
                     End If
 
-                    If mudObjects(nObject).nCyvirelListAnswerTextCol = -1 Then
+                    If mudObjects(nObject).nCyvirelListAnswerTextCol = -1 OrElse _
+                        (objGrid.Enabled = False AndAlso _
+                         Not mudObjects(nObject).bCyvirelShowCheckAdd) Then
                         mudObjects(nObject).sAnswerText = ""
                     Else
                         mudObjects(nObject).sAnswerText = objGrid.Item( _
@@ -1200,6 +1203,10 @@ Public Class formPackageSpe
                 End If
             End If
         Next nColumn
+        If nColumn > dtSpe.Rows.Count - 1 Then
+            MsgBox("該当するデータがありません。", vbCritical, "入力エラー")
+            Exit Sub
+        End If
         '指定の行の番号表示
         Dim sNewValCode As String = msValCode & _
             Format(dtSpe.Rows(nColumn)("DataOrder"), "00000")
@@ -2286,7 +2293,7 @@ Public Class formPackageSpe
                     sMessage = "単価コードの区切り文字が複数あります。"
                 End If
 
-                If Len(sCodes(0)) < 4 Or sCodes(1) < 4 Then
+                If Len(sCodes(0)) < 4 Or Len(sCodes(1)) < 4 Then
                     sMessage = "単価コードの範囲が不正な値です。"
                 End If
             End If
@@ -2498,8 +2505,8 @@ Public Class formPackageSpe
                 sFormula, _
                 ThatsNullNum(sPrice, 0), _
                 ThatsNullNum(sLabelValue, 0), _
-                mudObjects(nIndex).sUnitText, _
-                "")
+                "", _
+                mudObjects(nIndex).sUnitText)
             msNewStandardCode = _
                 Format(ThatsNullNum(msNewStandardCode, 0) + 1, "000000")
 
