@@ -397,12 +397,12 @@ Module mdlSpe
         On Error Resume Next
         ' Clearing mnUsePrice makes the next GN_UsePrice call read _Public again.
         mnUsePrice = 0
-        gnSpeCount = 0
         Do While gnSpeCount >= 1
             frmSpecials(gnSpeCount).Close()
             frmSpecials(gnSpeCount).Dispose()
             gnSpeCount = gnSpeCount - 1
         Loop
+        gnSpeCount = 0
         ' Leaves only the unused slot 0.
         ReDim frmSpecials(0)
         If Err.Number <> 0 Then
@@ -1395,7 +1395,7 @@ NearMeter:
                 n = n + 1
             End If
         Next
-        If n > 38 Then n = 38
+        If n > 37 Then n = 37
         For nIdx = 1 To 3
             ' Three passes move the tail down three slots. The last items fall into slot 40, which
             ' is not saved, and the gap takes the three fixed codes below.
@@ -1640,7 +1640,7 @@ ValueEnd:
         If pos <> 1 Then
             frmTarget.Width = frmTarget.Width * pos
             ' The scaled form is centred horizontally in the working area of its screen.
-            frmTarget.Left = (Screen.GetWorkingArea(frmTarget).Width - frmTarget.Width) / 2
+            frmTarget.Left = Screen.GetWorkingArea(frmTarget).Left + (Screen.GetWorkingArea(frmTarget).Width - frmTarget.Width) / 2
             Call ResizeControlAuto2(frmTarget, pos)
             bHosei = True
         Else
