@@ -117,7 +117,7 @@ Partial Friend Class frmMain
 						Me.gridMdlValIndex.Row = 1
 					End If
 				End If
-				If Not (Me.gridMdlValIndex.Row >= Me.gridMdlValIndex.BottomRow And Me.gridMdlValIndex.Row <= Me.gridMdlValIndex.TopRow) Then
+				If Not (Me.gridMdlValIndex.Row >= Me.gridMdlValIndex.TopRow And Me.gridMdlValIndex.Row <= Me.gridMdlValIndex.BottomRow) Then
 					Me.gridMdlValIndex.TopRow = Me.gridMdlValIndex.Row
 				End If
 				
@@ -237,7 +237,7 @@ ReadMdl_ERR:
 						Me.gridSmlValIndex.Row = 1
 					End If
 				End If
-				If Not (Me.gridSmlValIndex.Row >= Me.gridSmlValIndex.BottomRow And Me.gridSmlValIndex.Row <= Me.gridSmlValIndex.TopRow) Then
+				If Not (Me.gridSmlValIndex.Row >= Me.gridSmlValIndex.TopRow And Me.gridSmlValIndex.Row <= Me.gridSmlValIndex.BottomRow) Then
 					Me.gridSmlValIndex.TopRow = Me.gridSmlValIndex.Row
 				End If
 				
