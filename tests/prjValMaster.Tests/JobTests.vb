@@ -13,6 +13,7 @@ Public Class JobTests
         PickFolder("Data2")
         Dim f = Start(bStaff:=True, sSecondDir:="Data2")
         Assert.EndsWith("File\Data2", f.Text)
+        Assert.StartsWith("代価管理2012 - スタッフモード - ", f.Text)
         Assert.True(gbStaffMode)
         Assert.True(f.gridValList.Cols(1).Visible)      ' コードの列はスタッフモードだけ
         Assert.Equal(genmOyaType.geMit, geOyaType)
@@ -141,32 +142,43 @@ Public Class JobTests
 
     <Fact> Public Sub Find_TwoKeywordsAnd_GroupsPerTable_JumpsToRow()
         Dim f = Start()
-        Dim nRows As Integer
+        Dim nRows, nBlankRows As Integer
         OnShown(Of dlgFilter)(Sub(d)
                                  d.cbo(0).Text = "型枠"
                                  d.cbo(1).Text = "合板"
                                  d.cmdFind.PerformClick()
                                  nRows = d.grid.Rows.Count - d.grid.Rows.Fixed
                                  Assert.Contains("ユーザー代価", CStr(d.grid(d.grid.Rows.Fixed, 0)) & CStr(d.grid(d.grid.Rows.Fixed, 1)))
+                                 d.cbo(1).Text = " "                    ' 空白だけの 2 つ目の語は無いのと同じ
+                                 d.cmdFind.PerformClick()
+                                 nBlankRows = d.grid.Rows.Count - d.grid.Rows.Fixed
                                  d.Close()
                              End Sub)
         f.gridValList.Select(2, 5)
         f.mnuEditFind.PerformClick()
         Assert.Equal(2, nRows)                          ' 分類の見出しと 1 件
+        Assert.Equal(2, nBlankRows)
         f.SetGridRowSearchCode(160, "1602000000100020")
         Assert.Equal("型枠設置", f.gridValList(f.gridValList.Row, 2))
     End Sub
 
     <Fact> Public Sub CalcPrice_ComputesCompositePrices_ThenDeletes()
         ' 表の最後の行 (段飛びの探索の最後の段より後ろ) と、内訳の表の最後の行
+        ' 基準数量 (vQuite) の無い行と、固定の表 Val800 の行
         Dim f = Start(sMoreRows:={"INSERT INTO Val160 (Code,vName,vUnit,vQuite) VALUES ('1602000000100060','縁石','m',1)",
-                                  "INSERT INTO Val160s VALUES ('1602000000100060','2000000002',1,2,'')"})
+                                  "INSERT INTO Val160s VALUES ('1602000000100060','2000000002',1,2,'')",
+                                  "INSERT INTO Val160 (Code,vName,vUnit) VALUES ('1602000000100055','数量なし','式')",
+                                  "INSERT INTO Val160s VALUES ('1602000000100055','2000000002',1,2,'')",
+                                  "INSERT INTO Val800 (Code,vName,vUnit,vQuite) VALUES ('8002000000100010','八百','m',1)"})
+        Dim nSheets As Integer
         OnShown(Of dlgCalcPrice)(Sub(d)
                                     d.cmdCalc.PerformClick()
+                                    nSheets = d.gridVal.Rows.Count - d.gridVal.Rows.Fixed
                                     d.Close()
                                 End Sub)
         f.mnuEditCalcPrice.PerformClick()
         Assert.Contains("複合単価の計算が終了しました", Messages)
+        Assert.Equal(5, nSheets)                        ' Val150, 190, 810, 800 と 160: Val800 は一度だけ
         ' 労務 20000×0.5 + 材料 1500×1.2
         Assert.Equal("11800", ValNow("SELECT ValPrice1 FROM Val160 WHERE Code='1602000000100010'"))
         ' 同じ表の代価 11800×2 (+ 雑品 10%) + 材料 500×3
@@ -177,6 +189,8 @@ Public Class JobTests
         Assert.Equal("", ValNow("SELECT ValPrice1 FROM Val160 WHERE Code='1602000000100050'"))
         ' 表の最後の行も計算する: 材料 500×2
         Assert.Equal("1000", ValNow("SELECT ValPrice1 FROM Val160 WHERE Code='1602000000100060'"))
+        ' 基準数量の無い行は割れないので単価を書かない (0 円にしない)
+        Assert.Equal("", ValNow("SELECT ValPrice1 FROM Val160 WHERE Code='1602000000100055'"))
         Assert.Equal("11,800", f.gridValList(2, 5))
         OnShown(Of dlgCalcPrice)(Sub(d)
                                     d.cmdDel.PerformClick()

@@ -25,5 +25,7 @@ Public Class RuleTests
         Exec(ValMdb, "UPDATE Version SET Ver='2,0,0'")
         Assert.Equal(1, CheckMdbVersion(AppDir & "File\Data\"))
         Assert.Contains("LpVal.mdb (代価)", Messages(Messages.Count - 1))
+        Exec(ValMdb, "UPDATE Version SET Ver='10,0,0'")    ' 主番号 10 は範囲の最大 1,99,99 より後
+        Assert.Equal(1, CheckMdbVersion(AppDir & "File\Data\"))
     End Sub
 End Class
