@@ -282,9 +282,9 @@ PROC_ERR:
 					rs.Dispose()
 				End If
 
-			' The alignment runs only with two or more rows: with one row, Count - 1 is 0, which
-			' is not greater than Fixed (0).
-			If .Rows.Count - 1 > .Rows.Fixed Then
+			' The alignment runs with one or more rows: with one row, Count - 1 is 0, which is
+			' not below Fixed (0).
+			If .Rows.Count - 1 >= .Rows.Fixed Then
 				SetGridImageAlign(grid工種区分, .Rows.Fixed, .Cols("Opt").Index, .Rows.Count - 1, .Cols("Opt").Index, C1.Win.C1FlexGrid.ImageAlignEnum.CenterCenter)
 			End If
 
@@ -382,8 +382,8 @@ PROC_ERR:
 					rs.Dispose()
 				End If
 
-			' This runs only with two or more rows, as in the work type grid.
-			If .Rows.Count - 1 > .Rows.Fixed Then
+			' This runs with one or more rows, as in the work type grid.
+			If .Rows.Count - 1 >= .Rows.Fixed Then
 				SetGridImageAlign(grid工事場所区分, .Rows.Fixed, .Cols("Value").Index, .Rows.Count - 1, .Cols("Value").Index, C1.Win.C1FlexGrid.ImageAlignEnum.CenterCenter)
 			End If
 
@@ -481,8 +481,8 @@ PROC_ERR:
 					rs.Dispose()
 				End If
 
-			' This runs only with two or more rows, as in the work type grid.
-			If .Rows.Count - 1 > .Rows.Fixed Then
+			' This runs with one or more rows, as in the work type grid.
+			If .Rows.Count - 1 >= .Rows.Fixed Then
 				SetGridImageAlign(grid前払金割合区分, .Rows.Fixed, .Cols("Value").Index, .Rows.Count - 1, .Cols("Value").Index, C1.Win.C1FlexGrid.ImageAlignEnum.CenterCenter)
 			End If
 
