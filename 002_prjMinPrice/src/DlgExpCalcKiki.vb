@@ -406,9 +406,9 @@ Friend Class DlgExpCalcKiki
 				End If
 			End Using
 			
-			' With no fixed rows, this needs at least two rows. With zero or one row, the height
-			' is not adjusted.
-			If .Rows.Count - 1 > .Rows.Fixed Then
+			' With no fixed rows, this needs at least one row. With zero rows, the height is not
+			' adjusted.
+			If .Rows.Count - 1 >= .Rows.Fixed Then
 				Call SetGridImageAlign(gridSetubiList, .Rows.Fixed, .Cols.Item("Opt").Index, .Rows.Count - 1, .Cols.Item("Opt").Index, C1.Win.C1FlexGrid.ImageAlignEnum.CenterCenter)
 				' Splits the client height evenly over the rows. For example, a height of 289 with
 				' 4 rows gives rows of 72, and the grid then shrinks to 4×72.
@@ -473,7 +473,7 @@ Friend Class DlgExpCalcKiki
 				End If
 			End Using
 			
-			If .Rows.Count - 1 > .Rows.Fixed Then
+			If .Rows.Count - 1 >= .Rows.Fixed Then
 				Call SetGridImageAlign(gridKikiHosei, .Rows.Fixed, .Cols.Item("Opt").Index, .Rows.Count - 1, .Cols.Item("Opt").Index, C1.Win.C1FlexGrid.ImageAlignEnum.CenterCenter)
 				SetGridAllRowHeight(.Rows, CInt(.ClientSize.Height / .Rows.Count))
 				.Height = .Rows.Item(0).HeightDisplay * .Rows.Count
