@@ -169,6 +169,24 @@ Public Class ExpCalcTests
 		Assert.Equal(500000D, 金額(f, 2012))         '1,000万 × 5％
 		Assert.Equal(7000D, 金額(f, 2011))           '(2人 × 20,000 ＋ 1人 × 30,000) × 10％ (一般機械設備は 8％、電気通信設備を選ぶ)
 		Assert.Equal(507000D, 金額(f, 2010))
+		'機器管理費を金額固定 (Move 2) にすると、率はその金額 ÷ 機器単体費 (技術者間接費は入れない)
+		gclsDataExp.FindFirst(1, 59, 0, 0, 0)
+		gclsDataExp.Move = 2 : gclsDataExp.Total = 600000D
+		f.cmd計算.PerformClick()
+		Assert.Equal(607000D, 金額(f, 2010))
+		Assert.Equal(6D, Stored(1, 59, 0, 0))
+	End Sub
+
+	'ユーザ (率変動) のイメージアップは一律の率 Field4
+	<Fact>
+	Public Sub ユーザのイメージアップ()
+		Dim f As frmHead = Start(geExpDisp.eUser1)
+		Exec(AppDir & "File/LpExp.mdb", "INSERT INTO Expenses VALUES (1301, 13, 8, 1, 'イメージアップ', '', 'イメージアップ経費', 0, 0, 0, 2.0, 0, 0)",
+			 "INSERT INTO ExpOption VALUES (13, 17, -1, 1, NULL, 'イメージアップ経費を計上する')")
+		経費条件(f, 0)
+		直接工事費(f, 0, 100000000D)
+		f.cmd計算.PerformClick()
+		Assert.Equal(2000000D, 金額(f, 1002))        '1億 × 2％
 	End Sub
 
 	'値引きは工事価格から引き、金額訂正は入れた時の工事価格の間だけ効く (一般管理費で調整)
