@@ -84,6 +84,7 @@ Public Class PriceTests
     <Fact> Public Sub RowNumber_All123_NumbersEachIndexRange()
         Dim f = Start()
         gclsDbCyvirel.Execute("UPDATE Cyvirel SET [Index]=NULL")
+        gclsDbCyvirel.Execute("INSERT INTO Cyvirel (Code,cName) VALUES ('100000000412','後から足した鉄筋')")   ' 表の最後の行
         OnShown(Of dlgRowNumber)(Sub(d)
                                      Ctl(Of RadioButton)(d, "opt0").Checked = True
                                      Ctl(Of Button)(d, "cmdOK").PerformClick()
@@ -91,6 +92,7 @@ Public Class PriceTests
         f.mnuEditRowNumber_Click(Nothing, EventArgs.Empty)
         Assert.Equal("1", Now("SELECT [Index] FROM Cyvirel WHERE Code='1000000001'"))
         Assert.Equal("3", Now("SELECT [Index] FROM Cyvirel WHERE Code='100000000312'"))
+        Assert.Equal("4", Now("SELECT [Index] FROM Cyvirel WHERE Code='100000000412'"))
         Assert.Equal("1", Now("SELECT [Index] FROM Cyvirel WHERE Code='1001000001'"))
         Assert.True(gbNeedSave)
     End Sub
@@ -117,6 +119,21 @@ Public Class PriceTests
             Assert.Contains(If(k = 3, "異形棒鋼", "生コンクリート"), Enumerable.Range(0, rt.Rows.Count).Select(Function(r) rt.Cells(r, 0).Text))
             Assert.True(f.Enabled And frmTop.Enabled)           ' プレビューを閉じた後、主画面は使える
         Next
+    End Sub
+
+    <Fact> Public Sub PrintSet_KenTree_NextPrefectureWithSameGroupName_GetsItsGroupRow()
+        Dim f = Start()
+        gclsDbCyvirel.Execute("INSERT INTO Cyvirel_Base_Ind (県ID,種別ID,BigName,MdlName) VALUES (2,0,'大阪府',''), (2,1,'資材','生コン')")
+        Kind(8)
+        Dim nLevel As Integer = -1
+        OnShown(Of dlgPrintSet)(Sub(d)
+                                    CallPrivate(d, "dlgPrintSet_Activated", d, EventArgs.Empty)
+                                    Dim g = Ctl(Of C1FlexGrid)(d, "vsg")
+                                    nLevel = g.Rows(g.FindRow("大阪府", 1, 4, False, True, False) + 1).Node.Level
+                                    d.Close()
+                                End Sub)
+        f.mnuFilePrint.PerformClick()
+        Assert.Equal(2, nLevel)                                 ' 大阪府 の下に 資材 の行 (東京都 の最後と同じ名前でも)
     End Sub
 
     <Fact> Public Sub Uniform_Rate_OverCheckedKinds_LabourAndUserBoxes()
