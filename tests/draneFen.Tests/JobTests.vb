@@ -167,6 +167,61 @@ Public Class JobTests
         Assert.Equal("小3", frmTop.vsgGroup3(1, 3))
     End Sub
 
+    <Fact> Public Sub UserIndex_DragMiddle_ItsSmallIndexesKeepTheirOrder()
+        Start()
+        gclsDbCyvirel.Execute("INSERT INTO Cyvirel_Ind VALUES (40101,'9890001000','9890002000','','中B','小b1'), (40102,'9890002000','9890003000','','','小b2'), (40201,'9890003000','9890004000','','中C','小c')")
+        frmTop.RefreshAll()
+        Kind(7)
+        CallPrivate(frmTop, "ChangeCyvirelIndexOrder", 2S, 2, 2S, 1)   ' 中B を 1 行目へ落とす
+        Assert.Equal("小b1;小b2;ユーザー小;小c", Now("SELECT group_concat(SmlIndex,';') FROM (SELECT SmlIndex FROM Cyvirel_Ind WHERE ID>40000 ORDER BY ID)"))
+    End Sub
+
+    ' 中分類のただ一つの小分類を削除し、空になった中分類も はい で削除 / いいえ で残す: 次の大分類は動かない
+    <Theory>
+    <InlineData(MsgBoxResult.Yes, "40001:ユーザー大;50001:大5")>
+    <InlineData(MsgBoxResult.No, "40001:ユーザー大;40101:-;50001:大5")>
+    Public Sub UserIndex_DeleteOnlySmall_NextBigIndexStays(ByVal nAnswer As MsgBoxResult, ByVal sIds As String)
+        Start()
+        gclsDbCyvirel.Execute("INSERT INTO Cyvirel_Ind VALUES (40101,'9890001000','9890002000','','中B','小b'), (50001,'9890002000','9890003000','大5','中5','小5')")
+        frmTop.RefreshAll()
+        Kind(7)
+        frmTop.vsgGroup2.Row = 2
+        Pump(100)
+        frmTop.vsgGroup3.Row = 1
+        Answers.Enqueue(MsgBoxResult.Yes) : Answers.Enqueue(nAnswer)
+        StartTimer()
+        frmTop._cmdIndexDelete_3.PerformClick()
+        Pump()
+        Assert.Equal(sIds, Now("SELECT group_concat(ID || ':' || BigIndex,';') FROM (SELECT ID,BigIndex FROM Cyvirel_Ind WHERE ID>40000 AND BigIndex<>'' ORDER BY ID)"))
+    End Sub
+
+    ' 規格樹木の H.C. を全角で入れても、ほかの行と同じ値なら断られる
+    <Fact> Public Sub WoodSub_FullWidthHC_SameAsOtherRow_Refused()
+        Start()
+        Kind(6)
+        Type(frmTop.vsgList, 1, frmTop.vsgList.Cols("HCDisplay").Index, "３００")   ' 2 行目が 300
+        frmTop.vsgList.FinishEditing(True)
+        Assert.Contains("すでに同じH.C.のデータが存在します。H.C.の値を確認してください。", Messages)
+        Assert.Equal("200", Now("SELECT HC FROM WoodySub WHERE Code='13000000001'"))
+    End Sub
+
+    ' 複数のセルを写した文字 (タブ区切り) は、最初のタブの前だけが貼られる (目次と一覧)
+    <Fact> Public Sub Paste_TabbedText_TextBeforeFirstTab()
+        Start()
+        ThreeSmallIndexes()
+        Clipboard.SetText("新" & vbTab & "小" & vbTab & "x")
+        frmTop.vsgList.Select(1, frmTop.vsgList.Cols("cName").Index)
+        Raise(frmTop.vsgList, "OnKeyDown", New KeyEventArgs(Keys.V Or Keys.Control))
+        frmTop.vsgList.FinishEditing()
+        Pump()
+        Assert.Equal("新", Now("SELECT cName FROM Cyvirel WHERE Code='989000000012'"))
+        frmTop.vsgGroup3.Select(2, 3)
+        Raise(frmTop.vsgGroup3, "OnKeyDown", New KeyEventArgs(Keys.V Or Keys.Control))
+        frmTop.vsgGroup3.FinishEditing()
+        Pump()
+        Assert.Equal("新", Now("SELECT SmlIndex FROM Cyvirel_Ind WHERE ID=40002"))
+    End Sub
+
     <Fact> Public Sub GroupKeys_PasteOnlyWhenEditable_EnterMovesKind()
         Start()
         ThreeSmallIndexes()
