@@ -102,6 +102,55 @@ Public Class JobTests
         Assert.Equal(1, nEdit)
     End Sub
 
+    ' 施工パッケージ型 nSpe の行を足す (各行 "DataOrder;J1;J2;J3", データ行はその後に ";StandardPrice")
+    Private Sub AddPackage(ByVal nSpe As Integer, ByVal sRows() As String)
+        For Each s As String In sRows
+            Dim v() As String = Split(s, ";")
+            Exec(ValMdb, "INSERT INTO Special_Package (SpecialCode, DataOrder, J1, J2, J3, StandardPrice, KPER) VALUES (" & nSpe & "," & v(0) & ",'" & v(1) & "','" & v(2) & "','" & v(3) & "'," & If(v.Length > 4, v(4) & ",1", "NULL,NULL") & ")")
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Package_LinkToALaterSlot_ListsOnlyTheRowsOfTheChosenAncestor_AndTheButtonsStayBelow()
+        Start()
+        ' 規格 (J1) は後ろの樹種 (J2) に、最後の欄の支柱の有無 (J3) は規格につながる
+        AddPackage(1003, {"1;規格;樹種;支柱の有無", "2;COMBO;COMBO;OPTION", "3;J2;-1;J1",
+                          "101;H3.0m;高木;有り;12000", "102;H3.0m;中木;無し;9000", "103;H2.0m;中木;有り;5000"})
+        Dim sOptions As String = "", bBelow As Boolean
+        Dim sCode As String = Package(Sub(f)
+                                          f.Controls.OfType(Of ComboBox)()(1).SelectedIndex = 1   ' 樹種 = 中木 (規格は H3.0m)
+                                          Dim opt As userOptionBox = f.Controls.OfType(Of userOptionBox)().First()
+                                          sOptions = Join(Enumerable.Range(0, opt.ListCount).Select(Function(i) opt.ItemText(i)).ToArray(), ",")
+                                          bBelow = Ctl(Of Button)(f, "cmdOK").Top > opt.Bottom
+                                          Ctl(Of Button)(f, "cmdOK").PerformClick()
+                                          If f.DialogResult = DialogResult.None Then f.Close()
+                                      End Sub, "P1003")
+        Assert.Equal("無し", sOptions)
+        Assert.True(bBelow)
+        Assert.Equal(TEMPLATE & "00102", sCode.Substring(0, 22))
+    End Sub
+
+    <Fact>
+    Public Sub Package_AGridGreyedByItsLink_GivesNoAnswer_AndAnswersWithoutADataRowAreRefused()
+        Start()
+        AddPackage(1004, {"1;支柱の有無;支柱;地域", "2;COMBO;CYVIREL;COMBO", "3;;J1;-1", "10;;CRILIST:3100000010|二脚鳥居型;", "11;;CRILISTANSWERTEXTCOL:1;",
+                          "101;有り;二脚鳥居型;山地;15000", "102;有り;二脚鳥居型;平地;12000", "103;無し;-;平地;9000"})
+        Dim bStays As Boolean
+        Dim sCode As String = Package(Sub(f)
+                                          Dim cbo() As ComboBox = f.Controls.OfType(Of ComboBox)().ToArray()
+                                          cbo(0).SelectedIndex = 1   ' 無し: 支柱のグリッドは灰色になる
+                                          cbo(1).SelectedIndex = 0   ' 山地: 無しと山地のデータ行は無い
+                                          Ctl(Of Button)(f, "cmdOK").PerformClick()
+                                          bStays = f.DialogResult = DialogResult.None
+                                          cbo(1).SelectedIndex = 1
+                                          Ctl(Of Button)(f, "cmdOK").PerformClick()
+                                          If f.DialogResult = DialogResult.None Then f.Close()
+                                      End Sub, "P1004")
+        Assert.Equal({"該当するデータがありません。"}, Messages.ToArray())
+        Assert.True(bStays)
+        Assert.Equal(TEMPLATE & "00103", sCode.Substring(0, 22))
+    End Sub
+
     <Fact>
     Public Sub Picker_OK_ReturnsTheRowOfThePassedCode()
         Start()
@@ -144,6 +193,25 @@ Public Class JobTests
         Assert.Equal("検索結果: 1 件", sHelp)
         Assert.Equal("竹", Scalar(WorkMdb, "SELECT LclStr1 FROM _Public WHERE ID=851"))
         Assert.Equal("県", Scalar(WorkMdb, "SELECT LclStr1 FROM _Public WHERE ID=901"))
+    End Sub
+
+    <Fact>
+    Public Sub Picker_SearchOver500Hits_ShowsThe500InIndexOrder()
+        Start()
+        ' 竹試 600 件 (Index は 10-609 の並べ替え) と 竹支柱 2 件: 表示は 500 件で、最後の 2 行は Index 506, 507
+        Exec(AppDir & "File/Data/LpCyvirel.mdb", "WITH RECURSIVE k(n) AS (SELECT 0 UNION ALL SELECT n+1 FROM k WHERE n<599) " &
+             "INSERT INTO Cyvirel (Code, cName, cUnit, Price1, [Index]) SELECT '31000' || (10000+n), '竹試', 'm', 100, (n*37)%600+10 FROM k")
+        Dim sLast As String = ""
+        OnShown(Of formIntoCyvirel)(Sub(f)
+                                        SelectTab(f, "FIND")
+                                        Ctl(Of ComboBox)(f, "cboFind0").Text = "竹"
+                                        Ctl(Of Button)(f, "cmdFind0").PerformClick()
+                                        Dim g As C1FlexGrid = Ctl(Of C1FlexGrid)(f, "gridFind")
+                                        sLast = g(g.Rows.Count - 2, "ID") & "," & g(g.Rows.Count - 1, "ID")
+                                        Ctl(Of Button)(f, "cmdCancel").PerformClick()
+                                    End Sub)
+        Call New formIntoCyvirel().GS_CyvirelDetail("3100000010", "")
+        Assert.Equal("506,507", sLast)
     End Sub
 
     <Fact>

@@ -61,4 +61,14 @@ Public Class RuleTests
         Assert.Equal("8100000010*0.75,3100000010*2.0,0000000005*1.0,0000000003*1.0,0000000001*0.0,0000000100*0.0", Items(sAll))
         Assert.Equal("0,0,10.00,0,0,0,0,0", Scalar(ValMdb, "SELECT Zappi FROM Val950 WHERE Code='" & sAll & "'"))
     End Sub
+
+    <Fact>
+    Public Sub Planttable_ARateRuleWithoutAnItemBeforeIt_StillMakesTheValue()
+        Env.Start()
+        ' 規模 2.0 には率の規則 (Code 5) だけがあり、その前に並ぶ品目が無い
+        Exec(ValMdb, "INSERT INTO Val950 (Code, vName, vUnit, Zappi, vQuite) VALUES ('950100000200', '枯木撤去', '本', '0,0,0,0,0,0,0,0', 10)",
+             "INSERT INTO Planttable (Kind, HC, Col, Code, Number) VALUES ('0410', 2, 0, '5', '10;;3')")
+        Assert.Equal("950100000200" & New String("0"c, 23), Env.Spe.MakePlantValData("950100000200", "90410", ""))
+        Assert.Empty(Messages)
+    End Sub
 End Class
