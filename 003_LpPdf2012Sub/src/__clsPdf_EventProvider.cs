@@ -14,14 +14,10 @@ namespace LpPdf2012Sub
         private void Init()
         {
             // find the connection point
-            IConnectionPoint _ConnectionPoint = null;
             Guid _uuidsrc = new Guid("BE417300-4FC6-4003-8479-2906CC51CB5B");
             m_ConnectionPointContainer.FindConnectionPoint(
                 ref _uuidsrc,
-                out _ConnectionPoint);
-
-            // expose _ConnectionPoint as the class-wide RCW
-            m_ConnectionPoint = _ConnectionPoint;
+                out m_ConnectionPoint);
             m_aEventSinkHelpers = new ArrayList();
         }
 
@@ -40,11 +36,9 @@ namespace LpPdf2012Sub
                 // Create a tracking structure
                 __clsPdf_SinkHelper EvSink = new __clsPdf_SinkHelper();
                 // Advise
-                int dwCookie = 0;
-                this.m_ConnectionPoint.Advise(EvSink, out dwCookie);
                 // The cookie from Advise must be kept on the sink because Unadvise needs it to end
                 // this subscription.
-                EvSink.m_dwCookie = dwCookie;
+                this.m_ConnectionPoint.Advise(EvSink, out EvSink.m_dwCookie);
                 EvSink.m_ProgressDelegate = obj;
                 // Keep track of this delegate
                 this.m_aEventSinkHelpers.Add(EvSink);
@@ -91,7 +85,7 @@ namespace LpPdf2012Sub
                                 }
                                 break;
                             }
-                            index = (System.Int32)(index + 1);
+                            index = index + 1;
                         }
                         while (index < count);
                     }
