@@ -341,8 +341,8 @@ Friend Class dlgFilter
         Dim sWhere As String
         Dim sNisugata As String
         '検索語彙取得
-        sFind1 = CStr(cbo(0).Text)
-        sFind2 = CStr(cbo(1).Text)
+        sFind1 = cbo(0).Text
+        sFind2 = cbo(1).Text
 
         If sFind1 = "" And sFind2 = "" Then
             GetSql = ""
@@ -440,8 +440,8 @@ Friend Class dlgFilter
 
         ' Each keyword is added to its own history list only when no identical entry exists; an
         ' empty keyword may be added, but GetComboData drops it.
-        sFind(0) = CStr(cbo(0).Text)
-        sFind(1) = CStr(cbo(1).Text)
+        sFind(0) = cbo(0).Text
+        sFind(1) = cbo(1).Text
 
         For j = 0 To 1
             With cbo(j)
