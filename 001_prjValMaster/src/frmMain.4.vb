@@ -14,9 +14,9 @@ Partial Friend Class frmMain
 				e.Cancel = True
 			End If
 		Else
-			' Cells drawn in grey (&HC0C0C0) from column 5 on are locked; columns 1 to 4 can be
+			' Cells drawn in grey (glHiddenColor) from column 5 on are locked; columns 1 to 4 can be
 			' edited only in staff mode.
-			If System.Drawing.ColorTranslator.ToOle(gridValList.GetCellRange(e.Row, e.Col).StyleDisplay.ForeColor) = &HC0C0C0 Then
+			If System.Drawing.ColorTranslator.ToOle(gridValList.GetCellRange(e.Row, e.Col).StyleDisplay.ForeColor) = glHiddenColor Then
 				e.Cancel = True
 			End If
 		End If

@@ -273,7 +273,7 @@ Partial Friend Class frmMain
             ' Only index 160 is editable. A blank row with the next ID in the Code column is added
             ' while the grid has fewer than 80 rows, which allows up to 79 data rows. For example,
             ' with 3 data rows, Rows.Count is 4, giving 30001.
-            If nTopCode = 160 Then
+            If nTopCode = mnUSER Then
                 If .Rows.Count < 80 Then
                     .AddItem(CStr((.Rows.Count - 1) * 10000 + 1))
                 End If
@@ -335,7 +335,7 @@ Partial Friend Class frmMain
 
             ' The next middle ID steps by 100 from nBigID. For example, nBigID 20001 with 2 data
             ' rows gives 20201.
-            If nTopCode = 160 Then
+            If nTopCode = mnUSER Then
                 If .Rows.Count < 80 Then
                     .AddItem(CStr(nBigID + (.Rows.Count - 1) * 100))
                 End If
@@ -397,7 +397,7 @@ Partial Friend Class frmMain
 
             ' The next small ID steps by 1 from nMdlID. For example, nMdlID 20101 with 3 data rows
             ' gives 20104.
-            If nTopCode = 160 Then
+            If nTopCode = mnUSER Then
                 If .Rows.Count < 80 Then
                     .AddItem(CStr(nMdlID + (.Rows.Count - 1)))
                 End If

@@ -131,23 +131,23 @@ Partial Friend Class frmMain
                 For HyoNo = .Rows.Fixed To .Rows.Count - 1
                     If .Item(HyoNo, 0) = "特" Then
                         '「特殊代価」は白抜き表示
-                        Call SetGridForeColorOLE(gridValList, HyoNo, 5, &HC0C0C0)
-                        Call SetGridBackColorOLE(gridValList, HyoNo, 5, &HC0C0C0)
-                        Call SetGridForeColorOLE(gridValList, HyoNo, 6, &HC0C0C0)
-                        Call SetGridBackColorOLE(gridValList, HyoNo, 6, &HC0C0C0)
+                        Call SetGridForeColorOLE(gridValList, HyoNo, 5, glHiddenColor)
+                        Call SetGridBackColorOLE(gridValList, HyoNo, 5, glHiddenColor)
+                        Call SetGridForeColorOLE(gridValList, HyoNo, 6, glHiddenColor)
+                        Call SetGridBackColorOLE(gridValList, HyoNo, 6, glHiddenColor)
                     Else
                         '2013/11/22 返書指示
                         If Not MB_ValHaveMan(CShort(cboTopValIndex.Tag), .Item(HyoNo, 1)) Then
                             '商品APーV_外注範囲代価保有条件
-                            Call SetGridForeColorOLE(gridValList, HyoNo, 7, &HC0C0C0)
-                            Call SetGridBackColorOLE(gridValList, HyoNo, 7, &HC0C0C0)
+                            Call SetGridForeColorOLE(gridValList, HyoNo, 7, glHiddenColor)
+                            Call SetGridBackColorOLE(gridValList, HyoNo, 7, glHiddenColor)
                         End If
                     End If
 
                     'パッケージで使用する代価
                     If IsPackageVal(.Item(HyoNo, 1)) = True Then
-                        Call SetGridForeColorOLE(gridValList, HyoNo, 7, &HC0C0C0)
-                        Call SetGridBackColorOLE(gridValList, HyoNo, 7, &HC0C0C0)
+                        Call SetGridForeColorOLE(gridValList, HyoNo, 7, glHiddenColor)
+                        Call SetGridBackColorOLE(gridValList, HyoNo, 7, glHiddenColor)
                     End If
 
                 Next HyoNo
