@@ -341,16 +341,16 @@ ErrExit:
                     ' An 11-character code whose cStand contains "⇒" is drawn gray, like unknown
                     ' lengths.
                     If InStr(CStr(.Item(lRow, 4)), "⇒") <> 0 Then   'FlexGridのKaisuu 16/06/23
-                        lColor = &H808080       ' ⇒部属
+                        lColor = glColorArrow       ' ⇒部属
                     Else
-                        lColor = &H800000       '紫：コード11桁のみ
+                        lColor = glColorLand       '紫：コード11桁のみ
                     End If
 				Case 12
 					lColor = glColorUser
 				Case 14
-					lColor = &H6000             '緑：障害なし
+					lColor = glColorKen             '緑：障害なし
 				Case Else
-					lColor = &H808080           '灰
+					lColor = glColorArrow           '灰
 			End Select
 
 			If lColor <> 0 Then

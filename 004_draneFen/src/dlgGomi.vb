@@ -185,16 +185,16 @@ Friend Class dlgGomi
                                         iColor = 0
                                     Case 11 '中分類(全て削除)
                                         If InStr(.Item(iRow, 4), "⇒") Then
-                                            iColor = &H808080
+                                            iColor = glColorArrow
                                         Else
-                                            iColor = &H800000
+                                            iColor = glColorLand
                                         End If
                                     Case 12 '大分類(全て削除)
                                         iColor = glColorUser
                                     Case 14 '木部材
-                                        iColor = &H6000
+                                        iColor = glColorKen
                                     Case Else '項目(削除)
-                                        iColor = &H808080
+                                        iColor = glColorArrow
                                 End Select
                                 ' Zero leaves the grid's default color, so ten-character codes
                                 ' keep it.

@@ -51,8 +51,8 @@ Partial Friend Class formTop
             If e.NewRange.r1 >= .Rows.Fixed Then
                 If .Rows(e.NewRange.r1).Visible = False Or .Rows(e.NewRange.r1).Height = 0 Then
                     .AllowEditing = False
-                ' Cells whose back colour equals &HC0FFFF are read-only.
-                ElseIf .GetCellRange(e.NewRange.r1, e.NewRange.c1).StyleDisplay.BackColor.ToArgb() = System.Drawing.ColorTranslator.FromOle(&HC0FFFF).ToArgb() Then
+                ' Cells whose back colour equals glGridColorNotEditable are read-only.
+                ElseIf .GetCellRange(e.NewRange.r1, e.NewRange.c1).StyleDisplay.BackColor.ToArgb() = System.Drawing.ColorTranslator.FromOle(glGridColorNotEditable).ToArgb() Then
                     .AllowEditing = False
                 Else
                     .AllowEditing = True

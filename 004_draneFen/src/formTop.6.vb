@@ -448,7 +448,7 @@ Partial Friend Class formTop
                                     If nCount Mod 2 = 0 Then
                                         'UPGRADE_WARNING: オブジェクト .Rows.Count の既定プロパティ への参照が解決されました。 詳細については、'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm' をクリックしてください。
                                         SetGridBackColorOLE(vsgList, nRow, .Cols.Fixed, nRow, .Cols.Count - 1, _
-                                           16311512)
+                                           glGridColorAltenate)
                                     Else
                                         'UPGRADE_WARNING: オブジェクト .Rows.Count の既定プロパティ への参照が解決されました。 詳細については、'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm' をクリックしてください。
                                         SetGridBackColor(vsgList, nRow, .Cols.Fixed, nRow, .Cols.Count - 1, _
@@ -458,7 +458,7 @@ Partial Friend Class formTop
                                     If nCount Mod 2 = 0 Then
                                         'UPGRADE_WARNING: オブジェクト .Rows.Count の既定プロパティ への参照が解決されました。 詳細については、'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm' をクリックしてください。
                                         SetGridBackColorOLE(vsgList, nRow, .Cols.Fixed, nRow, .Cols.Count - 1, _
-                                           16311512)
+                                           glGridColorAltenate)
                                     Else
                                         'UPGRADE_WARNING: オブジェクト .Rows.Count の既定プロパティ への参照が解決されました。 詳細については、'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm' をクリックしてください。
                                         SetGridBackColor(vsgList, nRow, .Cols.Fixed, nRow, .Cols.Count - 1, _
@@ -466,7 +466,7 @@ Partial Friend Class formTop
                                     End If
 
                                     If IsWood(sCode) Then
-                                        SetGridBackColorOLE(vsgList, nRow, .Cols("HC").Index, 12648447)
+                                        SetGridBackColorOLE(vsgList, nRow, .Cols("HC").Index, glGridColorNotEditable)
                                     End If
                                 End If
                             End If
@@ -481,7 +481,7 @@ Partial Friend Class formTop
                                 If nCount Mod 2 = 0 Then
                                     'UPGRADE_WARNING: オブジェクト .Rows.Count の既定プロパティ への参照が解決されました。 詳細については、'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm' をクリックしてください。
                                     SetGridBackColorOLE(vsgList, nRow, .Cols.Fixed, nRow, .Cols.Count - 1, _
-                                       16311512)
+                                       glGridColorAltenate)
                                 Else
                                     'UPGRADE_WARNING: オブジェクト .Rows.Count の既定プロパティ への参照が解決されました。 詳細については、'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm' をクリックしてください。
                                     SetGridBackColor(vsgList, nRow, .Cols.Fixed, nRow, .Cols.Count - 1, _
@@ -531,20 +531,20 @@ Partial Friend Class formTop
                 Case 11   '項目
                     If InStr(CStr(.Item(lRow, "cStand")), "⇒") Then
                         SetGridForeColorOLE(vsgList, lRow, .Cols.Fixed, lRow, .Cols.Count - 1, _
-                                            8421504)
+                                            glColorArrow)
                     Else
                         SetGridForeColorOLE(vsgList, lRow, .Cols.Fixed, lRow, .Cols.Count - 1, _
-                                            8388608)
+                                            glColorLand)
                     End If
                 Case 12   'ユーザー項目
                     SetGridForeColorOLE(vsgList, lRow, .Cols.Fixed, lRow, .Cols.Count - 1, _
                                         glColorUser)
                 Case 14   '木種単位
                     SetGridForeColorOLE(vsgList, lRow, .Cols.Fixed, lRow, .Cols.Count - 1, _
-                                        24576)
+                                        glColorKen)
                 Case Else           'abc
                     SetGridForeColorOLE(vsgList, lRow, .Cols.Fixed, lRow, .Cols.Count - 1, _
-                                        8421504)
+                                        glColorArrow)
             End Select
         End With
 
