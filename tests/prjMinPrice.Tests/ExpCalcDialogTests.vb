@@ -1,6 +1,6 @@
 Option Strict Off
 
-''' <summary>issue 9: 経費条件 (formExpCalc)、機器間接費、施工時期補正を frmHead から開く。</summary>
+''' <summary>経費条件 (formExpCalc)、機器間接費、施工時期補正を frmHead から開く。</summary>
 <Collection("UI")>
 Public Class ExpCalcDialogTests
 

@@ -1,6 +1,6 @@
 Option Strict Off
 
-''' <summary>issue 10: frmHead の直接工事費と経費条件から経費を計算し、frmHead に率と金額を書く。</summary>
+''' <summary>frmHead の直接工事費と経費条件から経費を計算し、frmHead に率と金額を書く。</summary>
 <Collection("UI")>
 Public Class ExpCalcTests
 
