@@ -118,23 +118,23 @@ Partial Friend Class formTop
 
                         gclsDbCyvirel.Execute("DELETE *FROM " & GS_TableName(geKind) & " WHERE Code='" & Replace(.Item(.Row, "Code") & "", "'", "''") & "';")
                         If Err.Number = 0 Then
-                        .RemoveItem(.Row)
-                        M_GridRowNumber()
+                            .RemoveItem(.Row)
+                            M_GridRowNumber()
 
-                        If geKind = genmKind.geKindWod Then '木材の場合
+                            If geKind = genmKind.geKindWod Then '木材の場合
 
-                            ' When only two rows remain, the wood group has no entries left. The
-                            ' group is removed, and the list is reloaded for the group row that
-                            ' becomes current.
-                            If .Rows.Count = 2 Then 'この処理は左のグループが無くなるときは行う
+                                ' When only two rows remain, the wood group has no entries left. The
+                                ' group is removed, and the list is reloaded for the group row that
+                                ' becomes current.
+                                If .Rows.Count = 2 Then 'この処理は左のグループが無くなるときは行う
 
-                                vsgGroup2.RemoveItem(vsgGroup2.Row)
+                                    vsgGroup2.RemoveItem(vsgGroup2.Row)
 
-                                Call M_LoadWood(vsgGroup2.Item(vsgGroup2.Row, 0), vsgGroup2.Item(vsgGroup2.Row, 1))
+                                    Call M_LoadWood(vsgGroup2.Item(vsgGroup2.Row, 0), vsgGroup2.Item(vsgGroup2.Row, 1))
 
+                                End If
                             End If
-                        End If
-                        gbNeedSave = True
+                            gbNeedSave = True
                         End If
 
                         Me.Cursor = System.Windows.Forms.Cursors.Default
