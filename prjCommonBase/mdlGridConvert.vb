@@ -205,8 +205,9 @@ Public Module mdlGridConvert
 			For wc = c1 To c2
 				cr = grid.GetCellRange(wr, wc)
 				If Not cr.Style Is Nothing Then
-					' Only the ForeColor element is cleared; back colour and other settings stay.
-					cr.Style.Clear(Global.C1.Win.C1FlexGrid.StyleElementFlags.ForeColor)
+					' Only the FC: setting is removed; back colour and other settings stay, and other
+					' cells sharing the named style keep it.
+					Call SetGridStyleWithout(grid, cr, "FC:")
 				End If
 			Next wc
 		Next wr
@@ -301,8 +302,10 @@ Error_SET:
 		For wr = r1 To r2
 			For wc = c1 To c2
 				cr = grid.GetCellRange(wr, wc)
-				' Only the BackColor element is cleared; fore colour and other settings stay.
-				cr.Style.Clear(Global.C1.Win.C1FlexGrid.StyleElementFlags.BackColor)
+				If Not cr.Style Is Nothing Then
+					' Only the BC: setting is removed; fore colour and other settings stay.
+					Call SetGridStyleWithout(grid, cr, "BC:")
+				End If
 			Next wc
 		Next wr
 
@@ -334,6 +337,7 @@ Error_DEL:
 		Dim cr As C1.Win.C1FlexGrid.CellRange
 		Dim wr As Integer, wc As Integer, swap As Integer
 		Dim cs As C1.Win.C1FlexGrid.CellStyle
+		Dim sCellStyleName As String
 
 		If r2 = 0 Then r2 = r1
 		If c2 = 0 Then c2 = c1
@@ -347,6 +351,7 @@ Error_DEL:
 		For wr = r1 To r2
 			For wc = c1 To c2
 				cr = grid.GetCellRange(wr, wc)
+				sCellStyleName = sStyleName
 
 				' Names containing INIT_ are used as given. Any other name is placed before the
 				' cell's current style name and then normalised, so the new setting replaces the
@@ -355,23 +360,23 @@ Error_DEL:
 
 					If Not cr.Style Is Nothing Then
 						'  個別に設定しようとしているStyle + Cell上のStyleがある場合
-						sStyleName = sStyleName + "_" + GetStyleName(sStyleName, cr.Style, grid)
+						sCellStyleName = sStyleName + "_" + GetStyleName(sStyleName, cr.Style, grid)
 					End If
 
 					' Example: "_FC:255" on a cell styled "BC:65535" becomes "_FC:255_BC:65535",
 					' which sorts to "BC:65535_FC:255".
-					sStyleName = SortStyleName(sStyleName)
+					sCellStyleName = SortStyleName(sCellStyleName)
 
 				End If
 
 				' A style is built only the first time a name is seen; afterwards every cell given
 				' that name shares the same CellStyle object.
-				cs = grid.Styles.Item(sStyleName)
+				cs = grid.Styles.Item(sCellStyleName)
 				If cs Is Nothing Then
-					cs = MakeGridStyle(grid, sStyleName)
+					cs = MakeGridStyle(grid, sCellStyleName)
 				End If
 
-				cr.Style = grid.Styles.Item(sStyleName)
+				cr.Style = grid.Styles.Item(sCellStyleName)
 			Next wc
 		Next wr
 
@@ -415,9 +420,8 @@ Error_SET:
 				cr = grid.GetCellRange(wr, wc)
 
 				If Not cr.Style Is Nothing Then
-					' Clear() empties the style object itself. Every cell sharing that named style
-					' sees the change, and the cell keeps the style assigned.
-					cr.Style.Clear()
+					' The cell is unbound; the named style and other cells using it stay as they are.
+					cr.Style = Nothing
 				End If
 
 			Next wc
@@ -617,6 +621,26 @@ Error_DEL:
 		End If
 
 	End Function
+
+	' セルのStyleを、その名前から sKey (FC: か BC:) の設定を除いた名前のStyleに付け替える。
+	' 何も残らなければStyleを外す。同じStyleを使う他のセルはそのまま。
+	Private Sub SetGridStyleWithout(ByVal grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal cr As C1.Win.C1FlexGrid.CellRange, ByVal sKey As String)
+
+		Dim sName As String = ""
+
+		For Each sWork As String In Split(cr.Style.Name, "_")
+			If Left(sWork.ToUpper, Len(sKey)) <> sKey Then sName = sName & "_" & sWork
+		Next
+		sName = SortStyleName(sName)
+
+		If sName = "" Then
+			cr.Style = Nothing
+		Else
+			If grid.Styles.Item(sName) Is Nothing Then Call MakeGridStyle(grid, sName)
+			cr.Style = grid.Styles.Item(sName)
+		End If
+
+	End Sub
 
 	'=========================================================================
 	'   機能：グリッドのキー操作でクリップボードを扱う (KeyDown から呼ぶ)
