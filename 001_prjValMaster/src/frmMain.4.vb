@@ -200,11 +200,12 @@ Partial Friend Class frmMain
 		'コードの先頭3桁が変わった場合はレコードを移動
 		If VB.Left(sOldCode, 3) <> VB.Left(sNewCode, 3) AndAlso (VB.Left(sOldCode, 3) Like "###") AndAlso (VB.Left(sNewCode, 3) Like "###") Then
             ' Rows are copied into the new tables before being deleted from the old ones, only
-            ' when both codes start with three different digits.
+            ' when both codes start with three different digits. After a failed step (e.g. the
+            ' new table is missing) the rest is skipped, so nothing is deleted that wasn't copied.
             gclsDbVal.Execute("INSERT INTO Val" & VB.Left(sNewCode, 3) & " SELECT * FROM Val" & VB.Left(sOldCode, 3) & " WHERE [Code]='" & SqlQuote(sOldCode) & "';")
-            gclsDbVal.Execute("INSERT INTO Val" & VB.Left(sNewCode, 3) & "s SELECT * FROM Val" & VB.Left(sOldCode, 3) & "s WHERE [ValCode]='" & SqlQuote(sOldCode) & "';")
-            gclsDbVal.Execute("DELETE * FROM Val" & VB.Left(sOldCode, 3) & " WHERE [Code]='" & SqlQuote(sOldCode) & "';")
-            gclsDbVal.Execute("DELETE * FROM Val" & VB.Left(sOldCode, 3) & "s WHERE [ValCode]='" & SqlQuote(sOldCode) & "';")
+            If Err.Number = 0 Then gclsDbVal.Execute("INSERT INTO Val" & VB.Left(sNewCode, 3) & "s SELECT * FROM Val" & VB.Left(sOldCode, 3) & "s WHERE [ValCode]='" & SqlQuote(sOldCode) & "';")
+            If Err.Number = 0 Then gclsDbVal.Execute("DELETE * FROM Val" & VB.Left(sOldCode, 3) & " WHERE [Code]='" & SqlQuote(sOldCode) & "';")
+            If Err.Number = 0 Then gclsDbVal.Execute("DELETE * FROM Val" & VB.Left(sOldCode, 3) & "s WHERE [ValCode]='" & SqlQuote(sOldCode) & "';")
         End If
 		
 		'ValコードがValコード&ValコードSへ発展しているのでテーブル名と一緒に検索すること
@@ -227,8 +228,8 @@ Partial Friend Class frmMain
 		I = Len(sOldCode)
 		
         ' PlantTable codes beginning with the old code get that prefix swapped: old "123", new
-        ' "456" turns "12345" into "45645".
-        gclsDbSet.Execute("UPDATE PlantTable SET [Code]='" & SqlQuote(sNewCode) & "' & RIGHT([Code],LEN([Code])-" & I & ") WHERE LEFT([Code]," & I & ")='" & SqlQuote(sOldCode) & "';")
+        ' "456" turns "12345" into "45645". An empty old code is no prefix, so nothing is changed.
+        If I > 0 Then gclsDbSet.Execute("UPDATE PlantTable SET [Code]='" & SqlQuote(sNewCode) & "' & RIGHT([Code],LEN([Code])-" & I & ") WHERE LEFT([Code]," & I & ")='" & SqlQuote(sOldCode) & "';")
 	End Sub
 	
 	'SQL文字列用に引用符をエスケープする

@@ -206,9 +206,9 @@ Partial Friend Class frmMain
                     End If
                 End If
                 If bFound Then
-                    bFound = False
                     If nTopValIndex <> rs.Rows(0).Item("Val_Index") Then
                         '大項目コンボが一致しない時
+                        bFound = False
                         For I = 0 To cboSuperTopValIndex.Items.Count - 1
                             '最上項目コンボボックス
                             If cboSuperTopValIndex.Items.Item(I).ItemData = nIndID Then

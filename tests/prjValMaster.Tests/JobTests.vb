@@ -97,6 +97,16 @@ Public Class JobTests
         ' 内訳 (ValCode) も新しい表へ移り、他の代価の内訳の中のコードは元の表で変わる
         Assert.Equal("2", ValNow("SELECT COUNT(*) FROM Val150s WHERE ValCode='1502000000100010'"))
         Assert.Equal("1502000000100010", ValNow("SELECT Code FROM Val160s WHERE ValCode='1602000000100020' AND ID=1"))
+        ' 新しい 3 桁の表が無ければ行は元の表に残る
+        Type(f.gridValList, 3, 1, "1612000000100020")
+        Assert.Equal("型枠設置", ValNow("SELECT vName FROM Val160 WHERE Code='1612000000100020'"))
+        Assert.Equal("3", ValNow("SELECT COUNT(*) FROM Val160s WHERE ValCode='1612000000100020'"))
+        ' 空にしたコードに入れ直しても、設定の PlantTable のコードは変わらない
+        gclsDbSet.Execute("INSERT INTO PlantTable (Code) VALUES ('2000000001')")
+        Type(f.gridValList, 4, 1, "")
+        Type(f.gridValList, 4, 1, "1602000000100031")
+        Assert.Equal("植栽", ValNow("SELECT vName FROM Val160 WHERE Code='1602000000100031'"))
+        Assert.Equal("2000000001", gclsDbSet.ExecuteScalarStr("SELECT Code FROM PlantTable"))
     End Sub
 
     <Fact> Public Sub EditIndex160_TypingIntoBlankLastRow_AddsIndexRow()
@@ -160,6 +170,11 @@ Public Class JobTests
         Assert.Equal(2, nBlankRows)
         f.SetGridRowSearchCode(160, "1602000000100020")
         Assert.Equal("型枠設置", f.gridValList(f.gridValList.Row, 2))
+        ' 最上項目が既にその代価の分類を出していても見つける
+        f.cboSuperTopValIndex.Text = "ユーザー代価"
+        Pump()
+        f.SetGridRowSearchCode(160, "1602000000100030")
+        Assert.Equal("植栽", f.gridValList(f.gridValList.Row, 2))
     End Sub
 
     <Fact> Public Sub CalcPrice_ComputesCompositePrices_ThenDeletes()
