@@ -1224,6 +1224,11 @@ Public Class formPackageSpe
             vOldVal = dtValOld.Rows(0).ItemArray
             dtValOld.Dispose()
         End Using
+        ' 元の代価の行が読めないときは、今の行を消さずに知らせる
+        If Err.Number Then
+            MsgBox("代価を保存できませんでした。" & vbCrLf & Err.Description, vbCritical, "エラーメッセージ")
+            Exit Sub
+        End If
         'V017Bでは、履歴以外も削除するように変更する
         gclsDbVal.Execute("DELETE * FROM " & sValTableName & " WHERE Code='" & Replace(sNewValCode, "'", "''") & "';")
         ' Rows already stored under the target code are removed first. Saving an identical item
@@ -1271,6 +1276,8 @@ Public Class formPackageSpe
             ' table's columns changes which quantities are read. IDs are numbered from 1 in column
             ' order.
             For nSubSequenceColumn = 12 To 26
+                ' 前の書込みに失敗していたら、後の内訳は書かない
+                If Err.Number Then Exit For
                 '特別な項目
                 Select Case dtSpe.Columns(nSubSequenceColumn).ColumnName.ToUpper
                     Case "KPER"
@@ -1319,6 +1326,8 @@ Public Class formPackageSpe
                                           ThatsNullNum(dtSpe.Rows(nColumn) _
                                                (nSubSequenceColumn), 0))
                         gclsDbVal.AddUpdate()
+                        ' 次の GetLandCodeFromStandardCode が Err を消すので、ここで見る
+                        If Err.Number Then Exit For
 
                         sStandardCode = ThatsNull(dtSpe.Rows(nColumn)("SCODE"))
                         sNewCodeCyvirel = GetLandCodeFromStandardCode( _
@@ -1413,9 +1422,10 @@ Public Class formPackageSpe
             Next nSubSequenceColumn
         End Using
 
-        ' History is written only when some grid row was edited or a new standard code was made.
+        ' History is written only when some grid row was edited or a new standard code was made,
+        ' and no step above failed.
         ' Older history under the same code is deleted first so only one entry exists per code.
-        If msHistoryVal.Length > 0 Then
+        If msHistoryVal.Length > 0 And Err.Number = 0 Then
             gclsDbVal.Execute("DELETE * FROM SpeHistory WHERE Code='" & Replace(sNewValCode, "'", "''") & "';")
             gclsDbVal.AddNew("SpeHistory")
             gclsDbVal.AddData("Special", msSpeCode)
@@ -1425,6 +1435,11 @@ Public Class formPackageSpe
             gclsDbVal.AddUpdate()
         End If
 
+        ' 書込みのどれかに失敗したときは、成功として閉じずに知らせる
+        If Err.Number Then
+            MsgBox("代価を保存できませんでした。" & vbCrLf & Err.Description, vbCritical, "エラーメッセージ")
+            Exit Sub
+        End If
         ' Setting DialogResult closes the modal dialog. msResultCode then carries the code back to
         ' ShowForm.
         Me.DialogResult = Windows.Forms.DialogResult.OK

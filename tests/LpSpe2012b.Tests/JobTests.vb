@@ -45,6 +45,21 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub Package_WithoutTheSourceItemRow_KeepsTheStoredItem_AndReturnsMinus2()
+        Start()
+        Dim sCode As String = Package(Sub(f) Ctl(Of Button)(f, "cmdOK").PerformClick())
+        ' 元の代価の行が無くなった後で同じ答え (同じコード) を保存する
+        Exec(ValMdb, "DELETE FROM Val950 WHERE Code='" & TEMPLATE & "'")
+        Assert.Equal("-2", Package(Sub(f)
+                                       Ctl(Of Button)(f, "cmdOK").PerformClick()
+                                       If f.DialogResult = DialogResult.None Then f.Close()
+                                   End Sub))
+        Assert.Single(Messages)
+        Assert.Equal("植栽工", Scalar(ValMdb, "SELECT vName FROM Val950 WHERE Code='" & sCode & "'"))
+        Assert.Equal("6", Scalar(ValMdb, "SELECT COUNT(*) FROM Val950s WHERE ValCode='" & sCode & "'"))
+    End Sub
+
+    <Fact>
     Public Sub Package_OptionNashi_DisablesThePriceGrid_AndPicksItsRow()
         Start()
         Dim bGridEnabled As Boolean = True
