@@ -6,8 +6,8 @@ Partial Friend Class formTop
     Inherits System.Windows.Forms.Form
 
     Sub G_LineEdit(ByRef Row As Integer)
-        ' Errors do not stop the routine; Err is checked only once at the end, reported only in
-        ' staff mode, and then cleared.
+        ' Errors do not stop the routine. Err is checked after the database update and at the end,
+        ' where an error is shown to the user and cleared, and the list is reloaded from the database.
         On Error Resume Next
 
         ' Declared as Object so one variable can hold any of the three dialog types through late
@@ -188,18 +188,20 @@ Partial Friend Class formTop
             gclsDbCyvirel.Execute(s)
 
             ' The memo is stored separately from the price tables and is written after the update
-            ' for every kind.
-            SaveCyvirelMemo(vsgList(Row, "Code"), vsgList(Row, "Memo"))
+            ' for every kind, but only when the update succeeded.
+            If Err.Number = 0 Then
+                SaveCyvirelMemo(vsgList(Row, "Code"), vsgList(Row, "Memo"))
 
-            gbNeedSave = True
+                gbNeedSave = True
+            End If
         End If
         i = Nothing
 
         If Err.Number <> 0 Then
-            If gbStaffMode = True Then
-                MsgBox(Err.Description, MsgBoxStyle.Critical, "G_LineEdit")
-            End If
+            MsgBox(Err.Description, MsgBoxStyle.Critical, "G_LineEdit")
             Err.Clear()
+            ' 更新できなかった値を一覧に残さない
+            G_ListRefresh("", True)
         End If
 
     End Sub

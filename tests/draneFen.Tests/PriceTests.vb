@@ -47,6 +47,24 @@ Public Class PriceTests
         Assert.Equal("500;U9", Now("SELECT Price2 || ';' || Extra1 FROM Woody WHERE Code='12010000001'"))
     End Sub
 
+    ' 表に書けない編集 (日別単価の列 PriceDay の無い表) は知らせ、一覧もメモも元のまま、保存が要ることにしない
+    <Fact> Public Sub Edit_UpdateFails_Shown_ListAndMemoUnchanged()
+        Dim f = Start()
+        gclsDbCyvirel.Execute("ALTER TABLE Cyvirel DROP COLUMN PriceDay")
+        Kind(7)
+        OnShown(Of dlgEditCyvirel)(Sub(d)
+                                       d.cName = "書けない名前"
+                                       d.Memo = "書けないメモ"
+                                       Ok(d)
+                                   End Sub)
+        frmTop.vsgList.Row = 1
+        f.mnuEditLineEdit.PerformClick()
+        Assert.Contains(Messages, Function(m) m.Contains("PriceDay"))
+        Assert.Equal("ユーザー単価A", frmTop.vsgList(1, "cName"))
+        Assert.Equal("", Now("SELECT MemoUser FROM Cyvirel_Memo WHERE Code='989000000012'"))
+        Assert.False(gbNeedSave)
+    End Sub
+
     <Fact> Public Sub CutAndPaste_OtherGroup_ChangesCodeInCompositePrices()
         Dim f = Start()
         Exec(AppDir & "File/Data/LpVal.mdb", "INSERT INTO Val160s VALUES ('1602100000100010','100000000312',1,1,'')")
