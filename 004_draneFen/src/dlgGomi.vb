@@ -428,16 +428,16 @@ Friend Class dlgGomi
                                             & GS_Chon(.Item(itmz, 3)) & "," _
                                             & GS_Chon(.Item(itmz, 4)) & "," _
                                             & GS_Chon(.Item(itmz, 5)) & "," _
-                                            & .Item(itmz, 6) & "," _
-                                            & .Item(itmz, 7) & "," _
-                                            & .Item(itmz, 8) & "," _
-                                            & .Item(itmz, 9) & "," _
-                                            & .Item(itmz, 10) & "," _
-                                            & .Item(itmz, 11) & "," _
-                                            & .Item(itmz, 12) & "," _
-                                            & .Item(itmz, 13) & "," _
-                                            & .Item(itmz, 14) & "," _
-                                            & .Item(itmz, 15) & "," _
+                                            & GS_Null(.Item(itmz, 6)) & "," _
+                                            & GS_Null(.Item(itmz, 7)) & "," _
+                                            & GS_Null(.Item(itmz, 8)) & "," _
+                                            & GS_Null(.Item(itmz, 9)) & "," _
+                                            & GS_Null(.Item(itmz, 10)) & "," _
+                                            & GS_Null(.Item(itmz, 11)) & "," _
+                                            & GS_Null(.Item(itmz, 12)) & "," _
+                                            & GS_Null(.Item(itmz, 13)) & "," _
+                                            & GS_Null(.Item(itmz, 14)) & "," _
+                                            & GS_Null(.Item(itmz, 15)) & "," _
                                             & GS_Chon(.Item(itmz, 16)) & "," _
                                             & GS_Chon(.Item(itmz, 17)) & "," _
                                             & GS_Chon(.Item(itmz, 21)) _
@@ -474,16 +474,16 @@ Friend Class dlgGomi
                                                 & GS_Chon(.Item(itmz, 3)) & "," _
                                                 & GS_Chon(.Item(itmz, 4)) & "," _
                                                 & GS_Chon(.Item(itmz, 5)) & "," _
-                                                & .Item(itmz, 6) & "," _
-                                                & .Item(itmz, 7) & "," _
-                                                & .Item(itmz, 8) & "," _
-                                                & .Item(itmz, 9) & "," _
-                                                & .Item(itmz, 10) & "," _
-                                                & .Item(itmz, 11) & "," _
-                                                & .Item(itmz, 12) & "," _
-                                                & .Item(itmz, 13) & "," _
-                                                & .Item(itmz, 14) & "," _
-                                                & .Item(itmz, 15) & "," _
+                                                & GS_Null(.Item(itmz, 6)) & "," _
+                                                & GS_Null(.Item(itmz, 7)) & "," _
+                                                & GS_Null(.Item(itmz, 8)) & "," _
+                                                & GS_Null(.Item(itmz, 9)) & "," _
+                                                & GS_Null(.Item(itmz, 10)) & "," _
+                                                & GS_Null(.Item(itmz, 11)) & "," _
+                                                & GS_Null(.Item(itmz, 12)) & "," _
+                                                & GS_Null(.Item(itmz, 13)) & "," _
+                                                & GS_Null(.Item(itmz, 14)) & "," _
+                                                & GS_Null(.Item(itmz, 15)) & "," _
                                                 & GS_Null(sIndex) _
                                                 & ");")
                                 Else
@@ -492,16 +492,16 @@ Friend Class dlgGomi
                                                 & GS_Chon(.Item(itmz, 3)) & "," _
                                                 & GS_Chon(.Item(itmz, 4)) & "," _
                                                 & GS_Chon(.Item(itmz, 5)) & "," _
-                                                & .Item(itmz, 6) & "," _
-                                                & .Item(itmz, 7) & "," _
-                                                & .Item(itmz, 8) & "," _
-                                                & .Item(itmz, 9) & "," _
-                                                & .Item(itmz, 10) & "," _
-                                                & .Item(itmz, 11) & "," _
-                                                & .Item(itmz, 12) & "," _
-                                                & .Item(itmz, 13) & "," _
-                                                & .Item(itmz, 14) & "," _
-                                                & .Item(itmz, 15) & "," _
+                                                & GS_Null(.Item(itmz, 6)) & "," _
+                                                & GS_Null(.Item(itmz, 7)) & "," _
+                                                & GS_Null(.Item(itmz, 8)) & "," _
+                                                & GS_Null(.Item(itmz, 9)) & "," _
+                                                & GS_Null(.Item(itmz, 10)) & "," _
+                                                & GS_Null(.Item(itmz, 11)) & "," _
+                                                & GS_Null(.Item(itmz, 12)) & "," _
+                                                & GS_Null(.Item(itmz, 13)) & "," _
+                                                & GS_Null(.Item(itmz, 14)) & "," _
+                                                & GS_Null(.Item(itmz, 15)) & "," _
                                                 & GS_Null(sIndex) & "," _
                                                 & GS_Chon(.Item(itmz, 20)) & "," _
                                                 & GS_Chon(.Item(itmz, 21)) _

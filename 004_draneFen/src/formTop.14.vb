@@ -8,10 +8,10 @@ Partial Friend Class formTop
     ''' <summary>
     ''' Copies the master entry for sCode into the recycle-bin database so it can be restored later.
     ''' It must run before the master row is deleted, because it reads the row from gclsDbCyvirel. If no
-    ''' row is found, nothing is copied. Errors are shown only in staff mode and then cleared, so
-    ''' the caller never sees them.
+    ''' row is found, nothing is copied. Errors are shown and then cleared, and the result is False
+    ''' so that the caller keeps the master row.
     ''' </summary>
-    Public Sub M_ToGomibako(ByRef sCode As String, ByRef eKind As genmKind)
+    Public Function M_ToGomibako(ByRef sCode As String, ByRef eKind As genmKind) As Boolean
 
         On Error Resume Next
 
@@ -32,7 +32,7 @@ Partial Friend Class formTop
 
                         ' Master columns cName, cStand and cUnit map to bName, bStand and bUnit in
                         ' the bin. DelDate is filled from gsPriceDay, not from today's date.
-                        gclsDbBox.Execute("INSERT INTO Woody([Code],[HC],[bName],[bStand],[bUnit],[Price1],[Price2],[Price3],[Price4],[Price5],[Price6],[Price7],[Price8],[Price9],[Price10],[Extra1],[Extra2],[DelDate],PriceDay) VALUES(" & GS_Chon(sCode) & "," & dt.Rows(0).Item("HC") & "," & GS_Chon(dt.Rows(0).Item("cName")) & "," & GS_Chon(dt.Rows(0).Item("cStand")) & "," & GS_Chon(dt.Rows(0).Item("cUnit")) & "," & dt.Rows(0).Item("Price1") & "," & dt.Rows(0).Item("Price2") & "," & dt.Rows(0).Item("Price3") & "," & dt.Rows(0).Item("Price4") & "," & dt.Rows(0).Item("Price5") & "," & dt.Rows(0).Item("Price6") & "," & dt.Rows(0).Item("Price7") & "," & dt.Rows(0).Item("Price8") & "," & dt.Rows(0).Item("Price9") & "," & dt.Rows(0).Item("Price10") & "," & GS_Chon(dt.Rows(0).Item("Extra1")) & "," & GS_Chon(dt.Rows(0).Item("Extra2")) & "," & GS_Chon(gsPriceDay) & "," & GS_Chon(dt.Rows(0).Item("PriceDay")) & ");")
+                        gclsDbBox.Execute("INSERT INTO Woody([Code],[HC],[bName],[bStand],[bUnit],[Price1],[Price2],[Price3],[Price4],[Price5],[Price6],[Price7],[Price8],[Price9],[Price10],[Extra1],[Extra2],[DelDate],PriceDay) VALUES(" & GS_Chon(sCode) & "," & dt.Rows(0).Item("HC") & "," & GS_Chon(dt.Rows(0).Item("cName")) & "," & GS_Chon(dt.Rows(0).Item("cStand")) & "," & GS_Chon(dt.Rows(0).Item("cUnit")) & "," & GS_Null(dt.Rows(0).Item("Price1")) & "," & GS_Null(dt.Rows(0).Item("Price2")) & "," & GS_Null(dt.Rows(0).Item("Price3")) & "," & GS_Null(dt.Rows(0).Item("Price4")) & "," & GS_Null(dt.Rows(0).Item("Price5")) & "," & GS_Null(dt.Rows(0).Item("Price6")) & "," & GS_Null(dt.Rows(0).Item("Price7")) & "," & GS_Null(dt.Rows(0).Item("Price8")) & "," & GS_Null(dt.Rows(0).Item("Price9")) & "," & GS_Null(dt.Rows(0).Item("Price10")) & "," & GS_Chon(dt.Rows(0).Item("Extra1")) & "," & GS_Chon(dt.Rows(0).Item("Extra2")) & "," & GS_Chon(gsPriceDay) & "," & GS_Chon(dt.Rows(0).Item("PriceDay")) & ");")
                     End If
                 End If
             End Using
@@ -61,12 +61,12 @@ Partial Friend Class formTop
                         ' ChangeCode or PriceDay columns.
                         If gnOyaYear = 2002 Then '旧暦ならば
 
-                            gclsDbBox.Execute("INSERT INTO Cyvirel([Code],[bName],[bStand],[bUnit],[Price1],[Price2],[Price3],[Price4],[Price5],[Price6],[Price7],[Price8],[Price9],[Price10],[Index],[DelDate]) VALUES(" & GS_Chon(sCode) & "," & GS_Chon(dt.Rows(0).Item("cName")) & "," & GS_Chon(dt.Rows(0).Item("cStand")) & "," & GS_Chon(dt.Rows(0).Item("cUnit")) & "," & dt.Rows(0).Item("Price1") & "," & dt.Rows(0).Item("Price2") & "," & dt.Rows(0).Item("Price3") & "," & dt.Rows(0).Item("Price4") & "," & dt.Rows(0).Item("Price5") & "," & dt.Rows(0).Item("Price6") & "," & dt.Rows(0).Item("Price7") & "," & dt.Rows(0).Item("Price8") & "," & dt.Rows(0).Item("Price9") & "," & dt.Rows(0).Item("Price10") & "," & GS_Null(dt.Rows(0).Item("Index")) & "," & GS_Chon(VB6.Format(Today, "yyyy/MM/dd")) & ");")
+                            gclsDbBox.Execute("INSERT INTO Cyvirel([Code],[bName],[bStand],[bUnit],[Price1],[Price2],[Price3],[Price4],[Price5],[Price6],[Price7],[Price8],[Price9],[Price10],[Index],[DelDate]) VALUES(" & GS_Chon(sCode) & "," & GS_Chon(dt.Rows(0).Item("cName")) & "," & GS_Chon(dt.Rows(0).Item("cStand")) & "," & GS_Chon(dt.Rows(0).Item("cUnit")) & "," & GS_Null(dt.Rows(0).Item("Price1")) & "," & GS_Null(dt.Rows(0).Item("Price2")) & "," & GS_Null(dt.Rows(0).Item("Price3")) & "," & GS_Null(dt.Rows(0).Item("Price4")) & "," & GS_Null(dt.Rows(0).Item("Price5")) & "," & GS_Null(dt.Rows(0).Item("Price6")) & "," & GS_Null(dt.Rows(0).Item("Price7")) & "," & GS_Null(dt.Rows(0).Item("Price8")) & "," & GS_Null(dt.Rows(0).Item("Price9")) & "," & GS_Null(dt.Rows(0).Item("Price10")) & "," & GS_Null(dt.Rows(0).Item("Index")) & "," & GS_Chon(VB6.Format(Today, "yyyy/MM/dd")) & ");")
 
                         Else
 
                             '２００３年度変更：単価改定期日の項目を追加
-                            gclsDbBox.Execute("INSERT INTO Cyvirel([Code],[bName],[bStand],[bUnit],[Price1],[Price2],[Price3],[Price4],[Price5],[Price6],[Price7],[Price8],[Price9],[Price10],[Index],[DelDate],[ChangeCode],[PriceDay]) VALUES(" & GS_Chon(sCode) & "," & GS_Chon(dt.Rows(0).Item("cName")) & "," & GS_Chon(dt.Rows(0).Item("cStand")) & "," & GS_Chon(dt.Rows(0).Item("cUnit")) & "," & dt.Rows(0).Item("Price1") & "," & dt.Rows(0).Item("Price2") & "," & dt.Rows(0).Item("Price3") & "," & dt.Rows(0).Item("Price4") & "," & dt.Rows(0).Item("Price5") & "," & dt.Rows(0).Item("Price6") & "," & dt.Rows(0).Item("Price7") & "," & dt.Rows(0).Item("Price8") & "," & dt.Rows(0).Item("Price9") & "," & dt.Rows(0).Item("Price10") & "," & GS_Null(dt.Rows(0).Item("Index")) & "," & GS_Chon(gsPriceDay) & "," & GS_Chon(dt.Rows(0).Item("ChangeCode")) & "," & GS_Chon(dt.Rows(0).Item("PriceDay")) & ");")
+                            gclsDbBox.Execute("INSERT INTO Cyvirel([Code],[bName],[bStand],[bUnit],[Price1],[Price2],[Price3],[Price4],[Price5],[Price6],[Price7],[Price8],[Price9],[Price10],[Index],[DelDate],[ChangeCode],[PriceDay]) VALUES(" & GS_Chon(sCode) & "," & GS_Chon(dt.Rows(0).Item("cName")) & "," & GS_Chon(dt.Rows(0).Item("cStand")) & "," & GS_Chon(dt.Rows(0).Item("cUnit")) & "," & GS_Null(dt.Rows(0).Item("Price1")) & "," & GS_Null(dt.Rows(0).Item("Price2")) & "," & GS_Null(dt.Rows(0).Item("Price3")) & "," & GS_Null(dt.Rows(0).Item("Price4")) & "," & GS_Null(dt.Rows(0).Item("Price5")) & "," & GS_Null(dt.Rows(0).Item("Price6")) & "," & GS_Null(dt.Rows(0).Item("Price7")) & "," & GS_Null(dt.Rows(0).Item("Price8")) & "," & GS_Null(dt.Rows(0).Item("Price9")) & "," & GS_Null(dt.Rows(0).Item("Price10")) & "," & GS_Null(dt.Rows(0).Item("Index")) & "," & GS_Chon(gsPriceDay) & "," & GS_Chon(dt.Rows(0).Item("ChangeCode")) & "," & GS_Chon(dt.Rows(0).Item("PriceDay")) & ");")
 
                         End If
                     End If
@@ -76,13 +76,13 @@ Partial Friend Class formTop
         End If
 
         If Err.Number Then
-            If gbStaffMode Then
-                MsgBox(Err.Description, MsgBoxStyle.Critical, "M_ToGomibako")
-            End If
+            MsgBox(Err.Description, MsgBoxStyle.Critical, "M_ToGomibako")
             Err.Clear()
+        Else
+            M_ToGomibako = True
         End If
 
-    End Sub
+    End Function
 
     ''' <summary>
     ''' When lMsg is 0, the user is asked first. Any other value skips the prompt, and only 1 (OK
@@ -113,7 +113,11 @@ Partial Friend Class formTop
                         ' Building-material entries are never copied to the bin here, which is why
                         ' their prompt asks to delete rather than to move to the bin.
                         If bMoveToGomibako And geKind <> genmKind.geKindWds Then
-                            M_ToGomibako(.Item(.Row, "Code"), geKind)
+                            ' ごみ箱に移せなかった単価は削除しない
+                            If Not M_ToGomibako(.Item(.Row, "Code"), geKind) Then
+                                Me.Cursor = System.Windows.Forms.Cursors.Default
+                                Exit Sub
+                            End If
                         End If
 
                         gclsDbCyvirel.Execute("DELETE *FROM " & GS_TableName(geKind) & " WHERE Code='" & Replace(.Item(.Row, "Code") & "", "'", "''") & "';")

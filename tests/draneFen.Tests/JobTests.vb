@@ -120,6 +120,32 @@ Public Class JobTests
         Assert.Equal("", Scalar(BoxMdb, "SELECT Code FROM Cyvirel WHERE Code='100000000312'"))
     End Sub
 
+    ' 取り込みで単価が空 (Null) の行もごみ箱へ移り、そのまま戻る。ごみ箱に入れられなければ削除しないで知らせる
+    <Fact> Public Sub Gomi_NullPrice_DeleteToBin_Restore_BinFails_RowKept()
+        Start()
+        gclsDbCyvirel.Execute("UPDATE Cyvirel SET Price2=NULL WHERE Code='100000000312'")
+        Kind(3)
+        frmTop.vsgList.Row = 3
+        frmTop.G_LineDel(1, True)
+        Assert.Equal("D16 自社", Scalar(BoxMdb, "SELECT bStand FROM Cyvirel WHERE Code='100000000312' AND Price2 IS NULL"))
+        OnShown(Of dlgGomi)(Sub(d)
+                                Dim g = Ctl(Of C1FlexGrid)(d, "vsg")
+                                g.Row = g.FindRow("100000000312", 1, 1, False, True, False)
+                                Ctl(Of Button)(d, "cmdUndo").PerformClick()
+                                d.Close()
+                            End Sub)
+        Kind(10)
+        Assert.Equal("D16 自社", Now("SELECT cStand FROM Cyvirel WHERE Code='100000000312' AND Price2 IS NULL"))
+        ' ごみ箱の表に列 (PriceDay) が無く入れられない: 単価は消さない
+        gclsDbBox.Execute("ALTER TABLE Cyvirel DROP COLUMN PriceDay")
+        Kind(3)
+        frmTop.vsgList.Row = 3
+        frmTop.G_LineDel(1, True)
+        Assert.Contains(Messages, Function(m) m.Contains("PriceDay"))
+        Assert.Equal("D16 自社", Now("SELECT cStand FROM Cyvirel WHERE Code='100000000312'"))
+        Assert.Equal("D16 自社", frmTop.vsgList(3, "cStand"))
+    End Sub
+
     <Fact> Public Sub PriceName_Edit_SavedWithSave()
         Start()
         OnShown(Of dlgPriceName)(Sub(d)
