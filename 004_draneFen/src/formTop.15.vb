@@ -7,11 +7,13 @@ Partial Friend Class formTop
 
     ''' <summary>
     ''' Inserts the entry in sAry at the current grid row and writes it to the database. sAry holds
-    ''' each column's value at that column's Index + 1, as filled by G_LineAddInput.
+    ''' each column's value at that column's Index + 1, as filled by G_LineAddInput. Returns True
+    ''' when the entry was written.
     ''' </summary>
-    Public Sub G_LineAddUpdate(ByRef sAry() As String)
-        ' Errors do not stop the method, so later steps still run after a failure. Only the last
-        ' error is kept, and it is shown only in staff mode.
+    Public Function G_LineAddUpdate(ByRef sAry() As String) As Boolean
+        ' Errors do not stop the method, so later steps still run after a failure. A failed INSERT
+        ' is shown to the user and the list is reloaded from the database; any other error that is
+        ' kept to the end is shown only in staff mode.
         On Error Resume Next
         Dim p_fg As C1.Win.C1FlexGrid.C1FlexGrid = Me.VsgList
         Dim IsNum As Boolean
@@ -162,14 +164,22 @@ Partial Friend Class formTop
 
         End Select
 
-        ' The memo is saved separately for every kind and is not part of the INSERT.
-        Call SaveCyvirelMemo(sAry(p_fg.Cols("Code").Index + 1), sAry(p_fg.Cols("Memo").Index + 1))
+        ' The memo is saved separately for every kind and is not part of the INSERT. It is saved
+        ' only when the INSERT succeeded; a failure is shown here, because the calls below clear Err.
+        If Err.Number = 0 Then
+            Call SaveCyvirelMemo(sAry(p_fg.Cols("Code").Index + 1), sAry(p_fg.Cols("Memo").Index + 1))
+            G_LineAddUpdate = True
+        Else
+            MsgBox(Err.Description, MsgBoxStyle.Critical, "G_LineAddUpdate")
+        End If
 
         M_RowForeColor(p_row)
         M_GridRowNumber()
         ' BeginUpdate is always paired with this call, because errors resume to this point.
         p_fg.EndUpdate()
         p_fg = Nothing
+        ' 登録できなかった行と並順を一覧に残さない
+        If Not G_LineAddUpdate Then G_ListRefresh("", True)
 
         If Err.Number Then
             If gbStaffMode Then
@@ -177,7 +187,7 @@ Partial Friend Class formTop
             End If
             Err.Clear()
         End If
-    End Sub
+    End Function
 
     Public Sub G_LineAddInput(ByRef Row As Integer)
         On Error Resume Next
@@ -263,9 +273,10 @@ Partial Friend Class formTop
                 End If
                 LineData(Me.vsgList.Cols("Memo").Index + 1) = objDlgEdit.Memo
 
-                Me.G_LineAddUpdate(LineData)
-
-                gbNeedSave = True
+                ' 登録できたときだけ保存が要る
+                If Me.G_LineAddUpdate(LineData) Then
+                    gbNeedSave = True
+                End If
             End If
 
             ' The dialog is closed and disposed whether the user confirmed or cancelled.

@@ -33,6 +33,22 @@ Public Class PriceTests
         Assert.True(gbNeedSave)
     End Sub
 
+    ' 表に書けない追加 (日別単価の列 PriceDay の無い表) は知らせ、一覧に行を残さず、保存が要ることにしない
+    <Fact> Public Sub Add_InsertFails_Shown_RowNotListed()
+        Dim f = Start()
+        gclsDbCyvirel.Execute("ALTER TABLE Cyvirel DROP COLUMN PriceDay")
+        Kind(7)
+        frmTop.vsgList.Row = 1
+        OnShown(Of dlgEditCyvirel)(Sub(d)
+                                       d.cName = "書けない単価"
+                                       Ok(d)
+                                   End Sub)
+        f.mnuEditLineAdd.PerformClick()
+        Assert.Contains(Messages, Function(m) m.Contains("PriceDay"))
+        Assert.Equal(-1, frmTop.vsgList.FindRow("書けない単価", 1, frmTop.vsgList.Cols("cName").Index, False, True, False))
+        Assert.False(gbNeedSave)
+    End Sub
+
     <Fact> Public Sub Edit_WithDialog_WritesPrices_Wood()
         Dim f = Start()
         Kind(5)
