@@ -266,7 +266,8 @@ Partial Friend Class formTop
                 '入力行は空欄に戻して、その上に追加する
                 .Item(e.Row, e.Col) = ""
                 .Row = e.Row
-                G_LineAddUpdate(LineData)
+                ' 登録できなければ保存は要らない
+                If Not G_LineAddUpdate(LineData) Then Exit Sub
             Else
                 sCode = .Item(e.Row, "Code") & ""
                 sTable = GS_TableName(geKind)

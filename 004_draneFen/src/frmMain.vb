@@ -236,7 +236,12 @@ NextForm:
                 ' inserted under the new code. The previous code is kept in sOldCode for the
                 ' conversion below.
                 msClip(.Cols("Code").Index + 1) = sCode
-                frmTop.G_LineAddUpdate(msClip)
+                If Not frmTop.G_LineAddUpdate(msClip) Then
+                    ' 登録できなかったときは元のコードに戻し、コードの変換も要保存の印もしない
+                    msClip(.Cols("Code").Index + 1) = sOldCode
+                    Me.Cursor = Cursors.Default
+                    Exit Sub
+                End If
                 ' An empty flag means the clip came from a cut. References to the old code are
                 ' then converted to the new one. A copy keeps its references untouched.
                 If msClip(0) = "" Then

@@ -47,6 +47,8 @@ Public Class PriceTests
         Assert.Contains(Messages, Function(m) m.Contains("PriceDay"))
         Assert.Equal(-1, frmTop.vsgList.FindRow("書けない単価", 1, frmTop.vsgList.Cols("cName").Index, False, True, False))
         Assert.False(gbNeedSave)
+        Type(frmTop.vsgList, frmTop.vsgList.Rows.Count - 1, frmTop.vsgList.Cols("cName").Index, "入力行の単価")   ' 入力行も同じ
+        Assert.False(gbNeedSave)
     End Sub
 
     <Fact> Public Sub Edit_WithDialog_WritesPrices_Wood()
@@ -95,6 +97,22 @@ Public Class PriceTests
         Dim sNew As String = Now("SELECT Code FROM Cyvirel WHERE cStand='D16 自社'")
         Assert.StartsWith("1001000", sNew)
         Assert.Equal(sNew, gclsDbVal.ExecuteScalarStr("SELECT Code FROM Val160s WHERE ValCode='1602100000100010'"))
+    End Sub
+
+    ' 貼り付けを表に書けなければ、代価の内訳のコードは切り取った元のまま
+    <Fact> Public Sub CutAndPaste_InsertFails_CompositePricesKeepCode()
+        Dim f = Start()
+        Exec(AppDir & "File/Data/LpVal.mdb", "INSERT INTO Val160s VALUES ('1602100000100010','100000000312',1,1,'')")
+        Kind(3)
+        frmTop.vsgList.Row = 3
+        f.mnuEditLineCut_Click(Nothing, EventArgs.Empty)
+        gclsDbCyvirel.Execute("ALTER TABLE Cyvirel DROP COLUMN PriceDay")
+        frmTop.vsgGroup3.Row = 2                                ' 別の分類へ貼り付け
+        Pump(100)
+        frmTop.vsgList.Row = 1
+        f.mnuEditLinePut.PerformClick()
+        Assert.Contains(Messages, Function(m) m.Contains("PriceDay"))
+        Assert.Equal("100000000312", gclsDbVal.ExecuteScalarStr("SELECT Code FROM Val160s WHERE ValCode='1602100000100010'"))
     End Sub
 
     <Fact> Public Sub ListEdit_CellAndEntryRow_WrittenToTable()
